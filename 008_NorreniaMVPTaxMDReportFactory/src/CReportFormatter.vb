@@ -1,0 +1,733 @@
+Imports System.Data.OracleClient
+Imports Norrenia.MVPTax.MD.ReportLib
+Imports Norrenia.MVPTax.MD.ReportComponents
+
+Imports System.Diagnostics
+Imports System.IO.Path
+Imports System.IO
+
+Imports CrystalDecisions.CrystalReports.Engine
+Imports CrystalDecisions.Shared
+Imports System.Reflection
+Public Class ReportFactory
+    Implements IReportFactory
+
+#Region " Members "
+
+    Protected formParmsType As System.Type
+    Protected MyReportManager As ReportManager
+    Protected MySimulationManager As SimulationManager
+
+    Public Property Simulation() As Boolean Implements IReportFactory.Simulation
+        Get
+            ' Simulation is True exactly when a SimulationManager exists. SQLCOMMANDTYPE "N"
+            ' reports depend on this.
+            Return Not MySimulationManager Is Nothing
+        End Get
+        Set(ByVal Value As Boolean)
+            If Value Then
+                ' Setting Simulation to True always builds a new manager, even if one exists. Any
+                ' Rows value set earlier is lost and the count returns to the default of 1.
+                MySimulationManager = New SimulationManager(MyReportManager)
+            Else
+                MySimulationManager = Nothing
+            End If
+        End Set
+    End Property
+
+    Public ReadOnly Property DataConnectionString() As String Implements IReportFactory.DataConnectionString
+        Get
+            Return MyReportManager.DataConnectionString
+        End Get
+    End Property
+
+    Public ReadOnly Property DataConnection() As OracleConnection Implements IReportFactory.DataConnection
+        Get
+            Return MyReportManager.DataConnection
+        End Get
+    End Property
+
+
+    Private Shared exportDataSwitch As System.Diagnostics.BooleanSwitch = New BooleanSwitch("exportDataSwitch", "Norrenia.MVPTax.Reports.ReportLib.ReportFormatter exportData")
+    Private Shared dumpDataSwitch As System.Diagnostics.BooleanSwitch = New BooleanSwitch("dumpDataSwitch", "Norrenia.MVPTax.Reports.ReportLib.ReportFormatter dumpData")
+    Private Shared traceLevel As System.Diagnostics.TraceSwitch = New TraceSwitch("traceLevel", "Norrenia.MVPTax.Reports.ReportLib.ReportFormatter traceLevel")
+
+#End Region
+
+    ''' <summary>
+    ''' strUser defaults to "No_User" when it is not supplied.
+    ''' </summary>
+    Public Sub New(ByVal strCfgConnect As String, ByVal strDirectory As String, ByVal strDataConnect As String, Optional ByVal strUser As String = "No_User", Optional ByVal aParms As System.Type = Nothing)
+
+        MyReportManager = New ReportManager(strCfgConnect, strDirectory, strDataConnect, strUser)
+        If aParms Is Nothing Then
+            ' Type.GetType with a name that is not assembly-qualified searches only the calling
+            ' assembly and mscorlib. It returns Nothing rather than throwing when the type is not
+            ' found.
+            formParmsType = System.Type.GetType("Norrenia.MVPTax.Reports.ReportFactory.frmReportParameters")
+        Else
+            formParmsType = aParms
+        End If
+    End Sub
+    Private Function needParameters(ByRef dr As DataRow) As Boolean
+
+        ' Only a DBNull FORMCLASSNAME skips the form. Any other value, including an empty string,
+        ' counts as needing parameters.
+        If TypeOf (dr("FORMCLASSNAME")) Is System.DBNull Then Return False
+
+        Return True
+
+    End Function
+
+    Private Sub spawnParameterForm(ByRef dr As DataRow, ByRef rp As ReportParameters, ByVal formType As System.Type)
+        Dim frm As System.Windows.Forms.Form
+        Dim myFrm As IMvpParameterForm
+        Dim rptParmControl As System.Windows.Forms.UserControl
+        Dim controlName As String
+        Try
+            ' Any failure in this Try, including the interface check, is rethrown as a single
+            ' ArgumentException naming formType.
+            frm = CType(Activator.CreateInstance(formType), Form)
+            If Not TypeOf (frm) Is IMvpParameterForm Then
+                Throw New ArgumentException("Form must have the IMvpParameterForm Interface")
+            End If
+            myFrm = CType(frm, IMvpParameterForm)
+        Catch ex As Exception
+            Throw New ArgumentException("Cannot Create Form of Type " & formType.ToString & " to Collect Parameters", ex)
+        End Try
+        controlName = ""
+        Try
+            controlName = DataRepository.ColumnValue(dr, "FORMCLASSNAME")
+            ' When no type matches, System.Object is returned and a plain Object is created. The
+            ' UserControl cast then fails and lands in the general Catch with the "Not Found"
+            ' message.
+            Dim myType As Type = getReportParameterControlClass(controlName)
+            ' A null member name with CreateInstance calls the type's parameterless constructor.
+            ' NonPublic allows that constructor to be non-public.
+            Dim theControl As Object = myType.InvokeMember( _
+                Nothing, _
+                BindingFlags.DeclaredOnly Or _
+                BindingFlags.Public Or BindingFlags.NonPublic Or _
+                BindingFlags.Instance Or BindingFlags.CreateInstance, _
+                Nothing, Nothing, Nothing)
+            rptParmControl = CType(theControl, UserControl)
+        Catch ex As ArgumentException
+            Throw New ArgumentException("Parameter Control Name in report [ " & DataRepository.ColumnValue(dr, "REPORTNAME") & " ] not found in Report Catalog Data Record", ex)
+        Catch ex As Exception
+            Throw New ArgumentException("Control for Parameter Control Name [" & controlName & "] in report [ " & DataRepository.ColumnValue(dr, "REPORTNAME") & " ] Not Found", ex)
+        End Try
+        If rptParmControl Is Nothing Then
+            Throw New ArgumentException("Control for Parameter Control Name [" & controlName & "] in report [ " & DataRepository.ColumnValue(dr, "REPORTNAME") & " ] Not Found")
+        End If
+        If Not TypeOf (rptParmControl) Is IMvpParameterComponent Then
+            Throw New ArgumentException("Parameter Control Name [" & controlName & "] Does not support IMvpParameters interface as required")
+        End If
+        ' The form must be initialised before its caption and name are set and before it is shown.
+        myFrm.Initialize(dr, Me, CType(rptParmControl, Norrenia.MVPTax.MD.ReportComponents.IMvpParameterComponent), rp)
+        frm.Text = DataRepository.ColumnValue(dr, "REPORTDESCRIPTION")
+        frm.Name = DataRepository.ColumnValue(dr, "REPORTNAME")
+        frm.TopMost = True
+        ' Show is modeless, so Make returns before the user has entered any choices. The form
+        ' receives this factory through Initialize.
+        frm.Show()
+
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Name
+    ''' 
+    ''' Make( strReportName, "APPS.frmReportParameters" )
+    '''       ^                  ^
+    '''       |                  |____ use ReportParameters of this type to collect parm choices
+    '''        verbose name ( may not be in REPORTNAME field )
+    ''' </summary>
+    ''' <param name="strReportName"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal strReportName As String) Implements IReportFactory.Make
+        ' Every name-based and row-based overload without a data set ends in Make(dr, rp,
+        ' formType), which chooses the path from SQLCOMMANDTYPE.
+        Me.Make(strReportName, New ReportParameters, formParmsType)
+    End Sub
+
+
+    ''' <summary>
+    ''' Make Report by Name, passing parameter collection form Type as formType
+    '''  
+    ''' Make( strReportName, frmParamType as New System.Type("APPS.frmReportParameters") )
+    '''       ^                  ^                                   ___________________|
+    '''       |                  |____ use ReportParameters of this type to collect parm choices
+    '''        verbose name ( may not be in REPORTNAME field )
+    ''' </summary>
+    ''' <param name="strReportName"></param>
+    ''' <param name="formType"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal strReportName As String, ByVal formType As System.Type) Implements IReportFactory.Make
+        Me.Make(strReportName, New ReportParameters, formType)
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Name with Supplied Parameters 
+    ''' 
+    ''' make( strReportName, rp)
+    '''            ^              ^
+    '''            |              |____ user's choices 
+    '''            \__ verbose name ( may not be in REPORTNAME field )
+    ''' </summary>
+    ''' <param name="strReportName">
+    ''' Verbose Name of Report Description if defined
+    ''' </param>
+    ''' <param name="rp"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal strReportName As String, ByRef rp As ReportParameters) Implements IReportFactory.Make
+        Me.Make(strReportName, rp, formParmsType)
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Name with Supplied Parameters passing parameter collection form Type as formType
+    '''  
+    ''' Make( strReportName, rp, frmParamType as New System.Type("APPS.frmReportParameters") )
+    '''            ^              ^                   ___________________|
+    '''            |              |____ user's choices 
+    '''            \__ verbose name ( may not be in REPORTNAME field )
+    ''' </summary>
+    ''' <param name="strReportName">
+    ''' Verbose Name of Report Description if defined
+    ''' </param>
+    ''' <param name="rp"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal strReportName As String, ByRef rp As ReportParameters, ByVal formType As System.Type) Implements IReportFactory.Make
+        Dim dr As DataRow
+        ' A name missing from the catalog raises ReportException here, before any form or report
+        ' is built.
+        dr = MyReportManager.getReportCatalog(strReportName)
+        If dr Is Nothing Then
+            Throw New ReportException("Report " & strReportName & " not in Report Catalog Database")
+        End If
+        Me.Make(dr, rp, formType)
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Row Reference using system default form type for prompting for parameters if needed 
+    '''  
+    ''' Make( dr ) 
+    '''            ^
+    '''            |    
+    '''            \__ Data Row From REPORTCATALOG Table obtained with ReportManager.getReportCatalog method
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByRef dr As DataRow) Implements IReportFactory.Make
+        Me.Make(dr, formParmsType)
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Row Reference passing parameter collection form Type as formType
+    '''  
+    ''' Make( dr, frmParamType as New System.Type("APPS.frmReportParameters") )
+    '''            ^                                __________________|
+    '''            |    
+    '''            \__ Data Row From REPORTCATALOG Table obtained with ReportManager.getReportCatalog method
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="formType"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByRef dr As DataRow, ByVal formType As System.Type) Implements IReportFactory.Make
+        Me.Make(dr, New ReportParameters, formType)
+    End Sub
+
+    ''' <summary>
+    ''' Make Report by Row Reference with Supplied Parameters, pass parameter collection form Type as formType
+    '''  
+    ''' Make( dr, rp, frmParamType as New System.Type("APPS.frmReportParameters") )
+    '''            ^   ^                         ___________|
+    '''            |   |____ user's choices
+    '''            \________ Data Row From REPORTCATALOG Table obtained with ReportManager.getReportCatalog
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rp"></param>
+    ''' <param name="formType"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByRef dr As DataRow, ByRef rp As ReportParameters, ByVal formType As System.Type) Implements IReportFactory.Make
+        Dim rptName As String = DataRepository.ColumnValue(dr, "REPORTNAME")
+
+        ' A null SQLCOMMANDTYPE is rejected before CChar, which would fail on DBNull. CChar keeps
+        ' only the first character of the value.
+        If TypeOf (dr("SQLCOMMANDTYPE")) Is System.DBNull Then Throw New ReportException("Report " & rptName & " has unknown SQLCOMMANDTYPE")
+        Select Case CChar(dr("SQLCOMMANDTYPE"))
+            Case "B"c, "P"c, "S"c, "T"c 'simple report, with maybe dynamic sql and simulation option
+                If needParameters(dr) Then
+                    Me.spawnParameterForm(dr, rp, formType)
+                Else
+                    Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReport(dr, rp)
+                    ' The Select above matches on the first character, but only the exact value
+                    ' "B" is sent to the printer. Every other value reaching this branch is
+                    ' viewed.
+                    If dr("SQLCOMMANDTYPE").ToString = "B" Then
+                        Me.print(rpt, DataRepository.ColumnValue(dr, "REPORTDESCRIPTION"), rp.PrinterName)
+                    Else
+                        Me.view(rpt, DataRepository.ColumnValue(dr, "REPORTDESCRIPTION"))
+                    End If
+                    save(dr, rpt)
+                End If
+            Case "U"c
+                ' "U" always opens the parameter form, even when FORMCLASSNAME is null.
+                Me.spawnParameterForm(dr, rp, formType)
+            Case "X"c
+                ' "X" shows the bare report layout with no data query and ignores rp.
+                Dim rptFormat As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReportFormat(dr)
+                Me.view(rptFormat, DataRepository.ColumnValue(dr, "REPORTDESCRIPTION"))
+                save(dr, rptFormat)
+            Case "N"c
+                ' "N" reports require Simulation to be set to True first.
+                If MySimulationManager Is Nothing Then
+                    Throw New ReportException("Report [" & rptName & "] with SQLCOMMANDTYPE [" & dr("SQLCOMMANDTYPE").ToString() & "] requires Simulation Manager.")
+                Else
+                    Me.Make(dr, rp, MySimulationManager)
+                End If
+            Case Else
+                Throw New ReportException("Report [" & rptName & "] SQLCOMMANDTYPE [" & dr("SQLCOMMANDTYPE").ToString() & "] is unknown")
+        End Select
+
+    End Sub
+
+    ''' <summary>
+    ''' Make Report With Supplied Parameters And Database Data Sets
+    ''' 
+    ''' 
+    ''' make( strReportName, rparms, rds) 
+    '''            ^          ^      /
+    '''            |          | user's choices
+    '''             \_________ verbose name ( may not be in REPORTNAME field )
+    ''' </summary>
+    ''' <param name="strReportName">
+    ''' Verbose Name of Report Description if defined
+    ''' </param>
+    ''' <param name="rparms"></param>
+    ''' <param name="rds"></param>
+    ''' <remarks>
+    ''' The report document is retrieved using the report name and DBAbstraction options.  The database
+    ''' connections will need to be applied by the caller.
+    ''' </remarks>
+    Public Overloads Sub Make(ByVal strReportName As String, ByRef rparms As ReportParameters, ByRef rds As DataSet) Implements IReportFactory.Make
+        Dim dr As DataRow
+        dr = MyReportManager.getReportCatalog(strReportName)
+        ' The catalog row is used as returned by getReportCatalog.
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReport(dr, rparms, rds)
+        view(rpt, dr("REPORTDESCRIPTION").ToString)
+        save(dr, rpt)
+    End Sub
+
+    ''' <summary>
+    ''' Invoke User's Callback to Make Report Given Parameters
+    ''' 
+    ''' 
+    ''' make( dr, rparms ) 
+    ''' 
+    ''' with Following Call Back signature in User Class:
+    ''' 
+    ''' class mx840Processing
+    ''' 
+    '''     Public Sub makeReport( dr as Datarow, rparms as ReportParameters ) 
+    '''         'with dr and rparms collect data using DataRepository Class Shared Function
+    '''         'gather user's parameters in rparams 
+    '''         'prepare data for report
+    '''         'get CrystalDecisions.CrystalReports.Engine.ReportDocument instance
+    '''         
+    '''         ' possible code......
+    '''         ' report document
+    '''         Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument
+    '''         ' populate it with report physical file name ( rptfilename ) from  REPORTCATALOG table
+    '''         rpt.Load( dr("RPTFILENAME").ToString, CrystalDecisions.Shared.OpenReportMethod.OpenReportByDefault )
+    '''         
+    '''         'optionally invoke DBAbstraction Class with rparams for command, connection and user
+    '''         ' and key media code, County Code pick from ReportParameters to and prepare data
+    '''         ' populate dataset for CR engine
+    '''         ' populate report data source
+    '''         rpt.SetDataSource( ds as Dataset )
+    '''         'view or print report
+    '''         rptFrm = New frmReportViewer 
+    '''         rptFrm.ShowReport( rpt )
+    '''         rptFrm.ShowDialog
+    '''     End Sub
+    ''' 
+    ''' end class
+    ''' 
+    ''' In Either Case the callback signature is:  callback(dr, rparams)
+    '''               ^ datarow to pass           ^^^^^^^\____\ user choices
+    ''' the callback must accept these 
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rparms"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal dr As DataRow, ByRef rparms As ReportParameters) Implements IReportFactory.Make
+        ' The report is built through the report manager and then viewed and exported. No user
+        ' class is called.
+        callback(dr, rparms)
+    End Sub
+
+    ''' <summary>
+    ''' Invoke User's Callback to Make Report Given Parameters
+    ''' 
+    ''' 
+    ''' make( dr, rparms ) 
+    ''' 
+    ''' with Following Call Back signature in User Class:
+    ''' 
+    ''' class mx840Processing
+    ''' 
+    '''     Public Sub makeReport( dr as Datarow, rparms as ReportParameters ) 
+    '''         'with dr and rparms collect data using DataRepository Class Shared Function
+    '''         'gather user's parameters in rparams 
+    '''         'prepare data for report
+    '''         'get CrystalDecisions.CrystalReports.Engine.ReportDocument instance
+    '''         
+    '''         ' possible code......
+    '''         ' report document
+    '''         Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument
+    '''         ' populate it with report physical file name ( rptfilename ) from  REPORTCATALOG table
+    '''         rpt.Load( dr("RPTFILENAME").ToString, CrystalDecisions.Shared.OpenReportMethod.OpenReportByDefault )
+    '''         
+    '''         'optionally invoke DBAbstraction Class with rparams for command, connection and user
+    '''         ' and key media code, County Code pick from ReportParameters to and prepare data
+    '''         ' populate dataset for CR engine
+    '''         ' populate report data source
+    '''         rpt.SetDataSource( ds as Dataset )
+    '''         'view or print report
+    '''         rptFrm = New frmReportViewer 
+    '''         rptFrm.ShowReport( rpt )
+    '''         rptFrm.ShowDialog
+    '''     End Sub
+    ''' 
+    ''' end class
+    ''' 
+    ''' In Either Case the callback signature is:  callback(dr, rparams)
+    '''               ^ datarow to pass           ^^^^^^^\____\ user choices
+    ''' the callback must accept these 
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rparms"></param>
+    ''' <param name="sql"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal dr As DataRow, ByRef rparms As ReportParameters, ByRef sql As String) Implements IReportFactory.Make
+        callback(dr, rparms, sql)
+    End Sub
+
+    ''' <summary>
+    ''' Make simple report with rows of data from data set
+    ''' 
+    ''' Report Data Schema from Report Format defined in RPTFILENAME of REPORTCATALOG Record
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rparms"></param>
+    ''' <param name="rds"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal dr As DataRow, ByRef rparms As ReportParameters, ByRef rds As DataSet) Implements IReportFactory.Make
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReport(dr, rparms, rds)
+        view(rpt, dr("REPORTDESCRIPTION").ToString)
+        save(dr, rpt)
+    End Sub
+
+    ''' <summary>
+    ''' Process if Simulation is True Based on Report Format Field Definitions 
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rp"></param>
+    ''' <param name="rsim"></param>
+    ''' <remarks></remarks>
+    Public Overloads Sub Make(ByVal dr As DataRow, ByRef rp As ReportParameters, ByRef rsim As SimulationManager) Implements IReportFactory.Make
+        Dim reportFormatDoc As CrystalDecisions.CrystalReports.Engine.ReportDocument = New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        Dim reportFormatDsn As DataSet
+        ' A report without RPTFILENAME returns silently, with no view and no export.
+        If TypeOf (dr("RPTFILENAME")) Is System.DBNull Then Exit Sub
+
+        reportFormatDoc = MyReportManager.getReportFormat(dr, rp)
+        reportFormatDsn = rsim.makeDataSet(reportFormatDoc)
+        If reportFormatDsn Is Nothing Then Throw New ReportException("Report [" & dr("REPORTNAME").ToString & "]" & ControlChars.NewLine & ControlChars.NewLine & "Cannot Generate Data for RPTFILENAME [" & DataRepository.ColumnValue(dr, "RPTFILENAME") & "]")
+
+        reportFormatDoc.SetDataSource(reportFormatDsn)
+        ' The XML file name is RPTFILENAME with _SIM.xml appended, so a layout at C:\r\tax.rpt
+        ' writes C:\r\tax.rpt_SIM.xml. WriteSchema keeps the column types so the file can be read
+        ' back typed.
+        reportFormatDsn.WriteXml(dr("RPTFILENAME").ToString & "_SIM.xml", XmlWriteMode.WriteSchema)
+
+        ' Each subreport gets its own simulated data set built from its own tables. Its XML is
+        ' written under the subreport name, relative to the current directory.
+        For Each r As ReportObject In reportFormatDoc.ReportDefinition.ReportObjects
+            If TypeOf r Is SubreportObject Then
+                Dim r2 As SubreportObject = CType(r, SubreportObject)
+                Dim rpt3 As ReportDocument = reportFormatDoc.OpenSubreport(r2.SubreportName)
+                reportFormatDsn = rsim.makeDataSet(rpt3)
+                rpt3.SetDataSource(reportFormatDsn)
+                reportFormatDsn.WriteXml(r2.SubreportName & "_SIM.xml", XmlWriteMode.WriteSchema)
+            End If
+        Next
+
+        view(reportFormatDoc, dr("REPORTDESCRIPTION").ToString)
+        save(dr, reportFormatDoc)
+    End Sub
+
+    Protected Sub print(ByRef rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByRef title As Object, Optional ByVal printerName As String = "")
+
+        ' This traces the type name of title, not the title itself, and a Nothing title throws.
+        Trace.WriteLine(title.GetType().Name)
+        rpt.Refresh()
+
+        Try
+
+            rpt.PrintOptions.PrinterName = printerName
+            ' Prints one uncollated copy; page bounds of 0 and 0 mean all pages.
+            rpt.PrintToPrinter(1, False, 0, 0)
+
+        Catch ex As System.Exception
+            Trace.WriteLine("PrintToPrinter Problem..." + ex.ToString())
+            ' The original exception goes only to the trace listener. Callers see a PrintException
+            ' naming the printer that was configured.
+            Throw New PrintException("Printer " & rpt.PrintOptions.PrinterName & " not working for PrintToPrinter method, set another printer as your default printer.", CType(5378, CrystalDecisions.CrystalReports.Engine.EngineExceptionErrorID))
+
+        End Try
+
+    End Sub
+
+    Protected Sub view(ByRef rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument, ByRef title As String)
+        Dim rptFrm As New frmReportViewer
+        ' A Nothing title throws NullReferenceException here, before any viewer is shown.
+        Trace.WriteLine(title.GetType().Name)
+
+        If title.GetType().Name = "String" Then
+            rptFrm.Text = title
+        Else
+            rptFrm.Text = "View Report"
+        End If
+
+        rptFrm.ShowReport(rpt)
+        ' ShowDialog blocks until the viewer closes, so callers export only after the user has
+        ' closed the report.
+        rptFrm.ShowDialog()
+
+    End Sub
+
+    Private Function uniqueFileName(ByVal path As String, ByVal report As String, ByVal extension As String) As String
+        ' The hh pattern is a 12-hour clock with no AM/PM marker, so 14:05:09 and 02:05:09 both
+        ' become _020509. Two exports of one report in the same second, or twelve hours apart on
+        ' the same day, get the same file name.
+        Const FORMAT As String = "yyyyMMdd_hhmmss"
+        ' The report name is joined straight to the timestamp with no separator, giving
+        ' REPORTNAME, then yyyyMMdd_hhmmss, then the extension.
+        Dim fileName As String = Combine(path, report & DateTime.Now.ToString(FORMAT) & extension)
+        Return fileName
+    End Function
+
+    ''' <summary>
+    ''' A null or empty RESULTFILEPATH, or a directory that does not exist, means no export takes
+    ''' place. Every exception here is only traced, so an export failure never reaches the caller.
+    ''' </summary>
+    Protected Sub save(ByRef dr As DataRow, ByRef rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument)
+
+        Try
+            If TypeOf dr("RESULTFILEPATH") Is System.DBNull Then
+                Trace.WriteLine("   RESULTFILEPATH is Null")
+                Exit Sub
+
+            End If
+            Dim path As String = dr("RESULTFILEPATH").ToString
+            Dim file As String
+            If Not (path.Length > 0) Then Exit Sub
+
+            Dim dirPath As New DirectoryInfo(path)
+            If dirPath.Exists Then
+                file = uniqueFileName(path, dr("REPORTNAME").ToString, ".PDF")
+                Trace.WriteLine("Exporting Report to File ... " & file)
+                ' Exports are always PDF.
+                rpt.ExportToDisk(ExportFormatType.PortableDocFormat, file)
+            Else
+                Trace.WriteLine("FileExport Directory Path " & path & " Does Not Exist.")
+            End If
+        Catch ex As System.Exception
+            Trace.WriteLine("FileExport Exception " & ex.ToString)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Invoke User Class instance call back to make the report with ReportParameters, DataRow, Cirtical Date: baseClass
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rparms"></param>
+    ''' <remarks>Report Criteria, or filter fields are passed in a shared data row dr, such as sql command to be completed by User Class</remarks>
+    Public Sub callback(ByVal dr As DataRow, ByRef rparms As ReportParameters)
+        ' Viewing comes before saving, so the export waits until the modal viewer closes.
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReport(dr, rparms)
+        view(rpt, dr("REPORTDESCRIPTION").ToString)
+        save(dr, rpt)
+    End Sub
+    ''' <summary>
+    ''' Invoke User Class instance call back to make the report with ReportParameters, DataRow, Cirtical Date, and SQL statement : baseClass
+    ''' </summary>
+    ''' <param name="dr"></param>
+    ''' <param name="rparms"></param>
+    ''' <param name="sql"></param>
+    ''' <remarks>Report Criteria Fields are passed in a shared data object dr, and the sql returned for User Class for DMS processing</remarks>
+    Public Sub callback(ByVal dr As DataRow, ByRef rparms As ReportParameters, ByRef sql As String)
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = MyReportManager.getReport(dr, rparms, sql)
+        view(rpt, dr("REPORTDESCRIPTION").ToString)
+        save(dr, rpt)
+    End Sub
+
+    Public Function getCatalog() As System.Data.DataTable Implements IReportFactory.getCatalog
+        Return MyReportManager.getReportCatalog
+    End Function
+
+    ''' <summary>
+    ''' The match is case-insensitive on the simple type name, ignoring the namespace, and the first
+    ''' match wins. Only the assembly that contains DoNotRemove is searched.
+    ''' </summary>
+    Private Function getReportParameterControlClass(ByVal name As String) As Type
+        Dim myAssembly_typeA() As Type
+        Dim theType As System.Type = System.Type.GetType("System.Object")
+
+        ' Create an instance of a Class named "DoNotRemove",
+        ' which sits in the same assembly as the classes that
+        ' we will be looping through.
+        Dim myObject As New MVPTax.MD.ReportComponents.DoNotRemove()
+
+        myAssembly_typeA = System.Reflection.Assembly. _
+                 GetAssembly(myObject.GetType).GetTypes()
+        For Each candidateType As Type In myAssembly_typeA
+            If 0 = String.Compare(candidateType.Name, name, True) Then
+                theType = candidateType
+                Exit For
+            End If
+        Next candidateType
+
+        Return theType
+    End Function
+
+End Class
+Public Class SimulationManager
+    Private iRows As Integer
+    Private rm As MVPTax.MD.ReportLib.ReportManager
+    ''' <summary>
+    ''' The constructor stores aRows as given and does not apply the Rows setter's rule. A zero or
+    ''' negative value here makes makeDataSet build tables with columns but no rows.
+    ''' </summary>
+    Public Sub New(ByRef arm As ReportManager, Optional ByVal aRows As Integer = 1)
+        'takes a report and simulates it using data
+        rm = arm
+        iRows = aRows
+    End Sub
+    Public Property Rows() As Integer
+        Get
+            Return iRows
+        End Get
+        Set(ByVal Value As Integer)
+            ' Zero or negative row counts become 1.
+            If Value > 0 Then
+                iRows = Value
+            Else
+                iRows = 1
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Currency and Number fields both map to Decimal. Date, DateTime and Time fields all map to
+    ''' DateTime. Unlisted field types become String.
+    ''' </summary>
+    Private Function makeColumn(ByRef f As FieldDefinition) As System.Data.DataColumn
+        Dim dc As DataColumn
+        Select Case f.ValueType
+
+            Case FieldValueType.BooleanField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Boolean"))
+            Case FieldValueType.CurrencyField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Decimal"))
+            Case FieldValueType.NumberField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Decimal"))
+            Case FieldValueType.DateField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.DateTime"))
+            Case FieldValueType.DateTimeField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.DateTime"))
+            Case FieldValueType.TimeField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.DateTime"))
+            Case FieldValueType.Int16sField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Int16"))
+            Case FieldValueType.Int16uField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.UInt16"))
+            Case FieldValueType.Int32sField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Int32"))
+            Case FieldValueType.Int32uField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.UInt32"))
+            Case FieldValueType.Int8sField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.SByte"))
+            Case FieldValueType.Int8uField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.Byte"))
+            Case FieldValueType.StringField
+                dc = New DataColumn(f.Name, System.Type.GetType("System.String"))
+            Case Else
+                dc = New DataColumn(f.Name, System.Type.GetType("System.String"))
+        End Select
+        Return dc
+    End Function
+    ''' <summary>
+    ''' Row indexes start at 1, so the Boolean value is always False. Other values shift by the row
+    ''' index: row 1 gives Decimal 38.58, Int16 -15355, UInt16 47561, Int32 -559247, UInt32 7829361,
+    ''' Byte 138, and String "str1" followed by the column name. CByte overflows once 137 + index
+    ''' passes 255, which happens from row 119 onward.
+    ''' </summary>
+    Private Function makeSimulatedValue(ByRef dc As DataColumn, ByVal index As Integer) As Object
+
+        Select Case dc.DataType.Name
+            Case ("Boolean")
+                Return Math.Pow(index, 2) = 0
+            Case ("Decimal")
+                Return 37.58D + CDec(index)
+            Case ("DateTime")
+                Return DateTime.Now
+            Case ("Int16")
+                Return 0 - 15356 + index
+            Case ("UInt16")
+                Return 47560 + index
+            Case ("Int32")
+                Return -559248 + index
+            Case ("UInt32")
+                Return 7829360 + index
+            Case ("Byte")
+                Return CByte(137 + index)
+            Case ("SByte")
+                Return CByte(137 + index)
+            Case ("String")
+                Return "str" & index & dc.ColumnName
+            Case Else
+                Return "strUnk" & index & dc.ColumnName
+        End Select
+
+    End Function
+    ''' <summary>
+    ''' Builds one DataTable per table in the layout, using the same table name, with one column per
+    ''' field and Rows rows. A repeated table or field name makes Tables.Add or Columns.Add throw
+    ''' DuplicateNameException. A data set is always returned, even when the layout has no tables.
+    ''' </summary>
+    Public Function makeDataSet(ByVal rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument) As System.Data.DataSet
+        Dim sim As New System.Data.DataSet("SimulationManager")
+        Dim t As System.Data.DataTable
+
+        For Each rpttbl As CrystalDecisions.CrystalReports.Engine.Table In rpt.Database.Tables
+            t = sim.Tables.Add(rpttbl.Name)
+            For Each f As CrystalDecisions.CrystalReports.Engine.FieldDefinition In rpttbl.Fields
+                t.Columns.Add(makeColumn(f))
+            Next
+            Dim newRow As DataRow
+            Dim col As DataColumn
+            Dim i As Integer
+            For i = 1 To iRows
+                newRow = t.NewRow()
+                For Each col In t.Columns
+                    newRow(col.ColumnName) = makeSimulatedValue(col, i)
+                Next
+                t.Rows.Add(newRow)
+            Next
+
+
+        Next
+        Return sim
+    End Function
+End Class

@@ -1,0 +1,42 @@
+Option Explicit On
+
+Imports System
+Imports System.Collections
+Imports Microsoft.VisualBasic
+Imports Microsoft.VisualBasic.Collection
+
+''' <summary>
+''' Keyed store over DictionaryBase. item is the default property, so obj(key) reads or writes
+''' an entry; reading a missing key gives Nothing, and writing one adds it.
+''' </summary>
+Public Class Dictionary
+    Inherits DictionaryBase
+
+    Public Sub Add(ByVal x As Object, ByVal skey As Object)
+
+        Dictionary.Add(x, skey)
+
+    End Sub
+
+    Public Function keys() As Collection
+        Return Dictionary.Keys
+    End Function
+
+    Public Sub RemoveAll()
+        Dictionary.Clear()
+    End Sub
+
+    Public Function exists(ByVal sKey As Object) As Boolean
+        exists = Dictionary.Contains(sKey)
+    End Function
+
+    Default Public Property item(ByVal sKey As Object) As Object
+        Get
+            item = Dictionary.Item(sKey)
+        End Get
+        Set(ByVal Value As Object)
+            Dictionary.Item(sKey) = Value
+        End Set
+    End Property
+
+End Class

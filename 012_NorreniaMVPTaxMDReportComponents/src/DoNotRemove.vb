@@ -1,0 +1,5 @@
+''' <summary>
+''' Declares no members, so an instance carries no state or behavior.
+''' </summary>
+Public Class DoNotRemove
+End Class
