@@ -355,11 +355,11 @@ namespace Norrenia.MVPTax.TaxCalc
                         newRowTemp["MTAXDETAILLINEID"] = TDL["MTAXDETAILLINEID"];
                         newRowTemp["MEFFSTATUS2"] = TDL["MEFFSTATUS"];
 
-                        // Matches on either the tax set detail ID or the tax year, so several rows
-                        // can come back; only the first one supplies fund profile, short name,
-                        // property type and rate. If none match, those four columns stay DBNull.
+                        // Matches the line's tax set detail of the detail's tax year; it supplies
+                        // fund profile, short name, property type and rate. If none match, those
+                        // four columns stay DBNull.
                         FoundRowsTax = Calculations.TaxSet.Tables["TaxSetDetails"].Select("ID=" + TDL["MTAXSETDETAILSID"].ToString()
-                                                        + " or TAXYEAR = " + TR["MTAXYEAR"].ToString());
+                                                        + " and TAXYEAR = " + TR["MTAXYEAR"].ToString());
 
                         if (FoundRowsTax.Length > 0)
                         {

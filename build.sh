@@ -1,0 +1,17 @@
+#!/bin/bash
+# Builds every part in Suite.sln and runs all tests under Mono (WinForms under Xvfb).
+# Installs the Debian packages it needs where they are missing.
+set -e
+cd "$(dirname "$0")"
+need=""
+for p in mono-complete xvfb xauth postgresql postgresql-15-orafce; do
+  dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
+done
+if [ -n "$need" ]; then
+  apt-get update
+  DEBIAN_FRONTEND=noninteractive apt-get install -y $need
+fi
+export MONO_IOMAP=all
+if [ -f db/start.sh ]; then bash db/start.sh; fi
+dotnet build Suite.sln
+xvfb-run -a dotnet test Suite.sln --no-build
