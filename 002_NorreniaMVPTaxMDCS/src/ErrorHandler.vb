@@ -163,6 +163,13 @@ Public Class ErrorHandler
 
 	End Function
 
+	''' <summary>
+	''' Reports the error through basErrorHandling.validateError with this handler.
+	''' </summary>
+	Public Function validateError(ByRef lErrno As Integer, ByRef sErrDescr As String, Optional ByRef sOperation As String = "", Optional ByRef sObject As String = "") As Integer
+		Return basErrorHandling.validateError(Me, lErrno, sErrDescr, sOperation, sObject)
+	End Function
+
 	Public Sub getErrorDescr(ByRef sErrDescr As String)
 
 		If Not (merrorNumber = 0) Then

@@ -215,9 +215,9 @@ PROC_EXIT:
         Exit Function
 
 PROC_ERR:
-        ' When validateError returns cERR_PROCEED, End stops the whole application at once.
+        ' When validateError returns cERR_PROCEED, Environment.Exit stops the whole application at once.
         ' Otherwise the function returns False through PROC_EXIT.
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
     Public Function clone(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As PriorPassword
@@ -247,7 +247,7 @@ PROC_EXIT:
         oRandom = Nothing
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
 
@@ -272,7 +272,7 @@ PROC_ERR:
 PROC_EXIT:
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
     Public Function lockMe(ByVal dtBegEffDate As Date, _
@@ -338,7 +338,7 @@ PROC_ERR:
 PROC_EXIT:
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
 
@@ -373,7 +373,7 @@ PROC_ERR:
 PROC_EXIT:
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
 
@@ -444,7 +444,7 @@ PROC_ERR:
 PROC_EXIT:
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
     Private Function unPackDates(ByRef sData(,) As String, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
@@ -464,7 +464,7 @@ PROC_EXIT:
         Exit Function
 
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
 
@@ -493,7 +493,7 @@ PROC_ERR:
 PROC_EXIT:
         Exit Function
 PROC_ERR:
-        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then End
+        If validateError(Me.moErrorHandler, lErrno, sErrDescr, sPROCEDURE_NAME, msOBJECTNAME) = cERR_PROCEED Then Environment.Exit(0)
         Resume PROC_EXIT
     End Function
     Public Function releaseLock(Optional ByRef lErrno As Integer = 0, _

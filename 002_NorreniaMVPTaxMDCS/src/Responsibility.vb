@@ -142,7 +142,7 @@ Public Class Responsibility
 
 		getInfo = False
 		' Results go into the class field, replacing any earlier load.
-		colResponsibility = New Collection
+		mcolReponsibility = New Collection
 
 		If Not goTranConnect.setContext(False, lErrno, sErrDescr) Then Exit Function
 		If Not goTranConnect.tran.getResponsibilityInfo(theUserProfile.UserProfileId, _
@@ -156,7 +156,10 @@ Public Class Responsibility
 								0, lErrno, sErrDescr) Then
 					' The integer id becomes the string key. A second row with the same id raises
 					' an error, which jumps to errHandler and keeps the rows added so far.
-					colResponsibility.Add(theResponsibility, theResponsibility.ResponsibilityId)
+					mcolReponsibility.Add(theResponsibility, theResponsibility.ResponsibilityId)
+					theResponsibility.theRole = New Role
+					theResponsibility.theRole.RoleId = theResponsibility.RoleId
+					If Not theResponsibility.theRole.getInfo(dtEffDate, lErrno, sErrDescr) Then Exit Function
 					getInfo = True
 				End If
 			Next

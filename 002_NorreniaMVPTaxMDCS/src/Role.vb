@@ -157,6 +157,12 @@ ErrorHandler:
         ' The first failing call ends the function with lErrno and sErrDescr as that call set
         ' them.
         If Not goTranconnect.tran.getRole(RoleId, dtEffDate, sData, lErrno, sErrDescr) Then Exit Function
+        RoleName = sData(1, 0)
+        DefaultForm = sData(2, 0)
+        GroupId = CInt(sData(8, 0))
+        RoleDescription = sData(9, 0)
+        ' Then the group and the role functions, from the group id in sData.
+        getInfo = getRemainingParts(dtEffDate, Nothing, sData, lErrno, sErrDescr)
 
         Exit Function
 ErrorHandler:
@@ -376,7 +382,6 @@ ErrorHandler:
 
     Public Function getRemainingParts(ByVal dtEffDate As Date, ByRef dtTable As DataTable, ByRef sData(,) As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' **********************************************************************************
-        ' *  Function Not Used
         ' *  Description:  Having gone through a Role object to obtain the role id,
         ' *      this function uses that Role id to obtain the other associated data
         ' *      attached to this particular object.

@@ -59,7 +59,7 @@ Public Class RoleFunction
     End Property
     Public Property PanelItemId() As Integer
         Get
-            PanelItemId = CInt(mColProperties.Item("mpanelItemId"))
+            PanelItemId = CInt(mColProperties.Item("PanelItemId"))
         End Get
         Set(ByVal Value As Integer)
             If mColProperties.Item("panelItemId") <> Value Then
@@ -70,7 +70,7 @@ Public Class RoleFunction
     End Property
     Public Property DefaultForm() As String
         Get
-            DefaultForm = CStr(mColProperties.Item("mdefaultForm"))
+            DefaultForm = CStr(mColProperties.Item("DefaultForm"))
 
         End Get
         Set(ByVal Value As String)
@@ -173,7 +173,7 @@ Public Class RoleFunction
     End Property
     Public Property Roleid() As Integer
         Get
-            Roleid = CInt(mColProperties.Item("mroleId"))
+            Roleid = CInt(mColProperties.Item("Roleid"))
 
         End Get
         Set(ByVal Value As Integer)

@@ -477,6 +477,7 @@ bye:
             End If
         End If
         oTran.colPersistObjects.Add(ouserProfile)
+        oTran.colPersistObjects.Add(ouserProfile.myPriorPasswords(ouserProfile.myPriorPasswords.Count))
 
         If oTran.persistObjects(0, dtCurrTimeStamp, ouserProfile.UserExternalId, lErrno, sErrDescr) = False Then
             GoTo bye_now

@@ -119,7 +119,7 @@ Public Class TranConnect
             End If
 
             For lCntr = 1 To mcolPersistObjects.Count
-                If mcolPersistObjects(lCntr).persist(Me, TaxYear, EffDate, sUserId, lErrno, sErrDescr) Then
+                If Not mcolPersistObjects(lCntr).persist(Me, TaxYear, EffDate, sUserId, lErrno, sErrDescr) Then
                     If Not mbManualMode Then     'If There Is An Error And We Are Not In Manual Mode, Then Abort.
                         'Abort Transaction
                         setAbort(lErrno, sErrDescr)
@@ -129,11 +129,12 @@ Public Class TranConnect
                             lCntr = mcolPersistObjects.Count
                         End If
 
-                        ' Resets the object that returned True and every object saved before it,
+                        ' Resets the object that failed and every object saved before it,
                         ' counting from 1.
                         For lRetry = 1 To lCntr
                             mcolPersistObjects(lRetry).resetSavedValues(lErrno, sErrDescr)
                         Next
+                        Exit Function
                     End If
                 End If
             Next

@@ -359,7 +359,7 @@ getUserByNameErr:
         ' Callers must check lErrNo even when this returns True. A found user with no
         ' responsibilities leaves lErrNo = 1612, and no matching user leaves lErrNo = 1601.
         ' False means a query or unpack error, or context setup failed.
-        If goTranconnect.tran.getUserProfileByUserExternalId(muserExternalId, dtEffDate, sData, bCaseSensitive, lErrNo, sErrDescr) Then
+        If goTranconnect.tran.getUserProfileByUserExternalId(UserExternalId, dtEffDate, sData, bCaseSensitive, lErrNo, sErrDescr) Then
             If unPackMe(Me, sData, 0, lErrNo, sErrDescr) Then
 
                 If bExpand Then
@@ -568,6 +568,7 @@ getGroupRoleByNameErr:
         If Not oResponsibility.getInfo(dtEffDate, lErrNo, sErrDescr) Then
             Exit Function
         End If
+        theResponsibility = oResponsibility.mcolResponsibility
 
 
         getResponsibilityInfo = True
