@@ -252,7 +252,7 @@ CREATE TABLE T_Calendar (
 CREATE TABLE T_CalendarComponentType (
   mcalendarComponentTypeId numeric,
   mdescr varchar,
-  mdateRangeType varchar,
+  mdateRangeType numeric,
   mbegEffDate timestamp,
   mendEffDate timestamp,
   muserId varchar,

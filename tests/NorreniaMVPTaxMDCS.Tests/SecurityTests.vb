@@ -1,0 +1,217 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports System.IO
+Imports System.Windows.Forms
+Imports Norrenia.MVPTax.MD.CS
+Imports Norrenia.MVPTax.MD.PS
+Imports Xunit
+
+''' <summary>
+''' Starts the database stand-in (db/start.sh) and sets up what an installation holds: the registry
+''' values of the advapi32 stand-in, the policy, the application's database user, two users with
+''' their group, role and prior passwords (passwords stored through Encdec), the tax calendar, and
+''' the control rights of one form.
+''' </summary>
+Public Class CsFixture
+    Public Const APPUSER As Integer = 900001
+    Public Const CS1USER As Integer = 900002
+    Public Const CS1PWD As Integer = 900003
+    Public Const ROLE As Integer = 900001
+
+    Private moConnection As OracleConnection
+
+    Public Sub New()
+        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
+            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
+        Loop
+        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(sDir, "db", "start.sh") & """") With {.UseShellExecute = False})
+        oStart.WaitForExit()
+        If oStart.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
+
+        File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.txt"),
+            "[HKEY_LOCAL_MACHINE\Software\Norrenia\MVPTax\Security]" & vbLf &
+            "SecurityPassWord=" & encrypt("mvptax") & vbLf & "DataSource=TAXDEV01" & vbLf &
+            "Provider=OraOLEDB.Oracle" & vbLf & "TimeOut=30" & vbLf & "InitialCatalog=MVPTAX" & vbLf)
+
+        moConnection = New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        moConnection.Open()
+        Dim dtBeg As Date = #1/1/2000#, dtEnd As Date = #12/31/9999#
+        For Each sTable As String In New String() {"T_Policy:mpolicyId", "T_SecApplication:msecApplicationId", "T_Group:mgroupId",
+                "T_Role:mroleId", "T_Calendar:mcalendarId", "T_CalendarComponent:mcalendarComponentId",
+                "T_UserProfile:muserProfileId", "T_PriorPassword:muserProfileId", "T_Responsibility:muserProfileId",
+                "T_PanelItem:mpanelItemId", "T_PanelItemControl:mpanelItemId", "T_RoleFunction:mroleId", "T_RoleControl:mroleFunctionId"}
+            exec("DELETE FROM " & sTable.Split(":"c)(0) & " WHERE " & sTable.Split(":"c)(1) & " BETWEEN 900000 AND 900999")
+        Next
+        exec("DELETE FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4")
+
+        exec("INSERT INTO T_Policy VALUES (900001, 0, 0, 0, 0, :minLen, :maxLen, 2, 12, :uniq, 0, 30, 0, 0, 3, 0, :beg, :end, 'setup', 'A', :beg)",
+             "minLen", 6, "maxLen", 12, "uniq", 3, "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_SecApplication VALUES (900001, 'MVPTax', :dbUser, 'TAXDEV01', 'Tax system', :beg, :end, 'setup', 'A', :beg)",
+             "dbUser", encrypt("CSAPPUSER"), "beg", dtBeg, "end", dtEnd)
+        addUser(APPUSER, "CSAPPUSER", "mvptax")
+        addUser(CS1USER, "CS1USER", "SECRET#1")
+        addUser(CS1PWD, "CS1PWD", "SECRET#1")
+        exec("INSERT INTO T_Group VALUES (900001, 'Assessment', 'Assessment office', :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_Role VALUES (:role, 'Clerk', 'frmCS2', 900001, 'Assessment clerk', :beg, :end, 'setup', 'A', :beg)",
+             "role", ROLE, "beg", dtBeg, "end", dtEnd)
+        For Each lUser As Integer In New Integer() {CS1USER, CS1PWD}
+            exec("INSERT INTO T_Responsibility VALUES (:id, 'frmCS2', 1, :id, :role, :beg, :end, 'setup', 'A', :beg)",
+                 "id", lUser, "role", ROLE, "beg", dtBeg, "end", dtEnd)
+        Next
+
+        exec("INSERT INTO T_Calendar VALUES (900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+             "year", Today.Year, "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_CalendarComponentType VALUES (4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_CalendarComponent VALUES (900001, 900001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+             "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", dtBeg, "end", dtEnd)
+
+        ' Form frmCS2: the role may update (so it may edit), txtName is hidden and btnSave only viewed.
+        exec("INSERT INTO T_PanelItem (mpanelItemId, mpanelId, mpanelItemName, mformName, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp) " &
+             "VALUES (900001, 1, 'CS2', 'frmCS2', :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_RoleFunction VALUES (900001, :role, 900001, 'frmCS2', 1, 0, 1, 0, 0, :beg, :end, 'setup', 'A', :beg)",
+             "role", ROLE, "beg", dtBeg, "end", dtEnd)
+        Dim i As Integer = 0
+        For Each sControl As String In New String() {"txtName", "btnSave", "txtMemo"}
+            i += 1
+            exec("INSERT INTO T_PanelItemControl (mpanelItemControlId, mpanelItemId, mcontrolName, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp) " &
+                 "VALUES (:id, 900001, :name, :beg, :end, 'setup', 'A', :beg)", "id", 900000 + i, "name", sControl, "beg", dtBeg, "end", dtEnd)
+        Next
+        exec("INSERT INTO T_RoleControl VALUES (900001, 900001, 900001, 0, 0, 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
+        exec("INSERT INTO T_RoleControl VALUES (900002, 900001, 900002, 1, 0, 0, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
+        moConnection.Close()
+    End Sub
+
+    Public Shared Function encrypt(ByVal sText As String) As String
+        Dim sEncrypted As String = ""
+        Assert.True(New Encdec().encryptPassword(sText, String.Empty, sEncrypted, 0, ""))
+        Return sEncrypted
+    End Function
+
+    Private Sub addUser(ByVal lId As Integer, ByVal sExternalId As String, ByVal sPassword As String)
+        exec("INSERT INTO T_UserProfile VALUES (:id, :beg, :end, :name, :beg, :end, :name, :pwd, :end, 'user', 0, 0, 3, 0, 0, 0, 'setup', 'A', :beg)",
+             "id", lId, "beg", #1/1/2000#, "end", #12/31/9999#, "name", sExternalId, "pwd", encrypt(sPassword))
+        exec("INSERT INTO T_PriorPassword VALUES (:id, :pwd, :beg, :end, 'setup', 'A', :beg, :id)",
+             "id", lId, "pwd", encrypt("OLDPASS#1"), "beg", #1/1/1999#, "end", #12/31/9999#)
+    End Sub
+
+    Private Sub exec(ByVal sSql As String, ParamArray aParams() As Object)
+        Dim oCommand As New OracleCommand(sSql, moConnection)
+        For i As Integer = 0 To UBound(aParams) Step 2
+            oCommand.Parameters.AddWithValue(CStr(aParams(i)), aParams(i + 1))
+        Next
+        oCommand.ExecuteNonQuery()
+    End Sub
+End Class
+
+<CollectionDefinition("CS")>
+Public Class CsCollection
+    Implements ICollectionFixture(Of CsFixture)
+End Class
+
+''' <summary>
+''' CS1 (log in, change a password) and CS2 (form and control security), through SecuritySystem as
+''' a program calls it: getSecurityLoginInfo at start, the database clock, then login.
+''' </summary>
+<Collection("CS")>
+Public Class SecurityTests
+    Private lErrno As Integer
+    Private sErrDescr As String = ""
+
+    Private Function startSecurity() As SecuritySystem
+        Dim oSecurity As New SecuritySystem
+        Assert.True(oSecurity.getSecurityLoginInfo(lErrno, sErrDescr), sErrDescr)
+        oSecurity.getBROSInfo.getCurrentTimeStamp()
+        Return oSecurity
+    End Function
+
+    <Fact>
+    Public Sub Login_WithTheStoredPassword_SetsTheActiveGroupAndRole()
+        Dim oSecurity As SecuritySystem = startSecurity()
+
+        Assert.True(oSecurity.login("CS1USER", "secret#1", "", "", lErrno, sErrDescr), sErrDescr)
+
+        Assert.Equal(0, lErrno)
+        Assert.Equal("Assessment", oSecurity.activeUserProfile.activeGroup.GroupName)
+        Assert.Equal("Clerk", oSecurity.activeUserProfile.activeRole.RoleName)
+    End Sub
+
+    <Fact>
+    Public Sub Login_WithAWrongPassword_Gives1614()
+        Dim oSecurity As SecuritySystem = startSecurity()
+
+        Assert.False(oSecurity.login("CS1USER", "wrong#1", "", "", lErrno, sErrDescr))
+
+        Assert.Equal(1614, lErrno)
+    End Sub
+
+    <Fact>
+    Public Sub ChangePassword_StoresTheNewAndThePriorPassword_AndEnforcesThePolicy()
+        Dim oSecurity As SecuritySystem = startSecurity()
+        Assert.True(oSecurity.login("CS1PWD", "SECRET#1", "", "", lErrno, sErrDescr), sErrDescr)
+
+        Assert.False(oSecurity.changePassword("CS1PWD", "SECRET#1", "NEWPASS#2", "NEWPASS#3", 9, lErrno, sErrDescr))
+        Assert.Equal(1610, lErrno)
+        Assert.False(oSecurity.changePassword("CS1PWD", "SECRET#1", "NEW", "NEW", 3, lErrno, sErrDescr))
+        Assert.Equal(1606, lErrno)
+        Assert.False(oSecurity.changePassword("CS1PWD", "SECRET#1", "OLDPASS#1", "OLDPASS#1", 9, lErrno, sErrDescr))
+        Assert.Equal(1609, lErrno)
+
+        lErrno = 0
+        Assert.True(oSecurity.changePassword("CS1PWD", "SECRET#1", "NEWPASS#2", "NEWPASS#2", 9, lErrno, sErrDescr), sErrDescr)
+
+        ' Read back from the database: the new password logs in, the old one is a prior password.
+        Dim oAgain As SecuritySystem = startSecurity()
+        Assert.False(oAgain.login("CS1PWD", "SECRET#1", "", "", lErrno, sErrDescr))
+        oAgain = startSecurity()
+        lErrno = 0
+        Assert.True(oAgain.login("CS1PWD", "NEWPASS#2", "", "", lErrno, sErrDescr), sErrDescr)
+        Assert.Contains(oAgain.activeUserProfile.myPriorPasswords.Cast(Of PriorPassword)(),
+                        Function(o) o.priorPassword = CsFixture.encrypt("SECRET#1"))
+        Assert.False(oAgain.changePassword("CS1PWD", "NEWPASS#2", "SECRET#1", "SECRET#1", 8, lErrno, sErrDescr))
+        Assert.Equal(1609, lErrno)
+    End Sub
+
+    ''' <summary>
+    ''' The form getSecurityControls is given: its controls sit in panel2.
+    ''' </summary>
+    Public Class CS2Form
+        Inherits Form
+        Public panel2 As New System.Windows.Forms.Panel
+        Public Sub New()
+            Name = "frmCS2"
+            Controls.Add(panel2)
+            For Each sName As String In New String() {"txtName", "btnSave", "txtMemo", "txtOther"}
+                panel2.Controls.Add(New TextBox With {.Name = sName, .Enabled = False})
+            Next
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub GetSecurityControls_HidesOrDisablesTheFormsControlsForTheRole()
+        Dim oSecurity As SecuritySystem = startSecurity()
+        Config.UserRoleId = CsFixture.ROLE
+        oSecurity.getRoleFunctions(CsFixture.ROLE)
+        Dim oForm As New CS2Form
+        Dim dt As New DataTable
+        dt.Columns.Add("ControlName", GetType(String))
+        dt.Columns.Add("Subscript", GetType(Integer))
+        dt.Columns.Add("Security", GetType(String))
+        For Each sColumn As String In New String() {"CanEdit", "CanView", "CanHide"}
+            dt.Columns.Add(sColumn, GetType(Boolean))
+        Next
+        For i As Integer = 0 To oForm.panel2.Controls.Count - 1
+            dt.Rows.Add(oForm.panel2.Controls(i).Name, i, "N", False, False, False)
+        Next
+        oForm.Show()
+
+        oSecurity.getSecurityControls(oForm, dt)
+
+        Assert.False(oForm.panel2.Controls("txtName").Visible)
+        Assert.True(oForm.panel2.Controls("btnSave").Visible)
+        Assert.False(oForm.panel2.Controls("btnSave").Enabled)
+        Assert.True(oForm.panel2.Controls("txtMemo").Enabled)
+        Assert.False(oForm.panel2.Controls("txtOther").Enabled)
+        oForm.Close()
+    End Sub
+End Class
