@@ -173,11 +173,12 @@ Public Class SecurityTests
     End Sub
 
     ''' <summary>
-    ''' The form getSecurityControls is given: its controls sit in panel2.
+    ''' The form getSecurityControls and GetFormControls are given: its controls sit in panel2.
     ''' </summary>
     Public Class CS2Form
         Inherits Form
         Public panel2 As New System.Windows.Forms.Panel
+        Public MainMenu1 As New MainMenu
         Public Sub New()
             Name = "frmCS2"
             Controls.Add(panel2)
@@ -213,5 +214,21 @@ Public Class SecurityTests
         Assert.True(oForm.panel2.Controls("txtMemo").Enabled)
         Assert.False(oForm.panel2.Controls("txtOther").Enabled)
         oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GetFormControls_ListsTheFileMenuInControlsTxt()
+        Dim oForm As New CS2Form
+        Dim oFile As New MenuItem("File")
+        oFile.MenuItems.Add("Open")
+        oFile.MenuItems.Add("Exit")
+        oForm.MainMenu1.MenuItems.Add(New MenuItem("Help"))
+        oForm.MainMenu1.MenuItems.Add(oFile)
+        Directory.CreateDirectory("C:\Nordelin".Replace("\"c, Path.DirectorySeparatorChar))   ' the folder it writes to
+
+        SecuritySystem.GetFormControls(oForm)
+
+        Assert.Equal({"File :: 1 :: True :: True", "Open :: 0 :: True :: True", "Exit :: 1 :: True :: True"},
+                     File.ReadAllLines("C:\Nordelin\controls.txt"))
     End Sub
 End Class
