@@ -134,12 +134,11 @@ namespace TrueDBGrid50 {
             m_dwCookie = 0;
         }
         
-        public void FetchCellTips(short Col, short RowBookmark, int CellStyle, ref string CellTip, bool ShowRowCol, TrueDBGrid50.Style Style) {
+        public void FetchCellTips(short Col, short RowBookmark, int CellStyle, out string CellTip, bool ShowRowCol, TrueDBGrid50.Style Style) {
+            CellTip = null;
             if ((m_FetchCellTipsDelegate != null)) {
-                // The COM signature passes CellTip by ref, but the delegate takes it as out, so
-                // whatever tip came in is never visible to the handler and the handler must assign
-                // a value before returning. When no handler is attached, CellTip goes back to the
-                // grid unchanged.
+                // CellTip is out, as in the COM signature: the handler must assign it before
+                // returning. When no handler is attached, the grid gets no tip (null).
                 m_FetchCellTipsDelegate(Col, RowBookmark, CellStyle, out CellTip, ShowRowCol, Style);
             }
         }
