@@ -15,7 +15,7 @@ namespace TrueDBGrid50 {
     [System.Runtime.InteropServices.InterfaceType(2)]
     [System.Runtime.InteropServices.TypeLibType(4240)]
     [System.Runtime.InteropServices.Guid("00028C71-0000-0000-0000-000000000046")]
-    public interface ITrueDBDropDownCtrl {
+    public partial interface ITrueDBDropDownCtrl {
         
         /// <summary>
         /// DispId -552 is the standard OLE DISPID_ABOUTBOX.
@@ -117,7 +117,7 @@ namespace TrueDBGrid50 {
     [System.Runtime.InteropServices.InterfaceType(2)]
     [System.Runtime.InteropServices.TypeLibType(4240)]
     [System.Runtime.InteropServices.Guid("00028C4B-0000-0000-0000-000000000046")]
-    public interface ITrueDBGridCtrl {
+    public partial interface ITrueDBGridCtrl {
         
         [System.Runtime.InteropServices.DispId(-552)]
         void AboutBox();

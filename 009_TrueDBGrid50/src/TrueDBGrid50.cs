@@ -113,7 +113,7 @@ namespace TrueDBGrid50
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType((short)38)]
     [ComSourceInterfaces("TrueDBGrid50.TrueDBDropDownEvents\0\0")] 
-    public class TDBDropDownClass : ITrueDBDropDownCtrl, TDBDropDown, TrueDBDropDownEvents_Event 
+    public partial class TDBDropDownClass : ITrueDBDropDownCtrl, TDBDropDown, TrueDBDropDownEvents_Event 
     {
       
        /// <summary>
@@ -248,7 +248,7 @@ namespace TrueDBGrid50
     [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType((short)38)]
     [ComSourceInterfaces("TrueDBGrid50.TrueDBGridEvents\0\0")] 
-    public class TDBGridClass : ITrueDBGridCtrl, TDBGrid, TrueDBGridEvents_Event {
+    public partial class TDBGridClass : ITrueDBGridCtrl, TDBGrid, TrueDBGridEvents_Event {
       
        [DispId(-552)]
        [MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
