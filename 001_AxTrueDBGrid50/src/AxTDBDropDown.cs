@@ -11,6 +11,7 @@ namespace AxTrueDBGrid50
     using System.Windows.Forms;
     using System.Windows.Forms.Layout;
     using TrueDBGrid50;
+    using Font = System.Drawing.Font;
 
     /// <summary>
     /// DefaultProperty points at Text, which here reflects the control's text once it is attached
