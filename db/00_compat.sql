@@ -1,0 +1,30 @@
+-- Compatibility objects of the Oracle stand-in (stubs/OracleClient): what the given SQL calls
+-- and PostgreSQL + orafce lack. orafce (schema oracle, on the database's search_path after
+-- public) already gives dual, nvl, decode, substr, sysdate() and the rest.
+--
+-- TO_DATE: Oracle reads its date masks case-insensitively ('Mm/dd/YYYY HH:MI:SS AM', 'mm/dd/yyyy'
+-- in PS Parser.cs, 004 General.vb, 006 TR and 012's reports) and takes a third NLS argument
+-- ('NLS_DATE_LANGUAGE = American'); PostgreSQL's masks are case-sensitive. Oracle also reads a
+-- text shorter than its mask (a date without its time). A text without AM/PM (a culture whose
+-- dates have a 24-hour clock) is read on the 24-hour clock.
+
+CREATE OR REPLACE FUNCTION public.to_date(str text, fmt text)
+RETURNS timestamp(0) LANGUAGE plpgsql IMMUTABLE AS $$
+DECLARE
+    f text := upper(fmt);
+BEGIN
+    IF str IS NULL OR fmt IS NULL THEN
+        RETURN NULL;
+    END IF;
+    IF f ~ '(AM|PM|A\.M\.|P\.M\.)' AND str !~* '(AM|PM|A\.M\.|P\.M\.)' THEN
+        f := regexp_replace(f, '\s*(AM|PM|A\.M\.|P\.M\.)', '', 'g');
+        f := regexp_replace(f, 'HH(12)?(?!24)', 'HH24', 'g');
+    END IF;
+    RETURN pg_catalog.to_timestamp(str, f)::timestamp(0);
+END;
+$$;
+
+CREATE OR REPLACE FUNCTION public.to_date(str text, fmt text, nls text)
+RETURNS timestamp(0) LANGUAGE sql IMMUTABLE AS $$
+    SELECT public.to_date(str, fmt);
+$$;
