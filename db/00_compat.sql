@@ -28,3 +28,11 @@ CREATE OR REPLACE FUNCTION public.to_date(str text, fmt text, nls text)
 RETURNS timestamp(0) LANGUAGE sql IMMUTABLE AS $$
     SELECT public.to_date(str, fmt);
 $$;
+
+-- SYSDATE: PostgreSQL has no bare SYSDATE; the stand-in turns a bare SYSDATE into sysdate()
+-- (004 General.vb:60, Tran.vb; 006 Tran.17/25/28/30/32). Like Oracle's it is the time of the
+-- statement, on the server's clock, without fractions of a second.
+CREATE OR REPLACE FUNCTION public.sysdate()
+RETURNS timestamp(0) LANGUAGE sql STABLE AS $$
+    SELECT statement_timestamp()::timestamp(0);
+$$;

@@ -3,8 +3,8 @@
 // db/00_compat.sql cannot give (TO_DATE's masks and NLS argument are done there):
 //   - ":name" parameters (003 ReportConfiguration/DataRepository, 008 StatusProcessor, 011
 //     RpmHistory, 012's report parameters) become Npgsql's "@name";
-//   - a bare SYSDATE (004 General.vb:60, Tran.vb; 006 Tran.17/25/28/30/32) is the statement's
-//     time without fractions;
+//   - a bare SYSDATE (004 General.vb:60, Tran.vb; 006 Tran.17/25/28/30/32) calls sysdate()
+//     (db/00_compat.sql);
 //   - ROWNUM = n / <= n / < n in a WHERE (006 Tran.18.vb:396) becomes a LIMIT;
 //   - "(+)" outer joins (004 Tran.vb:100; 006 Tran.4.vb:102-129, Tran.14.vb:482-483,
 //     Tran.28.vb:243) become LEFT JOINs;
@@ -51,7 +51,7 @@ namespace System.Data.OracleClient
                 if (t.Kind == Kind.Param)
                     sb.Append('@').Append(t.Text.Substring(1));
                 else if (t.Is("SYSDATE") && !(prev != null && prev.IsP('.')) && !(nextTok != null && nextTok.IsP('(')))
-                    sb.Append("CAST(STATEMENT_TIMESTAMP() AS TIMESTAMP(0))");
+                    sb.Append(t.Text).Append("()");
                 else if (t.Is("MINUS"))
                     sb.Append("EXCEPT");
                 else
