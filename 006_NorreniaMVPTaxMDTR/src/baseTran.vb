@@ -24,6 +24,7 @@ Public Class baseTran
         End Get
         Set(ByVal Value As String)
             msConnectString = Value
+            moPersist.ConnectString = Value
         End Set
     End Property
 
@@ -319,6 +320,35 @@ Found_error:
         End If
         Exit Function
     End Function
+
+    ''' <summary>
+    ''' Inserts a row from a CS/BR object's property values (colProperties) and the column names
+    ''' they map to (colDBNames), handing on to insert above. Properties with no column or no
+    ''' value are left out.
+    ''' </summary>
+    Public Function insert(ByRef sClassName As String, ByRef colProperties As col, ByRef colDBNames As Hashtable, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        Dim vAttributes As New Collection
+        Dim sKey As String
+        For Each sKey In colProperties.Keys
+            Dim oAttribute As New DBAttribute
+            oAttribute.attributeName = CStr(colDBNames.Item(sKey))
+            oAttribute.attributeValue = colProperties.Item(sKey)
+            oAttribute.attributeType = VarType(oAttribute.attributeValue)
+            oAttribute.isPersistable = colDBNames.Contains(sKey) And Not oAttribute.attributeValue Is Nothing
+            vAttributes.Add(oAttribute)
+        Next
+        insert = insert(sClassName, vAttributes, lErrNo, sErrDescr)
+    End Function
+
+    ''' <summary>
+    ''' One column and its value, with the members insert reads from each attribute item.
+    ''' </summary>
+    Private Class DBAttribute
+        Public attributeName As String
+        Public attributeValue As Object
+        Public attributeType As VariantType
+        Public isPersistable As Boolean
+    End Class
 
     Public Function selectInfo(ByRef sClassName As String, ByRef vAttributes As Collection, ByRef sWhere As String, ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Dim sSQL As String
