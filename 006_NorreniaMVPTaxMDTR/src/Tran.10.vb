@@ -89,7 +89,7 @@ Partial Public Class Tran
 
         Dim sSql As String
         sSql = "Insert  Into "
-        sSql = sSql & CStr(8) & " ("
+        sSql = sSql & gsCLASSIFICATION & " ("
         sSql = sSql & "mclassificationId, "
         sSql = sSql & "mbegTaxYear, "
         sSql = sSql & "mendTaxYear, "
@@ -99,11 +99,11 @@ Partial Public Class Tran
         sSql = sSql & "meffStatus, "
         sSql = sSql & "mchangeTimeStamp, "
         sSql = sSql & "mclassification, "
-        sSql = sSql & "mdescr, "
+        sSql = sSql & "mdescr"
         sSql = sSql & ")"
         sSql = sSql & " Values "
         sSql = sSql & "("
-        sSql = sSql & "" & sData(10, 0) & ", "
+        sSql = sSql & "" & sData(0, 0) & ", "
         sSql = sSql & "" & sData(1, 0) & ", "
         sSql = sSql & "" & sData(2, 0) & ", "
         sSql = sSql & "" & Parser.parseTimeStamp(sData(3, 0)) & ", "
@@ -112,7 +112,7 @@ Partial Public Class Tran
         sSql = sSql & "'" & Replace(sData(6, 0), "'", "''") & "', "
         sSql = sSql & "" & Parser.parseTimeStamp(sData(7, 0)) & ", "
         sSql = sSql & "'" & Replace(sData(8, 0), "'", "''") & "', "
-        sSql = sSql & "'" & Replace(sData(9, 0), "'", "''") & "', "
+        sSql = sSql & "'" & Replace(sData(9, 0), "'", "''") & "'"
         sSql = sSql & ")"
 
         logSQLStatement("test", Now(), "insertClassification", sSql, 0, "")

@@ -160,6 +160,11 @@ Partial Public Class Tran
 
     Public Function getTransferParameter(ByRef sClassName As String, ByRef vAttributes As Collection, ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
 
+        ' The active parameter row whose tax-year range covers mbegTaxYear.
+        Dim sCriteria As String 'The SQL string'
+        sCriteria = "meffStatus" & " = " & "'A'" & " AND " _
+                  & CLng(vAttributes.Item("mbegTaxYear").attributeValue) & " BETWEEN " & "mbegTaxYear" & " AND " & "mendTaxYear"
+        getTransferParameter = selectInfo(sClassName, vAttributes, sCriteria, sData, lErrNo, sErrDescr)
     End Function
 
     Public Function getAllMultipleOwnerByPropertyId(ByRef sClassName As String, ByRef vAttributes As Collection, ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
@@ -356,9 +361,10 @@ Partial Public Class Tran
 
         Call TransactionLog.logSQLStatement("test", Now, "getAllTransferToMultipleOwner", sSQL, 0, "")
 
-        If moPersist.execBoolean(sSQL, lErrNo, sErrDescr) Then
-            lRetVal = False
+        If moPersist.execFillArray(sSQL, sData, , , , lErrNo, sErrDescr) Then
+            lRetVal = True
         End If
+        getAllTransferToMultipleOwner = lRetVal
 
         Exit Function
 

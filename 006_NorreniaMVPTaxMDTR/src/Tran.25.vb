@@ -152,6 +152,7 @@ Partial Public Class Tran
                 End If
             End If
 
+            rsTemp = New DataTable
             sSQL = " SELECT Count(*) as total "
             sSQL = sSQL & " FROM JRNL01" & " where mpropertyid = " & iPropertyid & " and MTAXYEAR = '" & iTaxYear & "'"
 
