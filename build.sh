@@ -12,6 +12,6 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 export MONO_IOMAP=all
-if [ -f db/start.sh ]; then bash db/start.sh; fi
+bash db/start.sh --reset
 dotnet build Suite.sln
 xvfb-run -a dotnet test Suite.sln --no-build
