@@ -14,4 +14,4 @@ fi
 export MONO_IOMAP=all
 bash db/start.sh --reset
 dotnet build Suite.sln
-xvfb-run -a dotnet test Suite.sln --no-build
+xvfb-run -a dotnet test Suite.sln --no-build -m:1

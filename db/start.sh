@@ -9,6 +9,9 @@
 #   - db/start.sh --reset drops the database and loads it again.
 # Installs nothing (.ci/run installs postgresql-15 and postgresql-15-orafce).
 set -euo pipefail
+# One run at a time: test projects start it side by side.
+exec 9>/tmp/mvptax-pg.lock
+flock 9
 
 DB_DIR="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PGBIN=/usr/lib/postgresql/15/bin
