@@ -134,6 +134,9 @@ Public Class SecurityTests
         Assert.Equal(0, lErrno)
         Assert.Equal("Assessment", oSecurity.activeUserProfile.activeGroup.GroupName)
         Assert.Equal("Clerk", oSecurity.activeUserProfile.activeRole.RoleName)
+        Dim bSuperUser As Boolean = True
+        Assert.True(oSecurity.isSuperUser(bSuperUser, lErrno, sErrDescr))
+        Assert.False(bSuperUser)
     End Sub
 
     <Fact>
