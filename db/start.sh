@@ -26,10 +26,6 @@ ROLES=("sa:YOUR_PASSWORD" "mvptax:mvptax")
 RESET=0
 [ "${1:-}" = "--reset" ] && RESET=1
 
-# Test projects may start it at the same time: one at a time.
-exec 9>"/tmp/mvptax-pg-start.lock"
-flock 9
-
 # Runs a command as the cluster's owner (postgres when we are root).
 as_owner() {
   if [ "$(id -u)" = "0" ]; then
@@ -53,7 +49,7 @@ fi
 
 if ! as_owner "$PGBIN/pg_ctl" -D "$PGDATA" status >/dev/null 2>&1; then
   as_owner "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGDATA/server.log" -w -t 60 \
-    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null 9>&-
+    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null 9>&-   # the server keeps no lock
 fi
 
 for r in "${ROLES[@]}"; do
