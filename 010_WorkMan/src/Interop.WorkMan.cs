@@ -239,13 +239,8 @@ namespace WorkMan
       this.m_ConnectionPointContainer = (UCOMIConnectionPointContainer) o;
     }
 
-    /// <summary>
-    /// Suppressing finalization after the explicit call keeps the cleanup from running a second
-    /// time on collection.
-    /// </summary>
     public void Dispose()
     {
-      this.Finalize();
       GC.SuppressFinalize((object) this);
     }
   }
@@ -400,6 +395,10 @@ namespace WorkMan
     [MethodImpl(MethodImplOptions.InternalCall)]
     [SpecialName]
     public virtual extern void set_Parent([In, Out, MarshalAs(UnmanagedType.IDispatch)] ref object p0);
+
+    extern void _ImagePage.ReservedSlot1();
+    extern void _ImagePage.ReservedSlot2();
+    extern void _ImagePage.ReservedSlot3();
   }
 
   [ComImport]
@@ -432,6 +431,10 @@ namespace WorkMan
     [MethodImpl(MethodImplOptions.InternalCall)]
     [SpecialName]
     public virtual extern void set_Parent([In, Out, MarshalAs(UnmanagedType.IDispatch)] ref object p0);
+
+    extern void _Import.ReservedSlot1();
+    extern void _Import.ReservedSlot2();
+    extern void _Import.ReservedSlot3();
   }
 
   [ComImport]
@@ -472,6 +475,8 @@ namespace WorkMan
     [MethodImpl(MethodImplOptions.InternalCall)]
     [SpecialName]
     public virtual extern void set_Parent([In, Out, MarshalAs(UnmanagedType.IDispatch)] ref object p0);
+
+    extern void _Note._VtblGap7_3();
   }
 
   /// <summary>
