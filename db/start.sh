@@ -9,10 +9,6 @@
 #   - db/start.sh --reset drops the database and loads it again.
 # Installs nothing (.ci/run installs postgresql-15 and postgresql-15-orafce).
 set -euo pipefail
-# One run at a time: test projects start it side by side.
-exec 9>/tmp/mvptax-pg.lock
-flock 9
-
 DB_DIR="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PGBIN=/usr/lib/postgresql/15/bin
 PGDATA="${MVPTAX_PGDATA:-/var/tmp/mvptax-pg}"
@@ -22,6 +18,9 @@ DBNAME=mvptax
 # Login roles: "sa" is the login of 004's connection string; "mvptax" is the login of the
 # app.config "Prod" connection string.
 ROLES=("sa:YOUR_PASSWORD" "mvptax:mvptax")
+# One run at a time for a cluster: test projects start it side by side.
+exec 9>"$PGDATA.lock"
+flock 9
 
 RESET=0
 [ "${1:-}" = "--reset" ] && RESET=1
