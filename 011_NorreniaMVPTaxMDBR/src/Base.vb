@@ -752,7 +752,7 @@ exit_function:
         CreateFast = False
         Try
             ' for this guy sysTypeCategory1, we are ok with the generated ID
-            If Not (msOBJECTNAME = "SysTypeCategory1" And Id <> 0) Or (msOBJECTNAME = "TaxDetail" And Id <> 0) Or (msOBJECTNAME = "TaxDetailLine" And Id <> 0) Then
+            If Not ((msOBJECTNAME = "SysTypeCategory1" And Id <> 0) Or (msOBJECTNAME = "TaxDetail" And Id <> 0) Or (msOBJECTNAME = "TaxDetailLine" And Id <> 0)) Then
                 Dim oRandom As New Random
 
                 Do

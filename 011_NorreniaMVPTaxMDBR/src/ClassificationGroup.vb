@@ -469,7 +469,6 @@ PROC_ERR:
         Dim bByTaxYears As Boolean
         Dim sData As String(,)
         Dim lTaxYearIndex As Integer
-        Dim oHRAudit As HRAudit
 
         checkForDirtyRead = False
 
@@ -849,7 +848,6 @@ PROC_ERR:
         On Error GoTo PROC_ERR
         Dim iCount As Integer
         Dim sData As String(,)
-        Dim oHRAudit As HRAudit
 
         isIdAvailable = True
 
@@ -922,7 +920,6 @@ PROC_ERR:
         On Error GoTo PROC_ERR
         Dim lTaxYearIndex As Integer
         Dim sData As String(,)
-        Dim oHRAudit As HRAudit
 
         canDeleteClassificationGroup = False
 

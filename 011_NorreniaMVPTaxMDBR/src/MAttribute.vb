@@ -8,6 +8,15 @@ Public Class MAttribute
     Private mvAttributeValue As Object
     Private miAttributeType As Integer
     Private mbIsPersistable As Boolean
+    ''' <summary>
+    ''' AttributeType codes by name (the VariantType numbers FormatAttribute handles).
+    ''' </summary>
+    Public Enum attrDataType
+        meLong = 3
+        meDate = 7
+        meString = 8
+        meBoolean = 11
+    End Enum
 
     Public Property AttributeValue() As Object
         Get
@@ -97,3 +106,14 @@ Public Class MAttribute
         End Select
     End Function
 End Class
+
+''' <summary>
+''' AttributeType codes under their column-type names (the VariantType numbers MAttribute handles).
+''' </summary>
+Public Enum DataTypeConstants
+    BigInt = 3
+    EffDate = 7
+    Varchar = 8
+    Bit = 11
+    [Decimal] = 14
+End Enum

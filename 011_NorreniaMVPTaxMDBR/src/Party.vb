@@ -1152,7 +1152,7 @@ L1:
         oParty = Nothing
     End Function
 
-    Private Function Unpack(ByRef oParty As Party, ByRef sData(,) As String, ByRef dtRow As DataRow, ByRef iIndex As Integer, ByRef dtEffDate As Date, ByVal lCalendarCycle As Integer, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+    Private Overloads Function Unpack(ByRef oParty As Party, ByRef sData(,) As String, ByRef dtRow As DataRow, ByRef iIndex As Integer, ByRef dtEffDate As Date, ByVal lCalendarCycle As Integer, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
 
         On Error GoTo L0
 

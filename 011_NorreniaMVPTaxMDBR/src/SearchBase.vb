@@ -158,3 +158,13 @@ Public MustInherit Class SearchBase
     End Function
 
 End Class
+
+''' <summary>
+''' The msearchType codes of T_SearchCriteria: 0 the property search (the type SearchBase starts
+''' with, edited through SearchProperty.queryCriteria), 1 deeded owner, 2 party, 3 remittance,
+''' 4 transfer.
+''' </summary>
+Public Enum enuSearctType
+    EDITSEARCH = 0
+    SEARCH_PARTY = 2
+End Enum

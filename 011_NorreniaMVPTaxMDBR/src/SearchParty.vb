@@ -384,36 +384,36 @@ Public Class SearchParty
         Dim oSearchParty As SearchParty
 
         ' Each column of sData (dimension 2) is one party. Dimension 1 is indexed by
-        ' enuResultSetFields, so every listed field must be present in each row.
+        ' giFILLSEARCHPARTY, so every listed field must be present in each row.
         For i = LBound(sData, 2) To UBound(sData, 2)
             oSearchParty = New SearchParty
             With oSearchParty
-                .attentionLine = sData(enuResultSetFields.ATTNLN, i)
-                .city = sData(enuResultSetFields.CITY, i)
-                .firstName = sData(enuResultSetFields.FIRSTNME, i)
-                .lastName = sData(enuResultSetFields.LASTNAME, i)
-                .middleInitial = sData(enuResultSetFields.MIDINIT, i)
-                .name = sData(enuResultSetFields.NAME, i)
+                .attentionLine = sData(giFILLSEARCHPARTY.giSPYATTENTIONLINE, i)
+                .city = sData(giFILLSEARCHPARTY.giSPYCITY, i)
+                .firstName = sData(giFILLSEARCHPARTY.giSPYFIRSTNAME, i)
+                .lastName = sData(giFILLSEARCHPARTY.giSPYLASTNAME, i)
+                .middleInitial = sData(giFILLSEARCHPARTY.giSPYMIDDLEINITIAL, i)
+                .name = sData(giFILLSEARCHPARTY.giSPYOWNERNAME, i)
                 ' CInt throws if the party id cell is blank or not numeric. unPack has no handler,
                 ' so the exception reaches the caller.
-                .PartyId = CInt(sData(enuResultSetFields.PARTYID, i))
-                .soundexId = sData(enuResultSetFields.SOUNDEX, i)
-                .state = sData(enuResultSetFields.STATE, i)
-                .streetDirection = sData(enuResultSetFields.STRTDIR, i)
-                .streetName = sData(enuResultSetFields.STRTNME, i)
-                .streetNumber = sData(enuResultSetFields.STRTNO, i)
-                .sPanHouseNum = sData(enuResultSetFields.SPANHOUSENUM, i)
-                .SpanHouseFraction = sData(enuResultSetFields.SPANFRACTION, i)
-                .houseFraction = sData(enuResultSetFields.HOUSEFRACTION, i)
-                .streetSuffix = sData(enuResultSetFields.STRTSUF, i)
+                .PartyId = CInt(sData(giFILLSEARCHPARTY.giSPYPARTYID, i))
+                .soundexId = sData(giFILLSEARCHPARTY.giSPYSOUNDEXID, i)
+                .state = sData(giFILLSEARCHPARTY.giSPYSTATE, i)
+                .streetDirection = sData(giFILLSEARCHPARTY.giSPYSTREETDIRECTION, i)
+                .streetName = sData(giFILLSEARCHPARTY.giSPYSTREETNAME, i)
+                .streetNumber = sData(giFILLSEARCHPARTY.giSPYSTREETNUMBER, i)
+                .sPanHouseNum = sData(giFILLSEARCHPARTY.giSPYPANHOUSENUM, i)
+                .SpanHouseFraction = sData(giFILLSEARCHPARTY.giSPYSPANHOUSEFRACTION, i)
+                .houseFraction = sData(giFILLSEARCHPARTY.giSPYHOUSEFRACTION, i)
+                .streetSuffix = sData(giFILLSEARCHPARTY.giSPYSTREETSUFFIX, i)
                 ' A.1).c)) Map zipcode to sData
-                .zipCode = sData(enuResultSetFields.ZIPCODE, i)
+                .zipCode = sData(giFILLSEARCHPARTY.giSPYZIPCODE, i)
                 ' A.1).d)) Map country to sData
-                .country = sData(enuResultSetFields.COUNTRY, i)
-                .addressLine1 = sData(enuResultSetFields.ADLINE1, i)
-                .addressLine2 = sData(enuResultSetFields.ADLINE2, i)
-                .addressLine3 = sData(enuResultSetFields.ADLINE3, i)
-                .addressLine4 = sData(enuResultSetFields.ADLINE4, i)
+                .country = sData(giFILLSEARCHPARTY.giSPYCOUNTRY, i)
+                .addressLine1 = sData(giFILLSEARCHPARTY.giSPYMAILADDRESS1, i)
+                .addressLine2 = sData(giFILLSEARCHPARTY.giSPYMAILADDRESS2, i)
+                .addressLine3 = sData(giFILLSEARCHPARTY.giSPYMAILADDRESS3, i)
+                .addressLine4 = sData(giFILLSEARCHPARTY.giSPYMAILADDRESS4, i)
                 ' Add the item to the collection of search result items
             End With
             ' Rows are appended to mcolSearchItems, never cleared here. search resets the
@@ -486,7 +486,7 @@ Public Class SearchParty
                     ' One RealProperty object is reused for every id. propertyId is overwritten on
                     ' each pass, so no state from the previous property may be relied on.
                     With oRealProperty
-                        .propertyId = CInt(sSrcData(enuPropertyFields.PROPERTYID, i))
+                        .propertyId = CInt(sSrcData(giFILLPROPERTIES.giPPROPERTYID, i))
                         ' property Number
                         If .getPropertyNumberByPropertyId(iTaxYear, lErrNo, sErrDescr) = True Then
                             ' Preserve can only grow the last dimension. The array is sized to the

@@ -1104,7 +1104,7 @@ ErrorHandler:
         Dim oSearchCriteria As New SearchCriteria
 
         With oSearchCriteria
-            .searchType = SEARCH_TYPE.EDITSEARCH
+            .searchType = enuSearctType.EDITSEARCH
             If .getAllInfo(iTaxYear, lErrNo, sErrDescr) Then
                 mcolSearchCriteria = .colSearchCriteria
                 queryCriteria = True

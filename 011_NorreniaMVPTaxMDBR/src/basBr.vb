@@ -1339,6 +1339,17 @@ Module BasBr
     Public Const giERRORDATACHED As Int32 = -100000
 
 
+    ' Boolean results as SearchTransfer compares and returns them.
+    Public Const gbTRUE As Boolean = True
+    Public Const gbFALSE As Boolean = False
+
+    ''' <summary>
+    ''' VB6's Debug.Print: the text goes to the debug output.
+    ''' </summary>
+    Public Sub debugPrint(ByVal sText As String)
+        Debug.Print(sText)
+    End Sub
+
     ' ******************************************************************************
     ' checkCollection () 
     '
@@ -3463,6 +3474,32 @@ L0:
         giPARRAYZIP_CKDIG = 42
         giPARRAYZIP_PLUS2 = 43
         giPARRAYBADCHECK = 44
+    End Enum
+
+    ' Calendar component types (T_CalendarComponentType ids) Party takes its tax year by.
+    Public Enum CalendarType
+        APPRAISALCALENDARTYPE = 1
+        BILLINGCALENDARTYPE = 4
+    End Enum
+
+    ' T_SysTypeCategory ids of the code lists Party shows its address and change reason with.
+    Public Enum SorcCode
+        PartySubAddressType = 1100
+        StreetSuffixcode = 1101
+        PartySubAddressStreetDirections = 1102
+        ReasonForChangeCode = 1103
+        PartySubAddressFractionalCode = 1104
+    End Enum
+
+    ' The flag type, value and stage Party stores and shows the NSF flag with.
+    Public Enum FlagType
+        NSF = giNSFFLAG
+    End Enum
+    Public Enum NSFFLAgValue
+        [SET] = 1
+    End Enum
+    Public Enum FlagValue
+        ONSTAGE = 1
     End Enum
 
 End Module
