@@ -23,4 +23,8 @@ Public Class col : Inherits NameObjectCollectionBase
         End Set
     End Property
 
+    Public Sub Remove(ByVal key As String)
+        Me.BaseRemove(key)
+    End Sub
+
 End Class

@@ -6,6 +6,8 @@ Imports Norrenia.MVPTax.MD.CS
 Imports Norrenia.MVPTax.MD.TR
 
 
+' A repeat of TR.col (006 col.vb), which is the copy built.
+#If False Then
 ''' <summary>
 ''' Name-keyed collection. Setting a key that is not present adds it, while the integer indexer
 ''' works only on positions that already exist.
@@ -32,6 +34,7 @@ Public Class col
         End Set
     End Property
 End Class
+#End If
 ''' <summary>
 ''' Business object for one conveyance fee row. Its attributes live in mcolAttributes and are
 ''' reached through item by the names registered in initAttributes. The same class also acts as
