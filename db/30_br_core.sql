@@ -22,19 +22,20 @@ CREATE TABLE T_SysType (
   msysTypeCategoryId numeric
 );
 
--- FundProfile / Tran.getFundProfile (funds are T_SysType rows of category 9000)
+-- FundProfile / Tran.getFundProfile (funds are T_SysType rows of category 9000); integer where
+-- FundProfile's accessors take the loaded value as an Integer
 CREATE TABLE T_FundProfile (
-  mFundProfileId numeric,
-  mbegTaxYear numeric,
-  mendTaxYear numeric,
+  mFundProfileId integer,
+  mbegTaxYear integer,
+  mendTaxYear integer,
   mbegEffDate timestamp,
   mendEffDate timestamp,
-  mFundId numeric,
+  mFundId integer,
   mFundType varchar,
-  mRateFactor numeric,
-  mMultiplier numeric,
+  mRateFactor integer,
+  mMultiplier integer,
   mFixedRate varchar,
-  mJuryHierarchy numeric,
+  mJuryHierarchy integer,
   muserId varchar,
   meffStatus varchar,
   mchangeTimeStamp timestamp
