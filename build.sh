@@ -4,7 +4,7 @@
 set -e
 cd "$(dirname "$0")"
 need=""
-for p in mono-complete xvfb xauth postgresql postgresql-15-orafce; do
+for p in mono-complete xvfb xauth postgresql postgresql-15-orafce gcc make libssl-dev; do
   dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
@@ -12,6 +12,6 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 export MONO_IOMAP=all
-if [ -f db/start.sh ]; then bash db/start.sh; fi
+bash db/start.sh --reset
 dotnet build Suite.sln
-xvfb-run -a dotnet test Suite.sln --no-build
+xvfb-run -a dotnet test Suite.sln --no-build -m:1
