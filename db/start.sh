@@ -49,7 +49,7 @@ fi
 
 if ! as_owner "$PGBIN/pg_ctl" -D "$PGDATA" status >/dev/null 2>&1; then
   as_owner "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGDATA/server.log" -w -t 60 \
-    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null
+    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null 9>&-   # the server keeps no lock
 fi
 
 for r in "${ROLES[@]}"; do
