@@ -25,6 +25,7 @@ Public Class Form1
         ' ConnString is reached through the type name, so it is Shared. It is assigned after oBal
         ' is constructed, so the constructor does not see this value.
         GeneralLedger.ConnString = "Password=YOUR_PASSWORD;User ID=sa;Data Source=TAXDEV01"
+        GeneralLedger.Connection = New OracleClient.OracleConnection(GeneralLedger.ConnString)
         oBal.ProcessingPaymentInformation("06/01/2005", "06/30/2005", Me.HScrollBar1)
         oBal.ProcessOverpayment("06/01/2005", "06/30/2005", Me.HScrollBar1)
 
