@@ -95,7 +95,7 @@ Public Class GeneralLedger
                             If oDtStart.Rows(0)("MAMOUNT") <> oDtEnd.Rows(0)("MAMOUNT") Then
                                 sLedgerSubtype = "A"
                                 ' Entries in this case take the end row's mpay_date.
-                                moTheTran.AddRecIntoLedger(CInt(oDtStart.Rows(0)("mpropertyid")), CInt(oDtStart.Rows(0)("mBILLTYPE")), CInt(oDtStart.Rows(0)("mTAXYEAR")), sLedgerType, sLedgerSubtype, CDec(oDtStart.Rows(0)("MAMOUNT")), CDec(oDtEnd.Rows(0)("MAMOUNT")), CInt(oDtStart.Rows(0)("MTAXDETAILLINEID")), CInt(oDtStart.Rows(0)("MTAXSETDETAILSID")), 0, 0, 0, CDate(oDtEnd.Rows(0)("mpay_date")))
+                                moTheTran.AddRecIntoLedger(CInt(oDtStart.Rows(0)("mpropertyid")), CInt(oDtStart.Rows(0)("mBILLTYPE")), CInt(oDtStart.Rows(0)("mTAXYEAR")), sLedgerType, sLedgerSubtype, CDec(oDtStart.Rows(0)("MAMOUNT")), CDec(oDtEnd.Rows(0)("MAMOUNT")), CInt(oDtStart.Rows(0)("MTAXDETAILLINEID")), CInt(oDtStart.Rows(0)("MTAXSETDETAILSID")), CInt(oDtStart.Rows(0)("MPAYMENTDETAILID")), 0, 0, CDate(oDtEnd.Rows(0)("mpay_date")))
                             End If
                             If oDtStart.Rows(0)("MERNDISCOUNT") <> oDtEnd.Rows(0)("MERNDISCOUNT") Then
                                 sLedgerSubtype = "D"
@@ -348,6 +348,7 @@ Public Class GeneralLedger
         Try
             oDtOverPayment = Tran.GetGLOverPayment(sStartDate, sEndDate)
             objPrg.Minimum = 0
+            objPrg.Value = 0
             ' Maximum equals the row count here, so Value must start at zero for the last
             ' increment to stay in range.
             objPrg.Maximum = oDtOverPayment.Rows.Count

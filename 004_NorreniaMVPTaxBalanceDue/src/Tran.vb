@@ -373,13 +373,13 @@ Public Class Tran
             sStartDataTable = GetPaymentDetailRecord(sStartDate, "00:00:00", iPaymentDetId, False, bTypePaymentRecord, iPropertyID, False)
             sEndDataTable = GetPaymentDetailRecord(sEndDate, "23:59:59", iPaymentDetId, False, bTypePaymentRecord, iPropertyID, False)
 
-        ElseIf (objDataTable.Rows(0)("MPAY_DATE") >= sStartDate And objDataTable.Rows(0)("MPAY_DATE") <= sEndDate) Then
+        ElseIf (objDataTable.Rows(0)("MPAY_DATE") >= sStartDate And objDataTable.Rows(0)("MPAY_DATE") <= CDate(sEndDate & " 23:59:59")) Then
             ' The record was paid inside the range, so it had no version at the start and the
             ' start table is left empty.
             sStartDataTable = GetPaymentDetailRecord("", "", iPaymentDetId, True, bTypePaymentRecord, iPropertyID, False)
             If (iCount = 1) Then
                 sEndDataTable = objDataTable
-            ElseIf (objDataTable.Rows(iCount - 1).Item("MBEGEFFDATE") > sEndDate) Then
+            ElseIf (objDataTable.Rows(iCount - 1).Item("MBEGEFFDATE") > CDate(sEndDate & " 23:59:59")) Then
                 sEndDataTable = GetPaymentDetailRecord("", "", iPaymentDetId, False, bTypePaymentRecord, iPropertyID, True)
             Else
                 sEndDataTable = GetPaymentDetailRecord(sEndDate, "23:59:59", iPaymentDetId, False, bTypePaymentRecord, iPropertyID, False)
