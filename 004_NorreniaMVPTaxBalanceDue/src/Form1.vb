@@ -57,7 +57,6 @@ Public Class Form1
 
             For Each theRow In aRow
                 theRow("Mtaxyear") = 2010
-                theRow.AcceptChanges()
 
             Next theRow
             custAdapter.Update(custDS, "Customers")

@@ -162,7 +162,6 @@ Public Class RollOver
             oRow.Item("MPROPERTYID") = iPropertyId
             oRow.Item("MMULTIPLIER") = decMultiplier
             oRow.Item("MOVERRIDERATE") = 0
-            oRow.Item("MENDTAXYEAR") = 15600S
             oRow.Item("MTAXYEAR") = iTaxYear
             oRow.Item("MUSERID") = gsUserId
             oRow.Item("MEFFSTATUS") = "A"
@@ -248,6 +247,7 @@ Public Class RollOver
             iProgCount = iProgCount + 1
             oObjLbl.Text = iProgCount
         End While
+        TaxRollOver = True
 
     End Function
 
