@@ -1,0 +1,130 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Norrenia.MVPTax.BalanceDue
+Imports Xunit
+
+<Collection("db")>
+Public Class BalanceDueTests
+
+    Private Const STARTDAY As String = "06/01/2005"
+    Private Const ENDDAY As String = "06/30/2005"
+
+    <Fact>
+    Public Sub BD1_Calc_posts_the_June_2005_payments_and_overpayments()
+        Seed()
+        Payment(9101, 9001, "A", #6/15/2005 10:00:00 AM#, #6/15/2005 10:00:00 AM#, OPEN)
+        Detail(9101, 9101, 9001, 100D, "T", #6/15/2005 10:00:00 AM#, OPEN)
+        ' paid in the afternoon of the last day
+        Payment(9102, 9001, "A", #6/30/2005 3:00:00 PM#, #6/30/2005 3:00:00 PM#, OPEN)
+        Detail(9102, 9102, 9001, 50D, "T", #6/30/2005 3:00:00 PM#, OPEN)
+        ' paid on June 5, voided on June 12
+        Payment(9104, 9001, "A", #6/5/2005 9:00:00 AM#, #6/5/2005 9:00:00 AM#, #6/12/2005 10:00:00 AM#)
+        Payment(9104, 9001, "V", #6/5/2005 9:00:00 AM#, #6/12/2005 10:00:00 AM#, OPEN)
+        Detail(9104, 9104, 9001, 60D, "T", #6/5/2005 9:00:00 AM#, OPEN)
+        ' paid in May, amount changed from 40 to 45 on June 8
+        Payment(9105, 9001, "A", #5/20/2005#, #5/20/2005#, #6/8/2005#)
+        Payment(9105, 9001, "A", #5/20/2005#, #6/8/2005#, OPEN)
+        Detail(9105, 9105, 9001, 40D, "T", #5/20/2005#, #6/8/2005#)
+        Detail(9105, 9105, 9001, 45D, "T", #6/8/2005#, OPEN)
+        OverPayment(9201, 9101, 20D, 33100, #6/15/2005 10:00:00 AM#)
+        OverPayment(9202, 9102, 15D, 33102, #6/30/2005 3:00:00 PM#)
+        Connect()
+
+        Dim bar As Integer
+        RunWithin(Sub()
+                      Using f As New Form1
+                          GetType(Form1).GetMethod("Button1_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+                          bar = CType(f.Controls("HScrollBar1"), HScrollBar).Value
+                      End Using
+                  End Sub)
+
+        Assert.Equal(New String() {
+            "O/A 0.00>20.00 d=0 o=9201 s=136000 b=15600",
+            "O/P 0.00>15.00 d=0 o=9202 s=136000 b=15600",
+            "P/A 0.00>100.00 d=9101 o=0 s=136000 b=15600",
+            "P/A 0.00>50.00 d=9102 o=0 s=136000 b=15600",
+            "P/A 40.00>45.00 d=9105 o=0 s=136000 b=15600",
+            "V/A 0.00>60.00 d=9104 o=0 s=136000 b=15600"}, Ledger())
+        Assert.Equal(2, bar)
+    End Sub
+
+    <Fact>
+    Public Sub BD2_ProcessingNominalOver_posts_the_nominal_fee()
+        Seed()
+        Payment(9401, 9001, "A", #6/10/2005#, #6/10/2005#, OPEN, 5D)
+        Connect()
+
+        RunWithin(Sub() Call New GeneralLedger().ProcessingNominalOver(STARTDAY, ENDDAY, New ProgressBar))
+
+        Assert.Equal(New String() {"P/A 0.00>5.00 d=0 o=0 s=125000 b=15600"}, Ledger())
+    End Sub
+
+    <Fact>
+    Public Sub BD3_TaxRollOver_writes_valuations_and_the_state_credit()
+        Seed()
+        Exec("INSERT INTO T_SDAT_REAL_ARVALUES (MSDATREALARVALUESID, MPROPERTYID, MTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9000, 9000, 2005, :p0, :p1, 'A')", LONGAGO, OPEN)
+        Exec("INSERT INTO T_SPECIALASSESSMENT (MSPECIALASSESSMENTID, MPROPERTYID, MTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9000, 9000, 2005, :p0, :p1, 'A')", LONGAGO, OPEN)
+        For Each rate As Object() In New Object()() {New Object() {9010, 10000, 0.112D}, New Object() {9011, 10100, 2.28D}}
+            Exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MFUNDPROFILEID, MTAXRATE, MBILLTYPE, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (:p0, :p1, :p2, 15600, 200099999, 999999999, :p3, :p4, 'A')", rate(0), rate(1), rate(2), LONGAGO, OPEN)
+        Next
+        Exec("INSERT INTO T_SDAT_REAL_TAXVALUES (MSDATREALTAXVALUESID, MPROPERTYID, MTAXYEAR, MCFCV_LAND, MCFCV_IMPR, MCURRENTSTATEASSMTCR_1341, MCURRENTCNTYASSMTCR_1359, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9001, 9001, 2006, 1000, 2000, 2000, 0, :p0, :p1, 'A')", LONGAGO, OPEN)
+        Connect()
+        GeneralLedger.Connection.Open()
+        RollOver.UserId = "9001"
+
+        Dim done As Boolean
+        RunWithin(Sub() done = New RollOver().TaxRollOver(2006, New Label, New ProgressBar, 1))
+
+        Assert.True(done)
+        Dim ar As DataTable = Query("SELECT * FROM T_SDAT_REAL_ARVALUES WHERE MPROPERTYID = 9001 AND MTAXYEAR = 2006")
+        Assert.Equal(1, ar.Rows.Count)
+        Assert.Equal(1000D, CDec(ar.Rows(0)("MAR_LAND")))
+        Assert.Equal(2000D, CDec(ar.Rows(0)("MAR_IMPR")))
+        Dim sa As DataTable = Query("SELECT * FROM T_SPECIALASSESSMENT WHERE MPROPERTYID = 9001")
+        Assert.Equal(1, sa.Rows.Count)
+        Assert.Equal(109000D, CDec(sa.Rows(0)("MTAXSETDETAILSID")))
+        Assert.Equal(2.24D, CDec(sa.Rows(0)("MMULTIPLIER")))
+        Assert.Equal(200699999D, CDec(sa.Rows(0)("MBEGTAXYEAR")))
+        Assert.Equal(999999999D, CDec(sa.Rows(0)("MENDTAXYEAR")))
+    End Sub
+
+    <Fact>
+    Public Sub BD4_updaterow_moves_2005_refunds_to_2010()
+        Seed()
+        Exec("INSERT INTO T_REFUNDS (MREFUNDID, MTAXYEAR, MPROPERTYID, MAMOUNT, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9701, 2005, 9001, 12, :p0, :p1, 'A')", LONGAGO, OPEN)
+        Connect()
+
+        RunWithin(Sub() Form1.updaterow())
+
+        Assert.Equal(2010D, CDec(Query("SELECT MTAXYEAR FROM T_REFUNDS WHERE MREFUNDID = 9701").Rows(0)(0)))
+    End Sub
+
+    <Fact>
+    Public Sub Payment_of_a_suspense_remittance_posts_type_X()
+        Seed()
+        Payment(9301, 9002, "A", #6/20/2005#, #6/20/2005#, OPEN)
+        Detail(9301, 9301, 9001, 70D, "T", #6/20/2005#, OPEN)
+        Connect()
+
+        RunWithin(Sub() Call New GeneralLedger().ProcessingPaymentInformation(STARTDAY, ENDDAY, New ProgressBar))
+
+        Assert.Equal(New String() {"X/A 0.00>70.00 d=9301 o=0 s=136000 b=15600"}, Ledger())
+    End Sub
+
+    <Fact>
+    Public Sub Interest_is_split_in_halves_only_for_the_split_tax_set_details()
+        Seed()
+        Payment(9311, 9001, "A", #6/20/2005#, #6/20/2005#, OPEN)
+        Detail(9311, 9311, 9002, 10.05D, "I", #6/20/2005#, OPEN)
+        Detail(9312, 9311, 9001, 8D, "I", #6/20/2005#, OPEN)
+        Connect()
+
+        RunWithin(Sub() Call New GeneralLedger().ProcessingPaymentInformation(STARTDAY, ENDDAY, New ProgressBar))
+
+        Assert.Equal(New String() {
+            "P/I 0.00>8.00 d=9312 o=0 s=136000 b=15600",
+            "P/L 0.00>5.02 d=9311 o=0 s=101000 b=15600",
+            "P/T 0.00>5.03 d=9311 o=0 s=101000 b=15600"}, Ledger())
+    End Sub
+
+End Class
