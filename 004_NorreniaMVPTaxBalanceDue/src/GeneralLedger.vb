@@ -442,6 +442,8 @@ Public Class GeneralLedger
             sSql = sSql & " and to_Date('" & sEndDay & " 23:59:59','MM/DD/YYYY HH24:MI:SS')) "
             sSql = sSql & ")"
             oDtPayment = General.getDataTable("PAYMENT", sSql)
+            moTheTran.mdtBegDate = CDate(sStartDate)
+            moTheTran.mdtEndDate = CDate(sEndDate)
             ' Minimum and Value are not set here; Value carries on from whatever the bar already
             ' shows.
             objPrg.Maximum = oDtPayment.Rows.Count + 1
