@@ -28,6 +28,13 @@ Public Class BalanceDueTests
         Detail(9105, 9105, 9001, 45D, "T", #6/8/2005#, OPEN)
         OverPayment(9201, 9101, 20D, 33100, #6/15/2005 10:00:00 AM#)
         OverPayment(9202, 9102, 15D, 33102, #6/30/2005 3:00:00 PM#)
+        ' ten overpayments in all: under Mono a bar of at least ten steps keeps its value
+        For op As Integer = 9211 To 9217
+            OverPayment(op, 9101, 1D, 33100, #6/16/2005#)
+        Next
+        ' reduced from 12 to 10 on June 8
+        OverPayment(9204, 9105, 12D, 33100, #5/20/2005#, #6/8/2005#)
+        OverPayment(9204, 9105, 10D, 33100, #6/8/2005#)
         Connect()
 
         Dim bar As Integer
@@ -38,14 +45,20 @@ Public Class BalanceDueTests
                       End Using
                   End Sub)
 
-        Assert.Equal(New String() {
+        Dim expected As New List(Of String) From {
             "O/A 0.00>20.00 d=0 o=9201 s=136000 b=15600",
+            "O/A 12.00>10.00 d=0 o=9204 s=136000 b=15600"}
+        For op As Integer = 9211 To 9217
+            expected.Add("O/A 0.00>1.00 d=0 o=" & op & " s=136000 b=15600")
+        Next
+        expected.AddRange(New String() {
             "O/P 0.00>15.00 d=0 o=9202 s=136000 b=15600",
             "P/A 0.00>100.00 d=9101 o=0 s=136000 b=15600",
             "P/A 0.00>50.00 d=9102 o=0 s=136000 b=15600",
             "P/A 40.00>45.00 d=9105 o=0 s=136000 b=15600",
-            "V/A 0.00>60.00 d=9104 o=0 s=136000 b=15600"}, Ledger())
-        Assert.Equal(2, bar)
+            "V/A 0.00>60.00 d=9104 o=0 s=136000 b=15600"})
+        Assert.Equal(expected.ToArray(), Ledger())
+        Assert.Equal(10, bar)
     End Sub
 
     <Fact>
@@ -57,6 +70,7 @@ Public Class BalanceDueTests
         RunWithin(Sub() Call New GeneralLedger().ProcessingNominalOver(STARTDAY, ENDDAY, New ProgressBar))
 
         Assert.Equal(New String() {"P/A 0.00>5.00 d=0 o=0 s=125000 b=15600"}, Ledger())
+        Assert.Equal(#6/1/2005#, CDate(Query("SELECT MLEDGERSTARTDATE FROM T_GENERALLEDGER WHERE MPROPERTYID = 9001").Rows(0)(0)))
     End Sub
 
     <Fact>

@@ -87,9 +87,9 @@ Public Module Db
              id, payment, line, amount, appliedFor, beg, [end])
     End Sub
 
-    Public Sub OverPayment(ByVal id As Integer, ByVal payment As Integer, ByVal amount As Decimal, ByVal status As Integer, ByVal beg As Date)
+    Public Sub OverPayment(ByVal id As Integer, ByVal payment As Integer, ByVal amount As Decimal, ByVal status As Integer, ByVal beg As Date, Optional ByVal [end] As Date = #12/31/9999#)
         Exec("INSERT INTO T_OVERPAYMENT (MOVERPAYMENTID, MPAYMENTID, MPROPERTYID, MTAXYEAR, MAMOUNT, MOPSTATUSDETAIL, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (:p0, :p1, 9001, 2005, :p2, :p3, :p4, :p5, 'A')", _
-             id, payment, amount, status, beg, OPEN)
+             id, payment, amount, status, beg, [end])
     End Sub
 
     ''' <summary>The ledger rows of property 9001 as "type/field from>to d=detail o=overpayment s=tax set detail b=bill type".</summary>
