@@ -117,7 +117,7 @@ Public Module Db
         t.IsBackground = True
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
-        Assert.True(t.Join(120000), "no return within 2 minutes (a message box is open)")
+        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 End Module
