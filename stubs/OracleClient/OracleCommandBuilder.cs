@@ -19,6 +19,10 @@ namespace System.Data.OracleClient
             set { base.DataAdapter = value; }
         }
 
+        // Names stay unquoted, as PostgreSQL folds them like Oracle; 004 Form1.updaterow's "[" and "]" are not SQL here.
+        public override string QuotePrefix { get { return ""; } set { } }
+        public override string QuoteSuffix { get { return ""; } set { } }
+
         protected override void ApplyParameterInfo(DbParameter parameter, DataRow row, StatementType statementType, bool whereClause)
         {
         }

@@ -10,7 +10,11 @@
 //     Tran.28.vb:243) become LEFT JOINs;
 //   - MINUS becomes EXCEPT (report SQL);
 //   - a number run into a keyword ("2005And", TR's concatenated SQL) gets a space, which
-//     PostgreSQL 15 requires.
+//     PostgreSQL 15 requires;
+//   - an ODBC escape "{ fn X(...) }" (006 Tran.3.vb:42 through TransactionLog's gsUCASE) loses its
+//     braces; ucase() is in db/00_compat.sql;
+//   - a subquery in FROM or JOIN with no alias (004 Tran.vb GetGLPaymentDetail/GetGLOverPayment,
+//     GeneralLedger.ProcessingNominalOver) gets one, which PostgreSQL requires.
 using System.Collections.Generic;
 using System.Text;
 
@@ -33,7 +37,8 @@ namespace System.Data.OracleClient
         public static string Translate(string sql)
         {
             if (string.IsNullOrEmpty(sql)) return sql;
-            string s = sql;
+            string s = Text.RegularExpressions.Regex.Replace(sql, @"\{\s*fn\s+([^{}]*?)\s*\}", "$1",
+                Text.RegularExpressions.RegexOptions.IgnoreCase);
             for (int guard = 0; guard < 50; guard++)
             {
                 string next = OuterJoin(s);
@@ -43,11 +48,27 @@ namespace System.Data.OracleClient
             }
             var sb = new StringBuilder();
             List<Tok> toks = Tokenize(s);
+            var subquery = new Stack<bool>();
+            int aliases = 0;
             for (int i = 0; i < toks.Count; i++)
             {
                 Tok t = toks[i];
                 Tok prev = i > 0 ? toks[i - 1] : null;
                 Tok nextTok = i + 1 < toks.Count ? toks[i + 1] : null;
+                if (t.IsP('('))
+                {
+                    int p = PrevSig(toks, i), q = NextSig(toks, i);
+                    subquery.Push(p >= 0 && (toks[p].Is("FROM") || toks[p].Is("JOIN")) && q < toks.Count && toks[q].Is("SELECT"));
+                }
+                else if (t.IsP(')') && subquery.Count > 0 && subquery.Pop())
+                {
+                    int q = NextSig(toks, i);
+                    if (q >= toks.Count || toks[q].Kind == Kind.Punct || IsClause(toks[q]))
+                    {
+                        sb.Append(") sq").Append(++aliases);
+                        continue;
+                    }
+                }
                 if (t.Kind == Kind.Param)
                     sb.Append('@').Append(t.Text.Substring(1));
                 else if (t.Is("SYSDATE") && !(prev != null && prev.IsP('.')) && !(nextTok != null && nextTok.IsP('(')))
@@ -193,6 +214,14 @@ namespace System.Data.OracleClient
                     q.WhereEnd = i;
             }
             return q;
+        }
+
+        private static bool IsClause(Tok t)
+        {
+            foreach (string w in new[] { "WHERE", "GROUP", "ORDER", "HAVING", "UNION", "MINUS", "EXCEPT", "INTERSECT",
+                                         "INNER", "LEFT", "RIGHT", "FULL", "CROSS", "JOIN", "ON" })
+                if (t.Is(w)) return true;
+            return false;
         }
 
         private static bool IsSetOp(Tok t)
