@@ -767,6 +767,25 @@ Public Class ReportParameters
         Formula
         RefObject
         Internal
+        ' The kinds the parameter controls and StatusProcessor name; none of them reaches a formula.
+        [String] = Database
+        System = Database
+        Report = Database
+        CrystalReportParameter = Database
+        user = Database
+        StringType = Database
+        ReportHeading = Database
+        [CStr] = Database
+        String_Type = Database
+        PromptOnly = Database
+        Expression = Database
+        Text = Database
+        SingleValue = Database
+        Misc = Database
+        CriteriaOnly = Database
+        Header = Database
+        Generic = Database
+        CoreDataType = Database
     End Enum
     Private slType As SortedList
     Public Property ParameterType(ByVal key As Object) As Types
@@ -819,7 +838,8 @@ Public Class ReportParameters
     End Property
     Default Overloads Property Item(ByVal key As Object, ByVal pType As Types) As Object
         Get
-            Return MyBase.Item(Trim(CStr(key)))
+            ' The entry itself, so that Parms(key, type).Value sets the value with its type.
+            Return New ReportParameter(Me, key, pType)
         End Get
         Set(ByVal Value As Object)
             Dim cKey As String = Trim(CStr(key))
@@ -827,6 +847,10 @@ Public Class ReportParameters
             slType(cKey) = pType
         End Set
     End Property
+    ''' <summary>Sets a value under its key as the one-argument indexer does (type Database).</summary>
+    Public Sub SetParameter(ByVal key As Object, ByVal Value As Object)
+        Me(key) = Value
+    End Sub
     Public Function isDatabaseType(ByVal key As Object) As Boolean
         ' Comparing Nothing with an enum value treats Nothing as 0, so isDatabaseType is True
         ' for a key that was never set.
@@ -850,4 +874,29 @@ Public Class ReportParameters
         End Set
     End Property
 
+End Class
+
+''' <summary>
+''' One entry of a ReportParameters, as its two-argument indexer hands it out: Value reads the
+''' entry's value and sets it with the entry's type.
+''' </summary>
+Public Class ReportParameter
+    Private mParms As ReportParameters
+    Private mKey As Object
+    Private mType As ReportParameters.Types
+
+    Public Sub New(ByVal parms As ReportParameters, ByVal key As Object, ByVal pType As ReportParameters.Types)
+        mParms = parms
+        mKey = key
+        mType = pType
+    End Sub
+
+    Public Property Value() As Object
+        Get
+            Return mParms(mKey)
+        End Get
+        Set(ByVal Value As Object)
+            mParms(mKey, mType) = Value
+        End Set
+    End Property
 End Class
