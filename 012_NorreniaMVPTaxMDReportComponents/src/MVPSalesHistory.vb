@@ -130,7 +130,7 @@ Public Class MVPSalesHistory
 
             ' ParentForm is Nothing until the control sits on a form, so this call needs the
             ' control hosted first. Load satisfies that.
-            conn = Me.ParentForm.FactoryCallback.DataConnection
+            conn = CObj(Me.ParentForm).FactoryCallback.DataConnection
             daSQL = New OracleDataAdapter(sXML, conn)
             ds = New DataSet
 

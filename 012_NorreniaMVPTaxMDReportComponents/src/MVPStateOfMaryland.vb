@@ -178,7 +178,7 @@ Partial Public Class MVPStateOfMaryland
         cmbMonth.SelectedIndex = System.DateTime.Today.Month - 1
         ' ParentForm is Nothing until the control sits on a form, so Load needs a hosting form
         ' that offers FactoryCallback.
-        Dim callBack As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim callBack As IReportFactory = CObj(Me.ParentForm).FactoryCallback
 
         Dim conn As OracleClient.OracleConnection = callBack.DataConnection
         ' DISTINCT gives one entry per year, and DESC puts the latest active tax year at index 0.

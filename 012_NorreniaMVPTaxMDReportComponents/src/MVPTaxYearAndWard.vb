@@ -22,7 +22,7 @@ Public Class MVPTaxYearAndWard
         Try
             ' Late-bound, so the host form must expose a cmbTaxYear combo. Without it the field
             ' stays Nothing and only the message appears.
-            cboTaxYearCombo = Me.ParentForm.cmbTaxYear
+            cboTaxYearCombo = CObj(Me.ParentForm).cmbTaxYear
             cboTaxYearCombo.Enabled = True
 
         Catch ex As Exception
@@ -56,7 +56,7 @@ Public Class MVPTaxYearAndWard
                 End If
 
                 mRP("pTaxYear") = cboTaxYearCombo.Text
-                mRP("PayableTaxYear", MVPTax.MD.ReportLib.ReportParameters.Types.Formula) = Me.ParentForm.getPayableTaxYearString
+                mRP("PayableTaxYear", MVPTax.MD.ReportLib.ReportParameters.Types.Formula) = CObj(Me.ParentForm).getPayableTaxYearString
                 mRP("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.Formula) = ""    ' user could add themselves
 
                 Return mRP

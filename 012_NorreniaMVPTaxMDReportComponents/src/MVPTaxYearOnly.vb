@@ -16,7 +16,7 @@ Public Class MVPTaxYearOnly
 
     Private Sub MVPTaxYearOnly_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            TaxYearCombo = Me.ParentForm.cmbTaxYear
+            TaxYearCombo = CObj(Me.ParentForm).cmbTaxYear
             TaxYearCombo.Enabled = True
         Catch
             ' no cmbTaxYear combo on form..

@@ -105,7 +105,7 @@ Public Class MVPValuationListing
 
 
         ' Late-bound: the host form must expose FactoryCallback, and there is no Try here.
-        Dim factory As MVPTax.MD.ReportLib.IReportFactory = Me.ParentForm.FactoryCallback
+        Dim factory As MVPTax.MD.ReportLib.IReportFactory = CObj(Me.ParentForm).FactoryCallback
         oConn = factory.DataConnection
 
         ' get tax years to populate drop down

@@ -2,7 +2,7 @@ Option Explicit On
 Imports Norrenia.MVPTax.MD.ReportLib
 Public Class MVPparamBadCheck
     Inherits System.Windows.Forms.UserControl
-    Implements Norrenia.MVPTax.MD.ReportLib.IMvpParameterComponent
+    Implements IMvpParameterComponent
 
     Private mRP As ReportParameters
     Protected cboTaxYearCombo As ComboBox

@@ -25,7 +25,7 @@ Public Class MVPparamDeductionListReport
         Try
             ' This is late-bound, so the host form must have a cmbTaxYear combo. If it does not, a
             ' message is shown and the field stays Nothing.
-            cboTaxYearCombo = Me.ParentForm.cmbTaxYear
+            cboTaxYearCombo = CObj(Me.ParentForm).cmbTaxYear
             cboTaxYearCombo.Enabled = True
         Catch
             MsgBox("It appears you have placed the MVPparamDeductionListReport.vb" & vbCrLf & _
@@ -70,7 +70,7 @@ Public Class MVPparamDeductionListReport
                 ' This copies pSortOrder, so it must stay after the line that sets it.
                 mRP("Grouping Order", 1) = mRP("pSortOrder")
                 mRP("pTaxYear") = cboTaxYearCombo.Text
-                mRP("PayableTaxYear", 1) = Me.ParentForm.getPayableTaxYearString
+                mRP("PayableTaxYear", 1) = CObj(Me.ParentForm).getPayableTaxYearString
                 ' A blank or space-only ward reads as All, e.g. "Deduction Type selected: Blind;
                 ' Ward:All; Sort Order: Deduction Type".
                 mRP("Criteria", 1) = "Deduction Type selected: " & mRP("pDeductionType") & "; Ward:" & _

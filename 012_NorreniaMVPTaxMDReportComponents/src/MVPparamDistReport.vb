@@ -5,7 +5,7 @@ Imports Norrenia.MVPTax.MD.ReportLib
 Imports System.Data.OracleClient
 
 Public Class MVPparamDistReport
-    Implements ReportLib.IMvpParameterComponent
+    Implements IMvpParameterComponent
 
     Public Sub New()
         MyBase.New()
@@ -43,7 +43,7 @@ Public Class MVPparamDistReport
             ' ParentForm must expose FactoryCallback as an IReportFactory. If it does not, or the
             ' query fails, the message box is shown and the property type, transaction and fund
             ' combos keep no selection, because their defaults are set inside this Try.
-            Dim factory As IReportFactory = CType(Me.ParentForm.FactoryCallback, IReportFactory)
+            Dim factory As IReportFactory = CType(CObj(Me.ParentForm).FactoryCallback, IReportFactory)
             Dim cn As OracleConnection = factory.DataConnection
             Dim sWardQuery As String = "select distinct mpropertynum1 from t_property"
             Dim wardDa As New OracleDataAdapter(sWardQuery, cn)
@@ -75,7 +75,7 @@ Public Class MVPparamDistReport
         End Try
 
         Try
-            Dim factory As IReportFactory = CType(Me.ParentForm.FactoryCallback, IReportFactory)
+            Dim factory As IReportFactory = CType(CObj(Me.ParentForm).FactoryCallback, IReportFactory)
             Dim cn As OracleConnection = factory.DataConnection
             Dim da As New OracleDataAdapter("select MTAXYEAR from T_CALENDAR order by MTAXYEAR", cn)
             Dim dt As New DataTable
@@ -100,14 +100,14 @@ Public Class MVPparamDistReport
 
 #Region " Implementation of IMvpParameter "
 
-    Public Function GetBase() As System.Windows.Forms.UserControl Implements ReportLib.IMvpParameterComponent.GetBase
+    Public Function GetBase() As System.Windows.Forms.UserControl Implements IMvpParameterComponent.GetBase
         Return Me
     End Function
 
     ''' <summary>
     ''' Returns empty because ReturnsSql is False, so the report uses Parameters instead.
     ''' </summary>
-    Public Function GetSql() As String Implements ReportLib.IMvpParameterComponent.GetSql
+    Public Function GetSql() As String Implements IMvpParameterComponent.GetSql
         Return ""
     End Function
 
@@ -146,7 +146,7 @@ Public Class MVPparamDistReport
         Return result
     End Function
 
-    Public Property Parameters() As ReportLib.ReportParameters Implements ReportLib.IMvpParameterComponent.Parameters
+    Public Property Parameters() As ReportLib.ReportParameters Implements IMvpParameterComponent.Parameters
         Get
             Try
                 ' A ReportParameters given through the setter is reused, and its items are
@@ -221,11 +221,11 @@ Public Class MVPparamDistReport
     End Property
     Dim rp As ReportParameters
 
-    Public Function ReturnsParameters() As Boolean Implements ReportLib.IMvpParameterComponent.ReturnsParameters
+    Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
         Return True
     End Function
 
-    Public Function ReturnsSql() As Boolean Implements ReportLib.IMvpParameterComponent.ReturnsSql
+    Public Function ReturnsSql() As Boolean Implements IMvpParameterComponent.ReturnsSql
         Return False
     End Function
 

@@ -46,7 +46,7 @@ Public Class MVPparamListingPropertySales
                 ' nine-digit value that starts with that year.
                 rp.Item("pEndTaxYear") = CLng(TaxYearCombo.Text & "99999")
                 rp.Item("pTaxYear") = CLng(TaxYearCombo.Text)
-                objOracleConnection = Me.ParentForm.FactoryCallback.DataConnection
+                objOracleConnection = CObj(Me.ParentForm).FactoryCallback.DataConnection
 
                 ' Reads only the calendar row for the year whose end date is 31 Dec 9999; pTaxYear
                 ' is a Long here, so only digits reach the SQL text.
@@ -89,7 +89,7 @@ Public Class MVPparamListingPropertySales
             ' ParentForm is called late-bound, so a parent without cmbTaxYear or FactoryCallback
             ' throws and lands in the Catch below. The parent's combo is disabled here and read
             ' again on each Parameters get.
-            TaxYearCombo = Me.ParentForm.cmbTaxYear
+            TaxYearCombo = CObj(Me.ParentForm).cmbTaxYear
             TaxYearCombo.Enabled = False
 
             'Setup Assessor combo
@@ -115,7 +115,7 @@ Public Class MVPparamListingPropertySales
         Dim objOracleConnection As OracleClient.OracleConnection
         Dim adapter As OracleClient.OracleDataAdapter
         Try
-            objOracleConnection = Me.ParentForm.FactoryCallback.DataConnection
+            objOracleConnection = CObj(Me.ParentForm).FactoryCallback.DataConnection
 
             ' In Oracle, != ' ' also drops NULL values, so the primary key below accepts every
             ' row; DISTINCT keeps them unique.
@@ -154,7 +154,7 @@ Public Class MVPparamListingPropertySales
         Dim objOracleConnection As OracleClient.OracleConnection
         Dim adapter As OracleClient.OracleDataAdapter
         Try
-            objOracleConnection = Me.ParentForm.FactoryCallback.DataConnection
+            objOracleConnection = CObj(Me.ParentForm).FactoryCallback.DataConnection
 
             adapter = New OracleClient.OracleDataAdapter("Select Distinct mLUC_Group From T_SDAT_REAL_TAXVALUES Where mLUC_Group != ' '  ", objOracleConnection)
             mDataSet = New DataSet

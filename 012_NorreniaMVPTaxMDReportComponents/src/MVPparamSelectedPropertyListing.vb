@@ -27,7 +27,7 @@ Public Class MVPparamSelectedPropertyListing
 
 
         'Code State 
-        Dim icrFactory As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim icrFactory As IReportFactory = CObj(Me.ParentForm).FactoryCallback
         Dim Conn As OracleConnection = icrFactory.DataConnection
         Dim sqlSel As String
         Dim ada As OracleDataAdapter
@@ -73,7 +73,7 @@ Public Class MVPparamSelectedPropertyListing
 
 
         'Land Group Use Code
-        Dim icrFactory1 As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim icrFactory1 As IReportFactory = CObj(Me.ParentForm).FactoryCallback
         Dim sqlSel1 As String
         sqlSel1 = "select mDescr, mTypeCode from t_systype where msystypeCategoryID = 1860 " & _
         " and  sysDate between mbegEffDate and mendEffDate" & _
@@ -96,7 +96,7 @@ Public Class MVPparamSelectedPropertyListing
         clbLandUseGroupCode.EndUpdate()
 
         'HomeOwner Code
-        Dim icrFactory2 As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim icrFactory2 As IReportFactory = CObj(Me.ParentForm).FactoryCallback
         Dim sqlSel2 As String
         sqlSel2 = "select mDescr, mTypeCode from t_systype where msystypeCategoryID = 3500 " & _
         " and  sysDate between mbegEffDate and mendEffDate" & _
@@ -114,7 +114,7 @@ Public Class MVPparamSelectedPropertyListing
 
         clbHomeOwnerCode.EndUpdate()
         'Street Direction      
-        Dim icrFactory3 As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim icrFactory3 As IReportFactory = CObj(Me.ParentForm).FactoryCallback
         Dim sqlSel3 As String
         sqlSel3 = "select mDescr from t_systype where msystypeCategoryID = 40 " & _
         " and  sysDate between mbegEffDate and mendEffDate "
@@ -135,7 +135,7 @@ Public Class MVPparamSelectedPropertyListing
 
         cmbStreetDirection.EndUpdate()
         'Street Suffix 
-        Dim icrFactory4 As IReportFactory = Me.ParentForm.FactoryCallback
+        Dim icrFactory4 As IReportFactory = CObj(Me.ParentForm).FactoryCallback
         Dim sqlSel4 As String
         sqlSel4 = "select mTypeCode from t_systype where msystypeCategoryID = 140 " & _
         " and  sysDate between mbegEffDate and mendEffDate order by mdescr"
@@ -398,7 +398,7 @@ Public Class MVPparamSelectedPropertyListing
                 Application.DoEvents()
                 Me.Cursor = Cursors.WaitCursor
 
-                Dim icrFactory5 As IReportFactory = Me.ParentForm.FactoryCallback
+                Dim icrFactory5 As IReportFactory = CObj(Me.ParentForm).FactoryCallback
                 Dim Conn5 As OracleConnection
                 Conn5 = icrFactory5.DataConnection
                 Dim sqlSel5 As String

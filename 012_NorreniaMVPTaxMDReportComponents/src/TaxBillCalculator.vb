@@ -553,7 +553,7 @@ Public Class TaxBillCalculator
   Private lSeconds As Long
   Private dSeconds As Double
 
-  Private InterfaceGetBillData As Interfaces.IMvpTaxBillSchedule
+  Private InterfaceGetBillData As IMvpTaxBillSchedule
 
   ' this was initially done as a hack not to mark the queue printed upon completion of tax bill calculations
   ' Subsequently, requirement said to: DO not mark NOT ASSESSED properties as PRINTED, so this usage is somewhat outdated or actually needed.
@@ -586,7 +586,7 @@ Public Class TaxBillCalculator
   ''' <param name="Engine">Incoming Calculation Engine Object to Drive Schedule Calculations</param>
   ''' <param name="CalculateBalanceDue">Boolean (default false) on whether to calculate and persist balance due for each Property</param>
   ''' <remarks></remarks>
-  Public Sub New(ByVal Connection As OracleClient.OracleConnection, ByRef Engine As Interfaces.IMvpTaxBillSchedule, Optional ByVal FieldCheck As Boolean = False, Optional ByVal CalculateBalanceDue As Boolean = False)
+  Public Sub New(ByVal Connection As OracleClient.OracleConnection, ByRef Engine As IMvpTaxBillSchedule, Optional ByVal FieldCheck As Boolean = False, Optional ByVal CalculateBalanceDue As Boolean = False)
 
     ' This must be set before the first command is built.
     Commands.Connection = Connection
