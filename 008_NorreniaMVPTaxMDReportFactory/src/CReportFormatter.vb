@@ -64,7 +64,7 @@ Public Class ReportFactory
             ' Type.GetType with a name that is not assembly-qualified searches only the calling
             ' assembly and mscorlib. It returns Nothing rather than throwing when the type is not
             ' found.
-            formParmsType = System.Type.GetType("Norrenia.MVPTax.Reports.ReportFactory.frmReportParameters")
+            formParmsType = System.Type.GetType("Norrenia.MVPTax.MD.ReportFactory.frmReportParameters")
         Else
             formParmsType = aParms
         End If
