@@ -1840,6 +1840,7 @@ fillPartyCaptionErr:
         getNotesInfo = False
         Dim oNote As New Note()
         oNote.objectId = Me.propertyId
+        oNote.objectType = msOBJECTNAME
         ' The collection is replaced only on success. On failure, the notes already held stay.
         If oNote.getInfo(iTaxyear, lErrNo, sErrDescr) Then
             mcolNote = oNote.colNote

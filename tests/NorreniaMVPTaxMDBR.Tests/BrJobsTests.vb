@@ -1,0 +1,91 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' Starts the database and sets up this year's tax calendar for real property (type 800):
+''' the calendar row and its assessment component (type 4) that dated saves look up.
+''' </summary>
+Public Class BrJobsFixture
+    Inherits DbFixture
+
+    Public Sub New()
+        MyBase.New()
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        exec(oConnection, "DELETE FROM T_CalendarComponent WHERE mcalendarComponentId = 910001")
+        exec(oConnection, "DELETE FROM T_Calendar WHERE mcalendarId = 910001")
+        exec(oConnection, "INSERT INTO T_Calendar VALUES (910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+             "year", Today.Year, "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_CalendarComponent VALUES (910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+             "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        oConnection.Close()
+    End Sub
+
+    Public Shared Sub exec(ByVal oConnection As OracleConnection, ByVal sSql As String, ParamArray aParams() As Object)
+        Dim oCommand As New OracleCommand(sSql, oConnection)
+        For i As Integer = 0 To UBound(aParams) Step 2
+            oCommand.Parameters.Add(New OracleParameter(CStr(aParams(i)), aParams(i + 1)))
+        Next
+        oCommand.ExecuteNonQuery()
+    End Sub
+End Class
+
+''' <summary>
+''' BR's jobs BR1-BR4 through BR's own classes, as a caller uses them, on the started database.
+''' </summary>
+Public Class BrJobsTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oRandom As New Random
+
+    Public Sub New()
+        ' BR and CS share one connection, as a caller links them.
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call (New MVPCalendar).EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>A new real property with its deeded owner and description.</summary>
+    Private Function newProperty(ByVal sOwner As String) As RealProperty
+        Dim oProp As New RealProperty
+        Dim colOwners As New Collection
+        oProp.propertyType = 800
+        oProp.propertyNumber = "T" & oRandom.Next(100000000, 999999999)
+        oProp.mapNumber = "M1"
+        oProp.propertyClass = 1
+        oProp.GroundRentFlag = "N"c
+        oProp.DelFlag = "N"c
+        Assert.True(oProp.storeDeededOwner(Now, 0, sOwner, colOwners, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        oProp.myDescription.legalDescription = "LOT 1 BLOCK 2"
+        oProp.myDescription.locCity = "BALTIMORE"
+        Return oProp
+    End Function
+
+    <Fact>
+    Public Sub BR1_RealProperty_SavedWithItsChildren_ReadsBack()
+        Dim oProp As RealProperty = newProperty("SMITH JOHN")
+        Dim oNote As New Note
+        oNote.objectType = "RealProperty"
+        oNote.noteText = "Corner lot"
+        oProp.colNote.Add(oNote)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(oProp.propertyId, oRead.propertyId)
+        Assert.Equal("SMITH JOHN", oRead.theDeededOwner.name)
+        Assert.Equal("LOT 1 BLOCK 2", oRead.myDescription.legalDescription)
+        Assert.Equal(1, oRead.colNote.Count)
+        Assert.Equal("Corner lot", CType(oRead.colNote(1), Note).noteText)
+    End Sub
+End Class
