@@ -1824,3 +1824,53 @@ INSERT INTO T_ClassTableMap (mClassName, mTableName, mIdColumnName) VALUES
   ('TransferToMultOwner', 'T_TransferToMultOwner', 'mTransferToMOID'),
   ('TransReconfigFlag', 'T_TransReconfigFlag', 'mTransReconfigFlagId')
 ON CONFLICT (mClassName) DO NOTHING;
+
+-- Party usage counts before a delete (Tran.countPartyIdInUnit / InSpaUnit / InTifDistrict /
+-- InLenderProfile: active rows naming the party).
+CREATE TABLE T_UNIT (
+  munitId numeric,
+  mpartyId numeric,
+  mbegTaxYear numeric,
+  mendTaxYear numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  muserId varchar,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp
+);
+
+CREATE TABLE T_SPECIALASSESSMENTUNIT (
+  mspecialAssessmentUnitId numeric,
+  mpartyId numeric,
+  mbegTaxYear numeric,
+  mendTaxYear numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  muserId varchar,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp
+);
+
+CREATE TABLE T_TIFDISTRICT (
+  mtifDistrictId numeric,
+  mpartyId numeric,
+  mbegTaxYear numeric,
+  mendTaxYear numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  muserId varchar,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp
+);
+
+CREATE TABLE T_LENDERPROFILE (
+  mlenderProfileId numeric,
+  mpartyId numeric,
+  mbegTaxYear numeric,
+  mendTaxYear numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  muserId varchar,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp
+);

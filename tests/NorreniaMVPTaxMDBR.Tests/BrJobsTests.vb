@@ -88,4 +88,37 @@ Public Class BrJobsTests
         Assert.Equal(1, oRead.colNote.Count)
         Assert.Equal("Corner lot", CType(oRead.colNote(1), Note).noteText)
     End Sub
+
+    ''' <summary>A new party with its name and address, saved.</summary>
+    Private Function newParty(ByVal sName As String) As Party
+        Dim oParty As New Party
+        Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.storeInfo(sName, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
+                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Return oParty
+    End Function
+
+    <Fact>
+    Public Sub BR2_Party_CreatedAndLinkedToAProperty_IsReadBackThroughTheProperty()
+        Dim sName As String = "DOE" & oRandom.Next(100000, 999999)
+        Dim oParty As Party = newParty(sName)
+        Dim oProp As RealProperty = newProperty(sName)
+        Dim oLink As New PartyProperty
+        oLink.theParty = oParty
+        oLink.partyType = 680
+        oProp.colPartyProperty.Add(oLink)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oRead.getAllPartyProperty(Now, TAXYEAR, 0, New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, oRead.colPartyProperty.Count)
+        Dim oReadLink As PartyProperty = CType(oRead.colPartyProperty(1), PartyProperty)
+        Assert.Equal(10001, oReadLink.partyType) ' the first owner (type 680) as the property numbers its owners
+        Assert.Equal(oParty.partyId, oReadLink.theParty.partyId)
+        Assert.Equal(sName, oReadLink.theParty.name)
+        Assert.Equal("BALTIMORE", oReadLink.theParty.city)
+    End Sub
 End Class
