@@ -4,6 +4,9 @@ Imports Norrenia.MVPTax.MD.BR
 Imports Norrenia.MVPTax.MD.CS
 Imports Xunit
 
+' The test classes each start the database (db/start.sh); they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Starts the database and sets up this year's tax calendar for real property (type 800):
 ''' the calendar row and its assessment component (type 4) that dated saves look up.
@@ -23,6 +26,20 @@ Public Class BrJobsFixture
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
         exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        ' The transfer parameters of the year with two conveyance fee bands: 0.5% up to 100,000.00,
+        ' then 1% plus 100.00.
+        For Each sTable As String In New String() {"T_TransferParameter", "T_ConveyanceFee", "T_PermissiveFee"}
+            exec(oConnection, "DELETE FROM " & sTable & " WHERE mTransParamID = 910001")
+        Next
+        exec(oConnection, "INSERT INTO T_TransferParameter (mTransParamID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mAutoConveyNo, mautoDeedNo, " &
+             "mAllowMailAddrChg, mautoInstNo, mtransferFee, mallowMultOwnTxfr, mallowTrfOnPending, muserId, meffStatus, mchangeTimeStamp, museCashiering) " &
+             "VALUES (910001, 200000000, 999999999, :beg, :end, 0, 0, 0, 0, 5, 1, 1, 'setup', 'A', :beg, 0)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
+             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910001, 200000000, 999999999, :beg, :end, 0, 100000, 0.5, 0, 910001, 'setup', 'A', :beg)",
+             "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
+             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910002, 200000000, 999999999, :beg, :end, 100000.01, 999999999, 1, 100, 910001, 'setup', 'A', :beg)",
+             "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
     End Sub
 
@@ -120,5 +137,51 @@ Public Class BrJobsTests
         Assert.Equal(oParty.partyId, oReadLink.theParty.partyId)
         Assert.Equal(sName, oReadLink.theParty.name)
         Assert.Equal("BALTIMORE", oReadLink.theParty.city)
+    End Sub
+
+    <Fact>
+    Public Sub BR3_Transfer_RecordedWithItsConveyanceFeeFromTheFeeBands_ReadsBack()
+        Dim oProp As RealProperty = newProperty("SELLER SAM")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oParameter As New TransferParameter
+        Assert.True(oParameter.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim vFee As Object = Nothing
+        Assert.True(oParameter.determineConveyanceFee(150000D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1600D, CDec(vFee))
+
+        Dim oTransfer As New TransferHistory
+        oTransfer.instrumentNumber = "D" & oRandom.Next(100000, 999999)
+        oTransfer.transferDate = Today
+        oTransfer.instrumentDate = Today
+        oTransfer.recordedDate = Today
+        oTransfer.salesAmount = 150000D
+        oTransfer.conveyanceFee = CDec(vFee)
+        oTransfer.SDAT = "N"c
+        oTransfer.ArmsLengthSale = "Y"c
+        oTransfer.ConveyanceType = "D"c
+        oTransfer.TitleHeldAs = "S"c
+        oTransfer.GroundRentOnly = "N"c
+        oTransfer.CalculateTaxUsing = "C"c
+        Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oFrom As New TransferFrom
+        oFrom.transferHistoryId = oTransfer.transferHistoryId
+        oFrom.propertyId = oProp.propertyId
+        oFrom.propertyNumber = oProp.propertyNumber
+        oFrom.deededOwner = "SELLER SAM"
+        Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oTo As New TransferTo
+        oTo.transferHistoryId = oTransfer.transferHistoryId
+        oTo.propertyNumber = oProp.propertyNumber
+        oTo.name = "BUYER BETTY"
+        Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New TransferHistory
+        Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
+        Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
+        Assert.Equal(1600D, oReadTransfer.conveyanceFee)
+        Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
+        Assert.Equal("BUYER BETTY", CType(oReadTransfer.theTransferTo(1), TransferTo).name)
     End Sub
 End Class
