@@ -40,6 +40,11 @@ Public Class BrJobsFixture
         exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
              "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910002, 200000000, 999999999, :beg, :end, 100000.01, 999999999, 1, 100, 910001, 'setup', 'A', :beg)",
              "beg", #1/1/2000#, "end", #12/31/9999#)
+        ' The party search's criterion: the party name, a text ("s") field.
+        exec(oConnection, "DELETE FROM T_SearchCriteria WHERE msearchCriteriaId = 910001")
+        exec(oConnection, "INSERT INTO T_SearchCriteria (msearchCriteriaId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, msearchType, mcriteriaTable, " &
+             "mcriteriaName, mcriteriaDescription, mcriteriaType, mcriteriaLength, muserId, meffStatus, mchangeTimeStamp) " &
+             "VALUES (910001, 200000000, 999999999, :beg, :end, 2, 'T_Party', 'mname', 'Party Name', 's', 60, 'setup', 'A', :beg)", "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
     End Sub
 
@@ -183,5 +188,30 @@ Public Class BrJobsTests
         Assert.Equal(1600D, oReadTransfer.conveyanceFee)
         Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
         Assert.Equal("BUYER BETTY", CType(oReadTransfer.theTransferTo(1), TransferTo).name)
+    End Sub
+
+    <Fact>
+    Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
+        Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
+        For Each sName As String In New String() {" ADAMS", " BAKER", " CLARK"}
+            newParty(sPrefix & sName)
+        Next
+
+        Dim oSearch As New SearchParty
+        Dim sCriteria(3, 0) As String
+        sCriteria(0, 0) = "T_Party"
+        sCriteria(1, 0) = "mname"
+        sCriteria(3, 0) = sPrefix & "*"
+        Dim sDisplay(,) As String = Nothing
+        Dim colResults As Collection = Nothing
+        Dim bMore As Boolean
+        Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(2, colResults.Count)
+        Assert.True(bMore)
+
+        Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(3, colResults.Count)
+        Assert.False(bMore)
+        Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
     End Sub
 End Class
