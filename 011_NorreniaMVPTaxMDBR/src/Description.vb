@@ -68,7 +68,7 @@ Public Class Description
             ' compares the cut value, so a longer value whose first 30 characters match the stored
             ' one does not set HasChanged.
             If Len(sNewValue) > 30 Then sNewValue = Mid(sNewValue, 1, 30)
-            If mColProperties("locCity ") <> sNewValue Then
+            If mColProperties("locCity") <> sNewValue Then
                 HasChanged = True
                 mColProperties("locCity") = sNewValue
             End If

@@ -60,14 +60,14 @@ Public Class LegalAction
 	' Define NEW Properties
 	Public Property [LegalActionId]() As Integer
 		Get
-			LegalActionId = mColProperties.Item("LegalActionId")
+			LegalActionId = mColProperties.Item("Id")
 		End Get
 		Set(ByVal Value As Integer)
 			' HasChanged is set only when the value actually differs, so assigning the current
 			' value again never marks the object dirty. Every setter below follows the same rule.
-			If mColProperties.Item("LegalActionId") <> Value Then
+			If mColProperties.Item("Id") <> Value Then
 				HasChanged = True
-				mColProperties.Item("LegalActionId") = Value
+				mColProperties.Item("Id") = Value
 			End If
 		End Set
 	End Property

@@ -311,6 +311,7 @@ ErrorHandler:
             .IsDeleted = False
             .HasChanged = False
         End With
+        unPackMe = True
 
         Exit Function
 

@@ -347,7 +347,6 @@ ErrorHandler:
         ElseIf Not Me.Item("misNew") And Me.Item("mhasChanged") Then
             Me.Item("mchangeTimeStamp") = dtBegEffDate
             Me.Item("muserId") = sUserID
-            Me.Item("meffStatus") = "A"
             If Not update(iTaxYear, lErrNo, sErrDescr) Then Exit Function
         ElseIf Me.Item("misNew") And Not Me.Item("misDeleted") Then
             Me.Item("mchangeTimeStamp") = dtBegEffDate
@@ -542,7 +541,7 @@ ErrorHandler:
             sErrDescr = "Missing mpercentOfOwnership value"
             Exit Function
         End If
-        Me.Item("mpercentOfOwnership") = sTagValue
+        Me.Item("mpercOfOwnership") = sTagValue
         If Not getTagValue(sMultipleOwner, "mnumerator", sTagValue, lErrNo, sErrDescr) Then
             lErrNo = -1
             sErrDescr = "Missing mnumerator value"

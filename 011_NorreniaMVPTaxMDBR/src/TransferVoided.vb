@@ -26,15 +26,15 @@ Public Class TransferVoided
         'Initialize the Properties/Values to the Collection
         InitializeProperty("id", 0, "mTransferVoidedId")
         ' Both dates default to dtNow until they are set or loaded.
-        InitializeProperty("recordedDate", dtNow, "mRecordedDate")
-        InitializeProperty("recordedUserId", "", "mRecordedUserId")
-        InitializeProperty("voidedDate", dtNow, "mVoidedDate")
-        InitializeProperty("voidedUserId", "", "mVoidedUserId")
-        InitializeProperty("instrumentNumber", "", "mInstrumentNumber")
-        InitializeProperty("propertyId", 0, "mPropertyId")
-        InitializeProperty("propertyNumber", "", "mPropertyNumber")
-        InitializeProperty("recordingInfoId", 0, "mRecordingInfoId")
-        InitializeProperty("propertyType", 0, "mPropertyType")
+        InitializeProperty("mRecordedDate", dtNow, "mRecordedDate")
+        InitializeProperty("mRecordedUserId", "", "mRecordedUserId")
+        InitializeProperty("mVoidedDate", dtNow, "mVoidedDate")
+        InitializeProperty("mVoidedUserId", "", "mVoidedUserId")
+        InitializeProperty("mInstrumentNumber", "", "mInstrumentNumber")
+        InitializeProperty("mPropertyId", 0, "mPropertyId")
+        InitializeProperty("mPropertyNumber", "", "mPropertyNumber")
+        InitializeProperty("mRecordingInfoId", 0, "mRecordingInfoId")
+        InitializeProperty("mPropertyType", 0, "mPropertyType")
 
     End Sub
 
