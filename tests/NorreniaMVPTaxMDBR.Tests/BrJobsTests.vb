@@ -1,0 +1,217 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+' The test classes each start the database (db/start.sh); they run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the database and sets up this year's tax calendar for real property (type 800):
+''' the calendar row and its assessment component (type 4) that dated saves look up.
+''' </summary>
+Public Class BrJobsFixture
+    Inherits DbFixture
+
+    Public Sub New()
+        MyBase.New()
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        exec(oConnection, "DELETE FROM T_CalendarComponent WHERE mcalendarComponentId = 910001")
+        exec(oConnection, "DELETE FROM T_Calendar WHERE mcalendarId = 910001")
+        exec(oConnection, "INSERT INTO T_Calendar VALUES (910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+             "year", Today.Year, "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_CalendarComponent VALUES (910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+             "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        ' The transfer parameters of the year with two conveyance fee bands: 0.5% up to 100,000.00,
+        ' then 1% plus 100.00.
+        For Each sTable As String In New String() {"T_TransferParameter", "T_ConveyanceFee", "T_PermissiveFee"}
+            exec(oConnection, "DELETE FROM " & sTable & " WHERE mTransParamID = 910001")
+        Next
+        exec(oConnection, "INSERT INTO T_TransferParameter (mTransParamID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mAutoConveyNo, mautoDeedNo, " &
+             "mAllowMailAddrChg, mautoInstNo, mtransferFee, mallowMultOwnTxfr, mallowTrfOnPending, muserId, meffStatus, mchangeTimeStamp, museCashiering) " &
+             "VALUES (910001, 200000000, 999999999, :beg, :end, 0, 0, 0, 0, 5, 1, 1, 'setup', 'A', :beg, 0)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
+             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910001, 200000000, 999999999, :beg, :end, 0, 100000, 0.5, 0, 910001, 'setup', 'A', :beg)",
+             "beg", #1/1/2000#, "end", #12/31/9999#)
+        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
+             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910002, 200000000, 999999999, :beg, :end, 100000.01, 999999999, 1, 100, 910001, 'setup', 'A', :beg)",
+             "beg", #1/1/2000#, "end", #12/31/9999#)
+        ' The party search's criterion: the party name, a text ("s") field.
+        exec(oConnection, "DELETE FROM T_SearchCriteria WHERE msearchCriteriaId = 910001")
+        exec(oConnection, "INSERT INTO T_SearchCriteria (msearchCriteriaId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, msearchType, mcriteriaTable, " &
+             "mcriteriaName, mcriteriaDescription, mcriteriaType, mcriteriaLength, muserId, meffStatus, mchangeTimeStamp) " &
+             "VALUES (910001, 200000000, 999999999, :beg, :end, 2, 'T_Party', 'mname', 'Party Name', 's', 60, 'setup', 'A', :beg)", "beg", #1/1/2000#, "end", #12/31/9999#)
+        oConnection.Close()
+    End Sub
+
+    Public Shared Sub exec(ByVal oConnection As OracleConnection, ByVal sSql As String, ParamArray aParams() As Object)
+        Dim oCommand As New OracleCommand(sSql, oConnection)
+        For i As Integer = 0 To UBound(aParams) Step 2
+            oCommand.Parameters.Add(New OracleParameter(CStr(aParams(i)), aParams(i + 1)))
+        Next
+        oCommand.ExecuteNonQuery()
+    End Sub
+End Class
+
+''' <summary>
+''' BR's jobs BR1-BR4 through BR's own classes, as a caller uses them, on the started database.
+''' </summary>
+Public Class BrJobsTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oRandom As New Random
+
+    Public Sub New()
+        ' BR and CS share one connection, as a caller links them.
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call (New MVPCalendar).EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>A new real property with its deeded owner and description.</summary>
+    Private Function newProperty(ByVal sOwner As String) As RealProperty
+        Dim oProp As New RealProperty
+        Dim colOwners As New Collection
+        oProp.propertyType = 800
+        oProp.propertyNumber = "T" & oRandom.Next(100000000, 999999999)
+        oProp.mapNumber = "M1"
+        oProp.propertyClass = 1
+        oProp.GroundRentFlag = "N"c
+        oProp.DelFlag = "N"c
+        Assert.True(oProp.storeDeededOwner(Now, 0, sOwner, colOwners, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        oProp.myDescription.legalDescription = "LOT 1 BLOCK 2"
+        oProp.myDescription.locCity = "BALTIMORE"
+        Return oProp
+    End Function
+
+    <Fact>
+    Public Sub BR1_RealProperty_SavedWithItsChildren_ReadsBack()
+        Dim oProp As RealProperty = newProperty("SMITH JOHN")
+        Dim oNote As New Note
+        oNote.objectType = "RealProperty"
+        oNote.noteText = "Corner lot"
+        oProp.colNote.Add(oNote)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(oProp.propertyId, oRead.propertyId)
+        Assert.Equal("SMITH JOHN", oRead.theDeededOwner.name)
+        Assert.Equal("LOT 1 BLOCK 2", oRead.myDescription.legalDescription)
+        Assert.Equal(1, oRead.colNote.Count)
+        Assert.Equal("Corner lot", CType(oRead.colNote(1), Note).noteText)
+    End Sub
+
+    ''' <summary>A new party with its name and address, saved.</summary>
+    Private Function newParty(ByVal sName As String) As Party
+        Dim oParty As New Party
+        Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.storeInfo(sName, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
+                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Return oParty
+    End Function
+
+    <Fact>
+    Public Sub BR2_Party_CreatedAndLinkedToAProperty_IsReadBackThroughTheProperty()
+        Dim sName As String = "DOE" & oRandom.Next(100000, 999999)
+        Dim oParty As Party = newParty(sName)
+        Dim oProp As RealProperty = newProperty(sName)
+        Dim oLink As New PartyProperty
+        oLink.theParty = oParty
+        oLink.partyType = 680
+        oProp.colPartyProperty.Add(oLink)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oRead.getAllPartyProperty(Now, TAXYEAR, 0, New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, oRead.colPartyProperty.Count)
+        Dim oReadLink As PartyProperty = CType(oRead.colPartyProperty(1), PartyProperty)
+        Assert.Equal(10001, oReadLink.partyType) ' the first owner (type 680) as the property numbers its owners
+        Assert.Equal(oParty.partyId, oReadLink.theParty.partyId)
+        Assert.Equal(sName, oReadLink.theParty.name)
+        Assert.Equal("BALTIMORE", oReadLink.theParty.city)
+    End Sub
+
+    <Fact>
+    Public Sub BR3_Transfer_RecordedWithItsConveyanceFeeFromTheFeeBands_ReadsBack()
+        Dim oProp As RealProperty = newProperty("SELLER SAM")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oParameter As New TransferParameter
+        Assert.True(oParameter.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim vFee As Object = Nothing
+        Assert.True(oParameter.determineConveyanceFee(150000D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1600D, CDec(vFee))
+
+        Dim oTransfer As New TransferHistory
+        oTransfer.instrumentNumber = "D" & oRandom.Next(100000, 999999)
+        oTransfer.transferDate = Today
+        oTransfer.instrumentDate = Today
+        oTransfer.recordedDate = Today
+        oTransfer.salesAmount = 150000D
+        oTransfer.conveyanceFee = CDec(vFee)
+        oTransfer.SDAT = "N"c
+        oTransfer.ArmsLengthSale = "Y"c
+        oTransfer.ConveyanceType = "D"c
+        oTransfer.TitleHeldAs = "S"c
+        oTransfer.GroundRentOnly = "N"c
+        oTransfer.CalculateTaxUsing = "C"c
+        Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oFrom As New TransferFrom
+        oFrom.transferHistoryId = oTransfer.transferHistoryId
+        oFrom.propertyId = oProp.propertyId
+        oFrom.propertyNumber = oProp.propertyNumber
+        oFrom.deededOwner = "SELLER SAM"
+        Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oTo As New TransferTo
+        oTo.transferHistoryId = oTransfer.transferHistoryId
+        oTo.propertyNumber = oProp.propertyNumber
+        oTo.name = "BUYER BETTY"
+        Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New TransferHistory
+        Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
+        Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
+        Assert.Equal(1600D, oReadTransfer.conveyanceFee)
+        Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
+        Assert.Equal("BUYER BETTY", CType(oReadTransfer.theTransferTo(1), TransferTo).name)
+    End Sub
+
+    <Fact>
+    Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
+        Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
+        For Each sName As String In New String() {" ADAMS", " BAKER", " CLARK"}
+            newParty(sPrefix & sName)
+        Next
+
+        Dim oSearch As New SearchParty
+        Dim sCriteria(3, 0) As String
+        sCriteria(0, 0) = "T_Party"
+        sCriteria(1, 0) = "mname"
+        sCriteria(3, 0) = sPrefix & "*"
+        Dim sDisplay(,) As String = Nothing
+        Dim colResults As Collection = Nothing
+        Dim bMore As Boolean
+        Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(2, colResults.Count)
+        Assert.True(bMore)
+
+        Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(3, colResults.Count)
+        Assert.False(bMore)
+        Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+    End Sub
+End Class
