@@ -37,7 +37,8 @@ RETURNS timestamp(0) LANGUAGE sql STABLE AS $$
     SELECT statement_timestamp()::timestamp(0);
 $$;
 
--- UCase of an ODBC "{ fn UCase(...) }" escape (006 Tran.3.vb:42), whose braces the stand-in drops.
+-- UCase of an ODBC "{ fn UCase(...) }" escape (006 Tran.3.vb:42), whose braces the stand-in drops,
+-- and of BasBr.buildSQLConstruct's case-insensitive search criteria (gsUCASE).
 CREATE OR REPLACE FUNCTION public.ucase(str text)
 RETURNS text LANGUAGE sql IMMUTABLE AS $$
     SELECT upper(str);

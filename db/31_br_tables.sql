@@ -1874,9 +1874,3 @@ CREATE TABLE T_LENDERPROFILE (
   meffStatus varchar,
   mchangeTimeStamp timestamp
 );
-
--- BasBr.buildSQLConstruct wraps a field of a case-insensitive search in Ucase(...) (gsUCASE):
--- the schema's upper-casing function.
-CREATE FUNCTION ucase(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
-    SELECT upper(s);
-$$;
