@@ -334,6 +334,8 @@ Found_error:
             oAttribute.attributeName = CStr(colDBNames.Item(sKey))
             oAttribute.attributeValue = colProperties.Item(sKey)
             oAttribute.attributeType = VarType(oAttribute.attributeValue)
+            ' A one-letter code (Char) is text in its column.
+            If oAttribute.attributeType = VariantType.Char Then oAttribute.attributeType = VariantType.String
             oAttribute.isPersistable = colDBNames.Contains(sKey) And Not oAttribute.attributeValue Is Nothing
             vAttributes.Add(oAttribute)
         Next

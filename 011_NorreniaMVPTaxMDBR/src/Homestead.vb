@@ -25,7 +25,7 @@ Public Class Homestead
         MyBase.InitializeProperty("YearEnrolled", dtNow.Year, "myearEnrolled")
         MyBase.InitializeProperty("HSLand", 0, "mhsLand")
         MyBase.InitializeProperty("HSBuilding", 0, "mhsBuilding")
-        MyBase.InitializeProperty("mfsIndicator", "N", "mfsIndicator")
+        MyBase.InitializeProperty("FSIndicator", "N", "mfsIndicator")
         MyBase.InitializeProperty("FSTotal", 0, "mfsTotal")
         MyBase.InitializeProperty("ApplicationType", 0, "mapplicationType")
         MyBase.InitializeProperty("StatusCode", 0, "mstatusCd")

@@ -70,11 +70,11 @@ Public Class MAttribute
                 FormatAttribute = convertStrToLng(mvAttributeValue)
             Case 5
                 FormatAttribute = convertStrToDbl(mvAttributeValue)
-            Case 14
+            Case 14, 6
                 FormatAttribute = convertStrToCur(mvAttributeValue)
             Case 7
                 FormatAttribute = convertStrToDate(mvAttributeValue)
-            Case 8
+            Case 8, 9
                 FormatAttribute = CStr(mvAttributeValue)
             Case Else
                 FormatAttribute = Nothing
@@ -97,7 +97,7 @@ Public Class MAttribute
                 ValidateAttribute = convertStrToLng(vAttributeValue)
             Case 5
                 ValidateAttribute = convertStrToDbl(vAttributeValue)
-            Case 14
+            Case 14, 6
                 ValidateAttribute = convertStrToCur(vAttributeValue)
             Case 7
                 ValidateAttribute = convertStrToDate(vAttributeValue)

@@ -38,6 +38,7 @@ Partial Public Class SDatNewConstruction
         ' key passed here is the one whose presence unPackme and the Load methods check.
         Me.InitializeProperty("id", 0, "msdatrealtaxvaluesid")
         Me.InitializeProperty("stateexemptclass_896", " ", "mstateexemptclass_896")
+        Me.InitializeProperty("countyexemptclass_880", " ", "mcountyexemptclass_880")
         Me.InitializeProperty("assessorcode_1094", " ", "massessorcode_1094")
         Me.InitializeProperty("lastactivitytype_1953_n", " ", "mlastactivitytype_1953_n")
         Me.InitializeProperty("lastactivitydate_1954", " ", "mlastactivitydate_1954")
@@ -100,15 +101,15 @@ Partial Public Class SDatNewConstruction
         Get
             ' The value is held as an Object and converted to Integer on every read. An entry
             ' holding a non-numeric string throws here rather than when it was stored.
-            sdatrealtaxvaluesid = mColProperties.Item("sdatrealtaxvaluesid")
+            sdatrealtaxvaluesid = mColProperties.Item("id")
         End Get
         Set(ByVal Value As Integer)
             ' HasChanged is raised only when the new value differs, so assigning the current value
             ' keeps a loaded record clean. Setters never clear the flag; only the load methods
             ' reset it.
-            If mColProperties.Item("sdatrealtaxvaluesid") <> Value Then
+            If mColProperties.Item("id") <> Value Then
                 Me.HasChanged = True
-                mColProperties.Item("sdatrealtaxvaluesid") = Value
+                mColProperties.Item("id") = Value
             End If
 
         End Set

@@ -82,6 +82,22 @@ Public Class SDat_Real_ARValues
         Call InitializeProperty("currentcntyassmtcr_1359", 0, "mcurrentcntyassmtcr_1359")
         Call InitializeProperty("stateassessmentcr_1666", 0, "mstateassessmentcr_1666")
         Call InitializeProperty("countyassessmentcr_1675", 0, "mcountyassessmentcr_1675")
+        Call InitializeProperty("bfcv_land", 0, "mbfcv_land")
+        Call InitializeProperty("bfcv_impr", 0, "mbfcv_impr")
+        Call InitializeProperty("bfcv_land_ex", 0, "mbfcv_land_ex")
+        Call InitializeProperty("bfcv_impr_ex", 0, "mbfcv_impr_ex")
+        Call InitializeProperty("countyexemptclass_880", " ", "mcountyexemptclass_880")
+        Call InitializeProperty("countyexemptassmt_883", 0, "mcountyexemptassmt_883")
+        Call InitializeProperty("stateexemptclass_896", " ", "mstateexemptclass_896")
+        Call InitializeProperty("stateassessment_1648", 0, "mstateassessment_1648")
+        Call InitializeProperty("countyassessment_1639", 0, "mcountyassessment_1639")
+        Call InitializeProperty("stateexemptassmt_899", 0, "mstateexemptassmt_899")
+        Call InitializeProperty("assessorcode_1094", " ", "massessorcode_1094")
+        Call InitializeProperty("totalassessment_1107", 0, "mtotalassessment_1107")
+        Call InitializeProperty("extractseqno_1944", 0, "mextractseqno_1944")
+        Call InitializeProperty("extractreportno_1950", 0, "mextractreportno_1950")
+        Call InitializeProperty("lastactivitytype_1953_n", " ", "mlastactivitytype_1953_n")
+        Call InitializeProperty("lastactivitydate_1954", " ", "mlastactivitydate_1954")
     End Sub
 
     Public Property OverrideState() As String
@@ -111,12 +127,12 @@ Public Class SDat_Real_ARValues
     End Property
     Public Property sdatrealtaxvaluesid() As Integer
         Get
-            sdatrealtaxvaluesid = mColProperties.Item("sdatrealtaxvaluesid")
+            sdatrealtaxvaluesid = mColProperties.Item("id")
         End Get
         Set(ByVal Value As Integer)
-            If mColProperties.Item("sdatrealtaxvaluesid") <> Value Then
+            If mColProperties.Item("id") <> Value Then
                 HasChanged = True
-                mColProperties.Item("sdatrealtaxvaluesid") = Value
+                mColProperties.Item("id") = Value
             End If
         End Set
     End Property

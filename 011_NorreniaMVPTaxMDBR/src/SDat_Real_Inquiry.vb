@@ -158,15 +158,15 @@ Public Class SDat_Real_Inquiry
     End Property
     Public Property sdatrealinquiryid() As Integer
         Get
-            sdatrealinquiryid = mColProperties.Item("sdatrealinquiryid")
+            sdatrealinquiryid = mColProperties.Item("id")
         End Get
         Set(ByVal Value As Integer)
             ' Assigning the value already held leaves HasChanged untouched. The collection holds
             ' Object, so this comparison is late-bound. HasChanged is only ever raised in the
             ' setters. unPackme and LoadNewInCollection are what clear it.
-            If mColProperties.Item("sdatrealinquiryid") <> Value Then
+            If mColProperties.Item("id") <> Value Then
                 HasChanged = True
-                mColProperties.Item("sdatrealinquiryid") = Value
+                mColProperties.Item("id") = Value
             End If
         End Set
     End Property

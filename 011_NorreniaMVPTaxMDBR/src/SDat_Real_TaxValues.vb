@@ -74,6 +74,18 @@ Public Sub New()
     InitializeProperty("countyassessmentcr_1675", 0, "mcountyassessmentcr_1675")
     InitializeProperty("circuitbreakerassmt_1143", 0, "mcircuitbreakerassmt_1143")
     InitializeProperty("curr_taxbase", 0, "mcurr_taxbase")
+    InitializeProperty("countyexemptclass_880", " ", "mcountyexemptclass_880")
+    InitializeProperty("countyexemptassmt_883", 0, "mcountyexemptassmt_883")
+    InitializeProperty("stateexemptclass_896", " ", "mstateexemptclass_896")
+    InitializeProperty("stateassessment_1648", 0, "mstateassessment_1648")
+    InitializeProperty("countyassessment_1639", 0, "mcountyassessment_1639")
+    InitializeProperty("stateexemptassmt_899", 0, "mstateexemptassmt_899")
+    InitializeProperty("assessorcode_1094", " ", "massessorcode_1094")
+    InitializeProperty("totalassessment_1107", 0, "mtotalassessment_1107")
+    InitializeProperty("extractseqno_1944", 0, "mextractseqno_1944")
+    InitializeProperty("extractreportno_1950", 0, "mextractreportno_1950")
+    InitializeProperty("lastactivitytype_1953_n", " ", "mlastactivitytype_1953_n")
+    InitializeProperty("lastactivitydate_1954", " ", "mlastactivitydate_1954")
 
     ' Critical_Audit starts False on every new object. Only the assmt_change_report and
     ' exempt_state_code setters raise it.
@@ -197,12 +209,12 @@ End Sub
 
     Public Property sdatrealtaxvaluesid() As Int32
         Get
-            sdatrealtaxvaluesid = mColProperties.Item("sdatrealtaxvaluesid")
+            sdatrealtaxvaluesid = mColProperties.Item("id")
         End Get
         Set(ByVal Value As Int32)
-            If mColProperties.Item("sdatrealtaxvaluesid") <> Value Then
+            If mColProperties.Item("id") <> Value Then
                 HasChanged = True
-                mColProperties.Item("sdatrealtaxvaluesid") = Value
+                mColProperties.Item("id") = Value
             End If
         End Set
     End Property

@@ -627,7 +627,7 @@ Public Class SysTypeCategory1 : Inherits Base
         Call Me.InitializeProperty("SysTypeCategory", "", "mSysTypeCategory")
         Call Me.InitializeProperty("Description", "", "mdescr")
         Call Me.InitializeProperty("Required", 0, "mrequired")
-        Call Me.InitializeProperty("Userid", "", "mserId")
+        Call Me.InitializeProperty("Userid", "", "muserId")
         Call Me.InitializeProperty("Col1Label", "", "mcol1Label")
         Call Me.InitializeProperty("Col1Category", 0, "mcolCategory")
         Call Me.InitializeProperty("Col1Format", "", "mcol1Format")

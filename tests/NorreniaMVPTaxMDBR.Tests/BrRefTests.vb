@@ -1,0 +1,228 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports System.Threading
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' BR's jobs BR8-BR10 (credits, the state assessment import, reference tables) and the rules they
+''' rest on, through BR's own classes as a caller uses them, on the started database.
+''' </summary>
+Public Class BrRefTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oCalendar As New MVPCalendar
+    Private ReadOnly oRandom As New Random
+
+    Public Sub New()
+        ' BR and CS share one connection, as a caller links them.
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call oCalendar.EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
+    ''' holding it.</summary>
+    Private Sub RunWithin(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    Private Function effTaxYear() As Integer
+        Dim iEffTaxYear As Integer
+        Assert.True(oCalendar.effTaxYearByTaxYear(TAXYEAR, iEffTaxYear, lErrNo, sErrDescr), sErrDescr)
+        Return iEffTaxYear
+    End Function
+
+    <Fact>
+    Public Sub BR8_HomesteadAndCityAbatement_SavedForAProperty_ReadBackByItsNumber()
+        RunWithin(Sub()
+                      ' A property with its deeded owner and description, as a caller makes one.
+                      Dim oProp As New RealProperty
+                      oProp.propertyType = 800
+                      oProp.propertyNumber = "H" & oRandom.Next(100000000, 999999999)
+                      oProp.mapNumber = "M1"
+                      oProp.propertyClass = 1
+                      oProp.GroundRentFlag = "N"c
+                      oProp.DelFlag = "N"c
+                      Assert.True(oProp.storeDeededOwner(Now, 0, "OWNER ONE", New Collection, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      oProp.myDescription.legalDescription = "LOT 1"
+                      Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim oHomestead As New Homestead
+                      oHomestead.PropertyId = oProp.propertyId
+                      oHomestead.FSIndicator = "Y"c
+                      oHomestead.HSLand = 1200D
+                      oHomestead.YearEnrolled = TAXYEAR - 1
+                      Assert.True(oHomestead.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim oAbatement As New CityAbatement
+                      oAbatement.PropertyId = oProp.propertyId
+                      oAbatement.YearEnrolled = TAXYEAR
+                      Assert.True(oAbatement.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim dt As DataTable = Nothing
+                      Dim oRead As New Homestead
+                      Assert.True(oRead.getInfo(oProp.propertyNumber, effTaxYear(), dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(1, dt.Rows.Count)
+                      Assert.Equal(oHomestead.HomesteadId, oRead.HomesteadId)
+                      Assert.Equal("Y"c, oRead.FSIndicator)
+                      Assert.Equal(1200D, oRead.HSLand)
+                      Assert.Equal(TAXYEAR - 1, oRead.YearEnrolled)
+
+                      dt = Nothing
+                      Dim oReadAbatement As New CityAbatement
+                      Assert.True(oReadAbatement.getInfo(oProp.propertyNumber, effTaxYear(), dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(1, dt.Rows.Count)
+                      Assert.Equal(TAXYEAR, CInt(dt.Rows(0)("MYEARENROLLED")))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BR9_SdatTaxValues_ImportedThenChanged_AreReadBackAndThroughPkRpmHistory()
+        RunWithin(Sub()
+                      Dim iPropertyId As Integer = oRandom.Next(100000000, 999999999)
+                      ' The import's rows have the table's columns: an empty read gives their shape.
+                      Dim dtFeed As DataTable = Nothing
+                      Assert.True((New SDat_Real_TaxValues).getInfo(iPropertyId, TAXYEAR, Now, dtFeed, lErrNo, sErrDescr), sErrDescr)
+                      Dim oRow As DataRow = dtFeed.NewRow()
+                      oRow("MPROPERTYID") = iPropertyId
+                      oRow("MTAXYEAR") = TAXYEAR
+                      oRow("MINPUTSOURCE") = 1
+                      oRow("MHOME_INDICATOR") = "H"
+                      oRow("MEXEMPT_STATE_CODE") = "E1"
+                      oRow("MLANDUSE_CODE") = "12"
+                      oRow("MBFCV_LAND") = 1000
+                      oRow("MCOUNTYEXEMPTCLASS_880") = "C1"
+                      oRow("MTOTALASSESSMENT_1107") = 5000
+
+                      Dim oNew As New SDat_Real_TaxValues
+                      Assert.True(oNew.LoadNewInCollection(oNew, oRow))
+                      Assert.True(oNew.Persist(oTranConnect, TAXYEAR, Now, "import", lErrNo, sErrDescr), sErrDescr)
+
+                      ' The next feed changes the land value: the loaded record takes it and saves a new row.
+                      Thread.Sleep(1100)
+                      Dim oRead As New SDat_Real_TaxValues
+                      Dim dt As DataTable = Nothing
+                      Assert.True(oRead.getInfo(iPropertyId, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(oNew.sdatrealtaxvaluesid, oRead.sdatrealtaxvaluesid)
+                      Assert.Equal("C1", oRead.countyexemptclass_880)
+                      Assert.Equal(5000, oRead.totalassessment_1107)
+                      oRow("MBFCV_LAND") = 2000
+                      Assert.True(oRead.updateData(oRow, Today))
+                      Assert.True(oRead.Persist(oTranConnect, TAXYEAR, Now, "import", lErrNo, sErrDescr), sErrDescr)
+
+                      Thread.Sleep(1100)
+                      Dim oChanged As New SDat_Real_TaxValues
+                      dt = Nothing
+                      Assert.True(oChanged.getInfo(iPropertyId, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(1, dt.Rows.Count)
+                      Assert.Equal(oNew.sdatrealtaxvaluesid, oChanged.sdatrealtaxvaluesid)
+                      Assert.Equal(2000, oChanged.bfcv_land)
+                      Assert.Equal("C1", oChanged.countyexemptclass_880)
+
+                      ' RpmHistory reads the imported values through PK_RPMHISTORY and writes its snapshot.
+                      Using oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+                          oConnection.Open()
+                          Dim oHistory As New RpmHistory(oConnection)
+                          Assert.Equal("H", oHistory.GetHomeIndicator(iPropertyId, TAXYEAR))
+                          Assert.Equal("E1", oHistory.GetExemptStateCode(iPropertyId, TAXYEAR))
+                          Assert.Equal("12", oHistory.GetLandUseCode(iPropertyId, TAXYEAR))
+                          oHistory.PropertyIdFrom = iPropertyId
+                          oHistory.PropertyIdTo = iPropertyId
+                          oHistory.HomeOwnerFrom = "N"
+                          oHistory.HomeOwnerTo = "H"
+                          oHistory.UserId = "import"
+                          Assert.True(oHistory.HasChanges())
+                          oHistory.Persist()
+                          Dim oCommand As New OracleCommand("SELECT mHomeOwnerTo FROM T_RpmHistory WHERE mPropertyIdTo = :id", oConnection)
+                          oCommand.Parameters.Add(New OracleParameter("id", iPropertyId))
+                          Assert.Equal("H", CStr(oCommand.ExecuteScalar()))
+                      End Using
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BR10_CountyParameter_SavedWithRefundInterestAndHomesteadIncome_ReadsBack()
+        RunWithin(Sub()
+                      Dim oCounty As New CountyParameter
+                      Dim sName As String = "COUNTY" & oRandom.Next(1000, 9999)
+                      Assert.True(oCounty.storeInfo(sName, 3, 1, 0, "##-###", "##-###", "###", 0, "AA-###", "CE-###", 0, 0, "MD", 0, "1.5", 0, 0, "2", 0, 0, 0, 60000.5D, 65, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oCounty.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim oRead As New CountyParameter
+                      Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+                      Dim sCountyName As String = "", sMask As String = "", s As String = ""
+                      Dim i As Integer, vRefundInterest As Object = Nothing, vOwnerPercTol As Object = Nothing, cMaxIncome As Decimal
+                      Assert.True(oRead.fillInfo(sCountyName, i, i, i, sMask, s, s, i, s, s, i, i, s, i, vRefundInterest, i, i, i, vOwnerPercTol, i, i, i, cMaxIncome, i, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(sName, sCountyName)
+                      Assert.Equal("1.5", CStr(vRefundInterest))
+                      Assert.Equal("2", CStr(vOwnerPercTol))
+                      Assert.Equal(60000.5D, cMaxIncome)
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SysType_LookupByCategory_FindsTheCodesIdAndDescription()
+        RunWithin(Sub()
+                      Dim iCategory As Integer = oRandom.Next(20000, 32000)
+                      Dim oType As New SysType
+                      Assert.True(oType.storeInfo("B", "Bravo", iCategory, 0, 2, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oType.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim oOther As New SysType
+                      Assert.True(oOther.storeInfo("A", "Alpha", iCategory, 0, 1, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oOther.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim oLookup As New SysType
+                      oLookup.sysTypeCategoryId = iCategory
+                      oLookup.typeCode = "B"
+                      Assert.Equal(oType.sysTypeId, oLookup.getTypeIdByCode(TAXYEAR, lErrNo, sErrDescr))
+                      Assert.Equal("Bravo", oLookup.getDescrByTypeCode(TAXYEAR, lErrNo, sErrDescr))
+                      oLookup.typeCode = "Z"
+                      Assert.Equal(0, oLookup.getTypeIdByCode(TAXYEAR, lErrNo, sErrDescr))
+                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Counter_NextValues_AreHandedOutInTurnAndMasked()
+        RunWithin(Sub()
+                      ' The refund document counter (system type 2444) is kept in the database.
+                      Using oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+                          oConnection.Open()
+                          BrJobsFixture.exec(oConnection, "DELETE FROM T_Counter WHERE msysType = 2444")
+                      End Using
+                      Dim oCounter As New Counter
+                      oCounter.createNew(2444, 500, "RF")
+                      Assert.True(oTranConnect.setContext(False, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oCounter.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim sNum As String = ""
+                      Assert.True((New Counter).getNextRefundDocumentNum(sNum, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal("RF500", sNum)
+                      Assert.True((New Counter).getNextRefundDocumentNum(sNum, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal("RF501", sNum)
+
+                      ' Other counters hand out their own value through the mask and move on by one.
+                      Dim oMasked As New Counter
+                      oMasked.createNew(1, 12345, "##-###")
+                      Dim sValue As String = ""
+                      Assert.True(oMasked.getNextCounterValueMasked(sValue, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal("12-345", sValue)
+                      Assert.Equal(12346, oMasked.counter)
+                  End Sub)
+    End Sub
+End Class
