@@ -913,17 +913,19 @@ CREATE TABLE T_PAYMENTFREEZE (
   msequencenumber numeric
 );
 
+-- Column order as RealProperty.updatePendingDelteTable's positional insert gives its values: id,
+-- begin and end dates, tax year, status, change time, user, requester, property, delete status.
 CREATE TABLE T_PENDINGDELETE (
-  mstatus numeric,
-  meffstatus varchar,
-  mbegeffdate timestamp,
-  mendeffdate timestamp,
-  mtaxyear numeric,
   mPendingDeleteId numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  mTaxYear numeric,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp,
+  muserId varchar,
   mRequester varchar,
   mPropertyId numeric,
-  muserId varchar,
-  mchangeTimeStamp timestamp
+  mStatus numeric
 );
 
 CREATE TABLE T_PERMISSIVEFEE (
@@ -1876,7 +1878,45 @@ CREATE TABLE T_LENDERPROFILE (
 );
 
 -- BasBr.buildSQLConstruct wraps a field of a case-insensitive search in Ucase(...) (gsUCASE):
--- the schema's upper-casing function.
+-- the schema's upper-casing function. A number has no case: it comes back as the number, to be
+-- compared with the number the criterion gives (search on T_TransferHistory.mtransferNumber).
 CREATE FUNCTION ucase(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
     SELECT upper(s);
 $$;
+
+CREATE FUNCTION ucase(n numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS $$
+    SELECT n;
+$$;
+
+-- The flags and record locks BR's property and party saves use through CS's Flag and Concurrent
+-- (Tran.insertFlag / getFlagByObjectId; Tran insert/get/deleteConcurrent). These are CS's tables:
+-- kept only if 20_cs*.sql has not made them.
+CREATE TABLE IF NOT EXISTS T_Flag (
+  mflagId numeric,
+  mbegTaxYear numeric,
+  mendTaxYear numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  mobjectType varchar,
+  mobjectId numeric,
+  mflagType numeric,
+  mnote varchar,
+  mflagState numeric,
+  mflagOrigin numeric,
+  muserRemovable numeric,
+  muserId varchar,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp
+);
+
+CREATE TABLE IF NOT EXISTS T_Concurrent (
+  mconcurrentId numeric,
+  mlockedTimeStamp timestamp,
+  mmachineId varchar,
+  muserId varchar,
+  mobjectType varchar,
+  mobjectId numeric,
+  mtaxYear numeric,
+  mlockType numeric,
+  mlockingFunction varchar
+);

@@ -238,6 +238,16 @@ ErrHnd:
                              Optional ByRef sErrDescr As String = "") As Boolean
 
         On Error GoTo ErrHnd
+        ' A new event of the property under the next free event id, written through persist.
+        If getNextAvailableEventID(meventID, lErrNo, sErrDescr) = False Then Exit Function
+        propertyId = lPropertyId
+        EffDate = dtEffDate
+        eventDate = dtEffDate
+        eventType = lEventType
+        taxYear = lTaxYear
+        UserId = sUserId
+        isUpdated = False
+        Return persist(lErrNo, sErrDescr)
 
 ErrHnd:
         If validateError(moErrorHandler, lErrNo, sErrDescr, "addEvent", msOBJECTNAME) Then
@@ -319,6 +329,7 @@ GoExit:
                                                                    asStatInfo, _
                                                                    lErrNo, _
                                                                    sErrDescr) = False Then GoTo GoExit
+                If addEvent(CInt(asStatInfo(0, 0)), dtEffDate, CInt(sEventArray(1, lIndex)), iTaxYear, sUserId, lErrNo, sErrDescr) = False Then GoTo GoExit
 
                 ' Option Strict is Off, so the string is compared as a number. A non-numeric entry
                 ' raises an error that is handled at ErrHnd.
@@ -396,8 +407,8 @@ GoExit:
     End Function
 
     ''' <summary>
-    ''' Reads columns 0 to 6 of one row as event id, property id, effective date, event date, tax
-    ''' year, event type and user id. processDate and isUpdated are not set here.
+    ''' Reads one row of getPropertyEventByEventIdPropertyIdAndTaxYear: event id, property id, user
+    ''' id, event type, event date, tax year and effective date. processDate and isUpdated are not set here.
     ''' </summary>
     Private Function unPack(ByRef oPropertyEvent As PropertyEvent, _
                   ByRef sData(,) As String, _
@@ -412,11 +423,11 @@ GoExit:
 
             .eventID = sData(0, iIndex)
             .propertyId = sData(1, iIndex)
-            .EffDate = sData(2, iIndex)
-            .eventDate = sData(3, iIndex)
-            .taxYear = sData(4, iIndex)
-            .eventType = sData(5, iIndex)
-            .UserId = sData(6, iIndex)
+            .EffDate = sData(7, iIndex)
+            .eventDate = sData(4, iIndex)
+            .taxYear = sData(5, iIndex)
+            .eventType = sData(3, iIndex)
+            .UserId = sData(2, iIndex)
 
         End With
 

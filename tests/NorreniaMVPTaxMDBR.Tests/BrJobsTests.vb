@@ -214,4 +214,72 @@ Public Class BrJobsTests
         Assert.False(bMore)
         Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
     End Sub
+
+    <Fact>
+    Public Sub BR1_ChangedPropertySaved_ClosesTheOldRowAndReadsTheNewOne()
+        Dim oProp As RealProperty = newProperty("JONES ANN")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        System.Threading.Thread.Sleep(1100) ' a later save: rows are dated to the second
+
+        Dim oEdit As New RealProperty
+        oEdit.propertyNumber = oProp.propertyNumber
+        Assert.True(oEdit.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        oEdit.mapNumber = "M2"
+        Assert.True(oEdit.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal("M2", oRead.mapNumber)
+        Assert.Equal(TAXYEAR * 100000 + 1, oRead.begTaxYear)
+        Dim dt As DataTable = oTranConnect.tran.getDataTable("Property", "SELECT mendTaxYear, mmapNumber FROM T_Property WHERE mpropertyId = " & oProp.propertyId & " ORDER BY mbegEffDate")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(TAXYEAR * 100000, CInt(dt.Rows(0)("mendTaxYear")))
+        Assert.Equal("M1", CStr(dt.Rows(0)("mmapNumber")))
+    End Sub
+
+    <Fact>
+    Public Sub BR1_PropertyQueuedForDeleteAndItsEvent_AreFoundAgain()
+        Dim oProp As RealProperty = newProperty("BROWN BOB")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.False(oProp.checkPendingDeleteTable(TAXYEAR))
+        Assert.True(oProp.updatePendingDelteTable(oTranConnect, oProp.propertyId, TAXYEAR, "tester"))
+        Assert.True(oProp.checkPendingDeleteTable(TAXYEAR))
+
+        Dim oEvent As New PropertyEvent
+        Assert.True(oEvent.addEvent(oProp.propertyId, Now, 7, TAXYEAR, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oRead As New PropertyEvent
+        oRead.eventID = oEvent.eventID
+        oRead.propertyId = oProp.propertyId
+        oRead.taxYear = TAXYEAR
+        Assert.True(oRead.getInfo(lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(7, oRead.eventType)
+    End Sub
+
+    <Fact>
+    Public Sub BR2_PartyHoldingAnOffice_IsCountedInUse()
+        Dim oParty As Party = newParty("TREASURER" & oRandom.Next(100000, 999999))
+        Dim lCount As Integer = -1
+        Assert.True(oParty.searchAttachedOfficeHolders(oParty.partyId, lCount, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(0, lCount)
+
+        Dim oHolder As New OfficeHolder
+        oHolder.theParty = oParty
+        oHolder.theCountyParameter = New CountyParameter
+        oHolder.officePartyType = 1
+        Assert.True(oHolder.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.searchAttachedOfficeHolders(oParty.partyId, lCount, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, lCount)
+    End Sub
+
+    <Fact>
+    Public Sub BR3_ConveyanceFee_TakesTheBandTheAmountFallsIn()
+        Dim oParameter As New TransferParameter
+        Assert.True(oParameter.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim vFee As Object = Nothing
+        Assert.True(oParameter.determineConveyanceFee(100000D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(500D, CDec(vFee))
+        Assert.True(oParameter.determineConveyanceFee(100000.01D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1100D, CDec(vFee))
+    End Sub
 End Class
