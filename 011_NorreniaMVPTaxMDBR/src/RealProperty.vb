@@ -2837,6 +2837,7 @@ persistUDFProperty_Error:
 
         For Each oHCDZoing As HCDZoing In mcolHCDZoning
             With oHCDZoing
+                .PropertyId = Me.propertyId
                 If Not .Persist(Me.moTranConnect, iTaxyear, dtEffDate, sUserId, lErrNo, sErrDescr) Then Exit Function
             End With
         Next oHCDZoing
@@ -4072,6 +4073,7 @@ CleanUp:
         Dim oRecordingInfo As RecordingInfo
         For Each oRecordingInfo In mcolRecordingInfo
             With oRecordingInfo
+                .theProperty = Me
                 If Not .persist(Me.moTranConnect, iTaxYear, dtEffDate, sUserId, lErrNo, sErrDescr) Then
                     GoTo CleanUp
                 End If

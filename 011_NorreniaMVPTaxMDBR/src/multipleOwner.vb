@@ -95,7 +95,7 @@ Public Class MultipleOwner
             addAttribute(.mprimaryOwner, "mprimaryOwner", 2, True, mcolAttributes)
             addAttribute(.mdisplayOrder, "mdisplayOrder", 2, True, mcolAttributes)
             addAttribute(.mpropertyId, "mpropertyId", 3, True, mcolAttributes)
-            addAttribute(.mpartyId, "mpartyId", 2, True, mcolAttributes)
+            addAttribute(.mpartyId, "mpartyId", 3, True, mcolAttributes)
             addAttribute(.mdeededOwnerId, "mdeededOwnerId", 3, True, mcolAttributes)
             addAttribute(.muserId, "muserId", 8, True, mcolAttributes)
             addAttribute(.meffStatus, "meffStatus", 8, True, mcolAttributes)

@@ -171,12 +171,14 @@ Public Class BrJobsTests
         Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
 
         Dim oFrom As New TransferFrom
+        oFrom.transferFromId = oRandom.Next()
         oFrom.transferHistoryId = oTransfer.transferHistoryId
         oFrom.propertyId = oProp.propertyId
         oFrom.propertyNumber = oProp.propertyNumber
         oFrom.deededOwner = "SELLER SAM"
         Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Dim oTo As New TransferTo
+        oTo.transferToId = oRandom.Next()
         oTo.transferHistoryId = oTransfer.transferHistoryId
         oTo.propertyNumber = oProp.propertyNumber
         oTo.name = "BUYER BETTY"
@@ -281,5 +283,26 @@ Public Class BrJobsTests
         Assert.Equal(500D, CDec(vFee))
         Assert.True(oParameter.determineConveyanceFee(100000.01D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
         Assert.Equal(1100D, CDec(vFee))
+    End Sub
+
+    <Fact>
+    Public Sub BR2_MultipleOwnerSavedWithTheProperty_IsReadBackAsXml()
+        Dim oParty As Party = newParty("CO OWNER" & oRandom.Next(100000, 999999))
+        Dim oProp As RealProperty = newProperty("CO OWNERS")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oOwner As New MultipleOwner
+        Assert.True(oOwner.createNew("mentryMethod = 1|mpercentOfOwnership = 50|mnumerator = 1|mdenominator = 2|mprimaryOwner = 1|mdisplayOrder = 1|mpropertyId = " &
+                                     oProp.propertyId & "|mpartyId = " & oParty.partyId & "|mdeededOwnerId = " & oProp.theDeededOwner.deededOwnerId, lErrNo, sErrDescr), sErrDescr)
+        oProp.colMultipleOwner.Add(oOwner)
+        System.Threading.Thread.Sleep(1100)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim colOwners As New Collection
+        Assert.True((New MultipleOwner).getAllMultipleOwnerByProperty(oProp, colOwners, TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, colOwners.Count)
+        Dim sXml As String = ""
+        Assert.True(CType(colOwners(1), MultipleOwner).getMultipleOwnerAsXML(sXml, lErrNo, sErrDescr), sErrDescr)
+        Assert.Contains("<mpartyId>" & oParty.partyId & "</mpartyId>", sXml)
+        Assert.Contains("<mpercentOfOwnership>50</mpercentOfOwnership>", sXml)
     End Sub
 End Class
