@@ -461,7 +461,7 @@ Public Class CalendarComponent
 
             ' The query uses only the date part of dtEffDate. The component types are then read as
             ' of the current timestamp.
-            If goTranconnect.tran.getCalendarComponentByComponentType(800, lComponentType, dtEffDate.Date, dtCurrentTimeStamp, saCalendarComponent, lErrno, sErrDescr) Then
+            If goTranconnect.tran.getCalendarComponentByComponentType(lPropertyType, lComponentType, dtEffDate.Date, dtCurrentTimeStamp, saCalendarComponent, lErrno, sErrDescr) Then
                 If Not unPack(saCalendarComponent, dtCurrentTimeStamp, lErrno, sErrDescr) Then
                     Exit Function
                 End If

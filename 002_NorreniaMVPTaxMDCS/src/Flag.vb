@@ -544,7 +544,7 @@ ErrorHandler:
 			Exit Function
 		End If
 
-        If Not goTranconnect.tran.getFlag(mflagId, iEffTaxYear, sData, lErrNo, sErrDescr) Then
+        If Not goTranconnect.tran.getFlag(mobjectId, iEffTaxYear, sData, lErrNo, sErrDescr) Then
 			Exit Function
 		End If
 
@@ -752,12 +752,12 @@ ErrorHandler:
 		unPackDates = False
 
 		For i = LBound(sData, 2) To UBound(sData, 2)
-			' At most one row is expected. A second row is treated as an error, and the method
-			' returns False.
-			If i > 0 Then GoTo ErrorHandler
+			' getFlag returns every flag of the object; the row of this flag gives the values.
+			If CInt(sData(0, i)) = mflagId Then
             sUserId = sData(12, i)
             sEffStatus = sData(13, i)
             dtChangeTimeStamp = sData(14, i)
+			End If
 		Next
 
 		unPackDates = True

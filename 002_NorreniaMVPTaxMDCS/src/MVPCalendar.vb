@@ -296,6 +296,8 @@ cleanUp:
   End Function
   Public Sub New()
     IsNew = True
+    ' The property type every calendar of this system has (see unpackMe).
+    propertyType = 800
   End Sub
   Public Function getInfo(ByVal sTaxYear As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
     'obtains Information associated with a specific Calendar @Calendar Boundary(Tax Year) 

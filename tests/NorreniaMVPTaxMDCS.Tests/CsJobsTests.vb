@@ -1,0 +1,285 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports System.IO
+Imports System.Threading
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' CS3-CS9 through the CS classes as a caller uses them: the tax calendar, flags, record locks,
+''' preferences, the application log and errors, customer info, interface control records and
+''' Soundex, and the security administration records.
+''' </summary>
+<Collection("CS")>
+Public Class CsJobsTests
+    Private lErrno As Integer
+    Private sErrDescr As String = ""
+    Private Const YEAR As Integer = 2091
+
+    Public Sub New()
+        ' The program starts with the security login info, which sets the DSN every call uses.
+        Assert.True(New SecuritySystem().getSecurityLoginInfo(lErrno, sErrDescr), sErrDescr)
+        Db.exec("DELETE FROM T_Calendar WHERE mcalendarId = 900091 OR mtaxYear = :y", "y", YEAR)
+        Db.exec("DELETE FROM T_CalendarComponent WHERE mcalendarId = 900091")
+        Db.exec("DELETE FROM T_Calendar WHERE mcalendarId = 900092")
+        Db.exec("DELETE FROM T_CalendarComponent WHERE mcalendarId = 900092")
+        Db.exec("DELETE FROM T_CalendarComponentType WHERE mcalendarComponentTypeId IN (2, 3)")
+        Db.exec("INSERT INTO T_Calendar VALUES (900092, :y, 'Tax year 2092', 'TY92', 'O', 801, :beg, :end, 'setup', 'A', :beg)",
+                "y", YEAR + 1, "beg", #1/1/2000#, "end", #12/31/9999#)
+        Db.exec("INSERT INTO T_CalendarComponent VALUES (900094, 900092, 4, 'Assessment', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+                "from", New Date(YEAR + 1, 1, 1), "to", New Date(YEAR + 1, 12, 31), "beg", #1/1/2000#, "end", #12/31/9999#)
+        Db.exec("INSERT INTO T_Calendar VALUES (900091, :y, 'Tax year 2091', 'TY91', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+                "y", YEAR, "beg", #1/1/2000#, "end", #12/31/9999#)
+        For Each iType As Integer In New Integer() {2, 3}
+            Db.exec("INSERT INTO T_CalendarComponentType VALUES (:t, :d, 1, :beg, :end, 'setup', 'A', :beg)",
+                    "t", iType, "d", "Due date " & iType, "beg", #1/1/2000#, "end", #12/31/9999#)
+            Db.exec("INSERT INTO T_CalendarComponent VALUES (:id, 900091, :t, 'Due', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+                    "id", 900090 + iType, "t", iType, "from", New Date(YEAR, iType * 4 - 1, 1), "to", New Date(YEAR, iType * 4 - 1, 28),
+                    "beg", #1/1/2000#, "end", #12/31/9999#)
+        Next
+    End Sub
+
+    ''' <summary>Saves the queued objects in one transaction, as the program's forms do.</summary>
+    Private Function save(ByVal iTaxYear As Integer, ByVal ParamArray aObjects() As Object) As Boolean
+        Dim oTran As New TranConnect
+        For Each o As Object In aObjects
+            oTran.colPersistObjects.Add(o)
+        Next
+        Return oTran.persistObjects(iTaxYear, , "tester", lErrno, sErrDescr)
+    End Function
+
+    <Fact>
+    Public Sub Calendar_GivesTheYearsDueDatesAndTaxYearCodes_AndSavesAChangeWithItsFlag()
+        Dim oCalendar As New MVPCalendar
+        Dim d1 As Date, d2 As Date, lCode As Integer, sYears(,) As String = Nothing
+
+        Db.RunWithin(Sub()
+                         Assert.True(oCalendar.obtainDueDates(YEAR, d1, d2, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oCalendar.getAllMyOpenInfoInArray(sYears, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal(New Date(YEAR, 7, 1), d1)
+        Assert.Equal(New Date(YEAR, 11, 1), d2)
+        Assert.Contains("TY91", Enumerable.Range(0, sYears.GetLength(1)).Select(Function(i) sYears(1, i)))
+        Assert.True(oCalendar.IsTaxYearOpen(YEAR))
+        Assert.True(oCalendar.effTaxYearByTaxYear(YEAR, lCode)) : Assert.Equal(209199999, lCode)
+        Assert.True(oCalendar.obtainBegTaxYearCreate(YEAR, lCode)) : Assert.Equal(209100000, lCode)
+        Assert.True(oCalendar.obtainBegTaxYearUpdate(209100000, YEAR, lCode)) : Assert.Equal(209100001, lCode)
+        Assert.True(oCalendar.obtainBegTaxYearUpdate(209000004, YEAR, lCode)) : Assert.Equal(209100000, lCode)
+        Assert.Equal(209399999, oCalendar.getEndTaxYearByDuration(YEAR, 2))
+
+        ' The tax year of a date comes from the calendars of the calendar's property type.
+        Dim iYear As Integer
+        Dim oOtherType As New MVPCalendar With {.propertyType = 801}
+        Db.RunWithin(Sub() Assert.True(oOtherType.getTaxYearByComponentTypeId(New Date(YEAR + 1, 5, 5), 4, iYear, lErrno, sErrDescr), sErrDescr))
+        Assert.Equal(YEAR + 1, iYear)
+
+        Dim oYear As New MVPCalendar
+        Db.RunWithin(Sub()
+                         Assert.True(oYear.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
+                         oYear.descr = "Tax year 2091 (revised)"
+                         Assert.True(oYear.createFlag(YEAR, 17, "closing", , , , lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(YEAR, oYear), sErrDescr)
+                     End Sub)
+
+        Assert.Equal({"Tax year 2091 A", "Tax year 2091 (revised) A"},
+                     Db.rows("SELECT mdescr || ' ' || meffStatus FROM T_Calendar WHERE mcalendarId = 900091 ORDER BY mbegEffDate"))
+        Assert.Equal(1L, Db.scalar("SELECT count(*) FROM T_Calendar WHERE mcalendarId = 900091 AND mendEffDate < now()"))
+        Assert.Equal({"17 closing"}, Db.rows("SELECT mflagType || ' ' || mnote FROM T_Flag WHERE mobjectId = 900091 AND meffStatus = 'A'"))
+    End Sub
+
+    <Fact>
+    Public Sub Flag_StoredThenRemoved()
+        Db.exec("DELETE FROM T_Flag WHERE mobjectId = 900500")
+        Dim oFlag As New Flag With {.objectId = 900500, .objectType = "Property"}
+        Db.RunWithin(Sub()
+                         Assert.True(oFlag.storeFlag(Today.Year, 9, "hold", , , 1, , lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(Today.Year, oFlag), sErrDescr)
+                     End Sub)
+
+        Dim oFlags As New Flag With {.objectId = 900500}
+        Db.RunWithin(Sub() Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr))
+        Assert.Equal("hold", CType(oFlags.colFlag("9"), Flag).Note)
+
+        ' Another user's change in between makes the removal a dirty read, which is refused.
+        Dim oOther As New Flag With {.objectId = 900500}
+        Db.RunWithin(Sub()
+                         Assert.True(oOther.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         Assert.True(CType(oOther.colFlag("9"), Flag).storeFlag(Today.Year, 9, "hold on", , , 1, , lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(Today.Year, oOther.colFlag("9")), sErrDescr)
+                         Assert.True(oFlags.removeFlag(9, lErrno, sErrDescr), sErrDescr)
+                         Assert.False(save(Today.Year, oFlags.colFlag("9")))
+                     End Sub)
+        Assert.Equal(-100000, lErrno)
+
+        lErrno = 0
+        Db.RunWithin(Sub()
+                         Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oFlags.removeFlag(9, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(Today.Year, oFlags.colFlag("9")), sErrDescr)
+                         Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal(0, oFlags.colFlag.Count)
+        Assert.Equal({"A", "A", "I"}, Db.rows("SELECT meffStatus FROM T_Flag WHERE mobjectId = 900500 ORDER BY mbegTaxYear"))
+    End Sub
+
+    <Fact>
+    Public Sub Lock_ASecondLockOnAHeldRecordIsRefusedAndNamesItsHolder_ReleaseFreesIt()
+        Db.exec("DELETE FROM T_Concurrent WHERE mobjectId = 900600")
+        Dim oMine As New Concurrent, oTheirs As New Concurrent
+        Dim iType As Integer, sHolders(,) As String = Nothing
+
+        Db.RunWithin(Sub()
+                         Assert.True(oMine.getLock("PC-1", "ANNA", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr), sErrDescr)
+                         Assert.False(oTheirs.getLock("PC-2", "BERT", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr))
+                     End Sub)
+        Assert.Equal("ANNA", sHolders(0, 0))
+        Assert.Equal("PC-1", sHolders(1, 0))
+        Dim oAll As New Concurrent
+        Db.RunWithin(Sub() Assert.True(oAll.getAllInfo(, lErrno, sErrDescr), sErrDescr))
+        Assert.Contains(oAll.colConcurrent.Cast(Of Concurrent)(), Function(o) o.objectId = 900600 AndAlso o.userId = "ANNA")
+
+        Db.RunWithin(Sub()
+                         Assert.True(oMine.releaseLock(lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.getLock("PC-2", "BERT", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.cancelLock(lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal(0L, Db.scalar("SELECT count(*) FROM T_Concurrent WHERE mobjectId = 900600"))
+    End Sub
+
+    <Fact>
+    Public Sub Preference_DefaultProfileAndAUsersSavedPreference()
+        Db.exec("DELETE FROM T_Preference WHERE muserProfileId IN (1011, 900700)")
+        Db.exec("INSERT INTO T_Preference VALUES (900701, '', 'frmDefault', 1, 0, 'setup', :ts, 0, 1011, 0, 0, 250)", "ts", #1/1/2000#)
+        Dim oDefault As New Preference
+        Db.RunWithin(Sub() Assert.True(oDefault.getDefaultInfo(lErrno, sErrDescr), sErrDescr))
+        Assert.Equal("frmDefault", oDefault.startUpFunction)
+        Assert.Equal(250, oDefault.findResultLimit)
+
+        Dim oMine As New Preference
+        oMine.theUserProfile.UserProfileId = 900700
+        Db.RunWithin(Sub()
+                         Assert.True(oMine.storePreference(YEAR, 1, 1, "frmSearch", True, 0, 100, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(YEAR, oMine), sErrDescr)
+                         Assert.True(oMine.storePreference(YEAR, 0, 1, "frmBilling", True, 0, 100, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(YEAR, oMine), sErrDescr)
+                     End Sub)
+        Dim oAgain As New Preference
+        oAgain.theUserProfile.UserProfileId = 900700
+        Db.RunWithin(Sub() Assert.True(oAgain.getInfoByUserProfileId(lErrno, sErrDescr), sErrDescr))
+        Assert.Equal("frmBilling", oAgain.startUpFunction)
+        Assert.Equal(YEAR, oAgain.myWorkingYear.taxYear)
+    End Sub
+
+    <Fact>
+    Public Sub AppLog_ErrorHandler_AndErrorLogFiles()
+        Dim oLog As New AppLog With {.errorNumber = 1614, .descr = "CS8 log entry", .userId = "tester", .machineId = "PC-8",
+                                     .object_Renamed = "Test", .Operation = "run", .action = "911", .timeStamp = Now, .IsNew = True}
+        Dim sData(,) As String = Nothing
+        Db.RunWithin(Sub()
+                         Assert.True(oLog.persist())
+                         Assert.True(oLog.getAllInfo(sData, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Contains("CS8 log entry", Enumerable.Range(0, sData.GetLength(1)).Select(Function(i) sData(4, i)))
+
+        ' An error code maps to its text in the ErrorCodes resource.
+        Dim oHandler As New ErrorHandler With {.errorNumber = 1614, .object_Renamed = "SecuritySystem", .operation = "login"}
+        Dim lCode As Integer, sText As String = ""
+        Assert.Equal(911, oHandler.validate(lCode, sText))
+        Assert.Equal(1614, lCode)
+        Assert.StartsWith("Invalid password.", sText)
+        Assert.EndsWith("Error occurred in SecuritySystem : login", sText)
+
+        Assert.True(ErrorLog.WriteException(New ApplicationException("CS8 trapped")))
+        Assert.Contains("<Message>CS8 trapped</Message>", File.ReadAllText(ErrorLog.msERRORLOGFILE))
+        Assert.True(ErrorLog.writeApplog("CS8 app log"))
+        Assert.Contains("CS8 app log", File.ReadAllText(ErrorLog.msAPPLOGFILE))
+    End Sub
+
+    <Fact>
+    Public Sub CustomerInfo_InterfaceControl_AndSoundex()
+        Db.exec("DELETE FROM T_CustomerInfo WHERE mcustomerInfoId = 900900")
+        Db.exec("INSERT INTO T_CustomerInfo VALUES (900900, 200000000, 999999999, :beg, :end, 24, 'Norrenia County', 'setup', 'A', :beg)",
+                "beg", #1/1/2000#, "end", #12/31/9999#)
+        Dim oCustomer As New CustomerInfo
+        Db.RunWithin(Sub() Assert.True(oCustomer.getInfo(YEAR, lErrno, sErrDescr), sErrDescr))
+        Assert.Equal("Norrenia County", oCustomer.customerDescr)
+        Assert.Equal(24, oCustomer.customerNumber)
+
+        ' A save of a changed record closes the previous dated row one second before the new one.
+        Dim oImport As New InterfaceControl With {.interfaceType = "SDAT", .fileName = "sdat.txt", .ioStep = "load", .ioStatus = "S"}
+        Db.RunWithin(Sub()
+                         Assert.True(save(0, oImport), sErrDescr)
+                         Thread.Sleep(1100)
+                         oImport.ioStatus = "C"
+                         Assert.True(save(0, oImport), sErrDescr)
+                     End Sub)
+        Dim dt As DataTable = Db.table("SELECT mioStatus, mbegEffDate, mendEffDate FROM T_InterfaceControl WHERE minterfaceControlId = :id ORDER BY mbegEffDate", "id", oImport.InterfaceControlId)
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal("S", dt.Rows(0)("MIOSTATUS"))
+        Assert.Equal(CDate(dt.Rows(1)("MBEGEFFDATE")).AddSeconds(-1), CDate(dt.Rows(0)("MENDEFFDATE")))
+        Assert.Equal(#12/31/9999#, CDate(dt.Rows(1)("MENDEFFDATE")).Date)
+
+        Assert.Equal({"R163", "R163", "T522", "L000", "P236", "S532", "0000"},
+                     New String() {"Robert", "Rupert", "Tymczak", "Lee", "Pfister", "Smith, John", "123"}.Select(Function(s) Soundex.getSoundexId(s)))
+    End Sub
+End Class
+
+''' <summary>Direct database access for the test data, and a guard for message boxes.</summary>
+Public Module Db
+    Private Function connect() As OracleConnection
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        Return oConnection
+    End Function
+
+    Private Function command(ByVal oConnection As OracleConnection, ByVal sSql As String, ByVal aParams() As Object) As OracleCommand
+        Dim oCommand As New OracleCommand(sSql, oConnection)
+        For i As Integer = 0 To UBound(aParams) Step 2
+            oCommand.Parameters.AddWithValue(CStr(aParams(i)), aParams(i + 1))
+        Next
+        Return oCommand
+    End Function
+
+    Public Sub exec(ByVal sSql As String, ByVal ParamArray aParams() As Object)
+        Using oConnection As OracleConnection = connect()
+            command(oConnection, sSql, aParams).ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function scalar(ByVal sSql As String, ByVal ParamArray aParams() As Object) As Object
+        Using oConnection As OracleConnection = connect()
+            Return command(oConnection, sSql, aParams).ExecuteScalar()
+        End Using
+    End Function
+
+    Public Function table(ByVal sSql As String, ByVal ParamArray aParams() As Object) As DataTable
+        Using oConnection As OracleConnection = connect()
+            Dim dt As New DataTable
+            dt.Load(command(oConnection, sSql, aParams).ExecuteReader())
+            Return dt
+        End Using
+    End Function
+
+    Public Function rows(ByVal sSql As String, ByVal ParamArray aParams() As Object) As String()
+        Return table(sSql, aParams).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
+    End Function
+
+    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
+    ''' holding it.</summary>
+    Public Sub RunWithin(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+End Module
