@@ -93,4 +93,5 @@ CREATE TABLE T_InterfaceControl (
 );
 
 INSERT INTO T_ClassTableMap (mClassName, mTableName, mIdColumnName) VALUES
-  ('InterfaceControl', 'T_InterfaceControl', 'minterfaceControlId');
+  ('InterfaceControl', 'T_InterfaceControl', 'minterfaceControlId'),
+  ('Panel', 'T_Panel', 'mpanelId');

@@ -181,6 +181,14 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>getInfo()</example>
     Public Function getInfo(ByVal dtDate As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' Loads the version of secApplicationId in effect on dtDate.
+        On Error GoTo errorHandler
+        Dim sData(,) As String
+        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then Exit Function
+        If Not (goTranconnect.tran.getSecApplication(msecApplicationId, dtDate, sData, lErrNo, sErrDescr)) Then Exit Function
+        Return unPack(Me, sData, 0, lErrNo, sErrDescr)
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "getInfo", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -202,7 +210,7 @@ errorHandler:
         Dim iCount As Integer
 
         'set the database connection to the transConnect associated with this object
-        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then Exit Function
+        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then GoTo Cleanup
 
         ' Update reuses the id on every new dated row, so the count covers all versions of an id,
         ' not just the current one.
@@ -324,6 +332,12 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>blnSuccess=resetSavedValue()</example>
     Public Function resetSavedValues(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        IsNew = mbSaveIsNew
+        IsDeleted = mbSaveIsDeleted
+        HasChanged = mbSaveHasChanged
+        changeTimeStamp = mdtSaveChangeTimeStamp
+        begEffDate = mdtSaveBegEffDate
+        Return True
     End Function
 
     ''' <summary>
@@ -335,6 +349,24 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>Call retire</example>
     Private Function retire(ByVal dtBegEffDate As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' As update, but the new version is written inactive.
+        On Error GoTo errorHandler
+        Dim sUserId As String
+        Dim sEffStatus As String
+        Dim dtChangeTimeStamp As Date
+        begEffDate = dtBegEffDate
+        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+            Exit Function
+        End If
+        If moTranConnect.tran.updtSecApplicationEndDate(msecApplicationId, mdtSaveBegEffDate, DateAdd(DateInterval.Second, -1, begEffDate), lErrNo, sErrDescr) Then
+            effStatus = "I"
+            If moTranConnect.tran.insertSecApplication(msecApplicationId, mname, mdbUserId, mdsn, mdescription, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp, lErrNo, sErrDescr) Then
+                Return True
+            End If
+        End If
+        Exit Function
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "retire", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -388,6 +420,14 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>blnSuccess=unPackDates()</example>
     Private Function unPackDates(ByRef sData(,) As String, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' Only row 0 is read: columns 7, 8 and 9 of getSecApplication hold user, status and stamp.
+        On Error GoTo errorHandler
+        sUserId = sData(7, 0)
+        sEffStatus = sData(8, 0)
+        dtChangeTimeStamp = CDate(sData(9, 0))
+        Return True
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "unPackDates", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -410,18 +450,20 @@ errorHandler:
         Dim dtPrevEndEffDate As Date
         ' A True result means another user changed the row since it was loaded. update then
         ' returns False without writing.
-        If checkForDirtyRead(dtBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+        ' The new version begins at the save date; the loaded version, found by its own begin
+        ' date, is the one checked and closed.
+        begEffDate = dtBegEffDate
+        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
             Exit Function
         End If
-        ' The end date written is one second before the object's begEffDate, not the dtBegEffDate
-        ' parameter. For example, a begin at midnight gives 23:59:59 of the day before.
+        ' The end date is one second before the new begEffDate. For example, a begin at midnight gives 23:59:59 of the day before.
         dtPrevEndEffDate = DateAdd(DateInterval.Second, _
                                     -1, _
                                     begEffDate)
 
         ' The current row is closed before the new row is inserted. If closing fails, nothing is
         ' inserted and update returns False.
-        If moTranConnect.tran.updtSecApplicationEndDate(msecApplicationId, dtBegEffDate, dtPrevEndEffDate, lErrNo, sErrDescr) Then
+        If moTranConnect.tran.updtSecApplicationEndDate(msecApplicationId, mdtSaveBegEffDate, dtPrevEndEffDate, lErrNo, sErrDescr) Then
             ' The new version is always written active, whatever status the object held.
             effStatus = "A"
             If moTranConnect.tran.insertSecApplication(msecApplicationId, mname, mdbUserId, mdsn, mdescription, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp, lErrNo, sErrDescr) Then

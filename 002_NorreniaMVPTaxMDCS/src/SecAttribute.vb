@@ -166,6 +166,14 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>getInfo()</example>
     Public Function getInfo(ByVal dtDate As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' Loads the version of secAttributeId in effect on dtDate.
+        On Error GoTo errorHandler
+        Dim sData(,) As String
+        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then Exit Function
+        If Not (goTranconnect.tran.getSecAttribute(msecAttributeId, dtDate, sData, lErrNo, sErrDescr)) Then Exit Function
+        Return unPack(sData, lErrNo, sErrDescr)
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "getInfo", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -187,7 +195,7 @@ errorHandler:
         Dim iCount As Integer
 
         'set the database connection to the transConnect associated with this object
-        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then Exit Function
+        If goTranconnect.setContext(False, lErrNo, sErrDescr) = False Then GoTo Cleanup
 
         ' Update reuses the id on each new dated row, so any count above zero means the id is
         ' taken.
@@ -299,6 +307,12 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>blnSuccess=resetSavedValue()</example>
     Public Function resetSavedValues(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        IsNew = mbSaveIsNew
+        IsDeleted = mbSaveIsDeleted
+        HasChanged = mbSaveHasChanged
+        changeTimeStamp = mdtSaveChangeTimeStamp
+        begEffDate = mdtSaveBegEffDate
+        Return True
     End Function
 
     ''' <summary>
@@ -310,6 +324,24 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>Call retire</example>
     Private Function retire(ByVal dtBegEffDate As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' As update, but the new version is written inactive.
+        On Error GoTo errorHandler
+        Dim sUserId As String
+        Dim sEffStatus As String
+        Dim dtChangeTimeStamp As Date
+        begEffDate = dtBegEffDate
+        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+            Exit Function
+        End If
+        If moTranConnect.tran.updtSecAttributeEndDate(msecAttributeId, mdtSaveBegEffDate, DateAdd(DateInterval.Second, -1, begEffDate), lErrNo, sErrDescr) Then
+            effStatus = "I"
+            If moTranConnect.tran.insertSecAttribute(msecAttributeId, mname, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp, theSecApplication.secApplicationId, lErrNo, sErrDescr) Then
+                Return True
+            End If
+        End If
+        Exit Function
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "retire", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -321,6 +353,23 @@ errorHandler:
     ''' <returns>Success/Failure</returns>
     ''' <example>Call unPack</example>
     Private Function unPack(ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' Row 0 in getSecAttribute's order: id, name, begin, end, user, status, stamp, application.
+        On Error GoTo errorHandler
+        secAttributeId = CInt(sData(0, 0))
+        name = sData(1, 0)
+        begEffDate = CDate(sData(2, 0))
+        endEffDate = CDate(sData(3, 0))
+        userId = sData(4, 0)
+        effStatus = sData(5, 0)
+        changeTimeStamp = CDate(sData(6, 0))
+        theSecApplication = New SecApplication
+        theSecApplication.secApplicationId = CInt(sData(7, 0))
+        isNew = False
+        isDeleted = False
+        hasChanged = False
+        Return True
+errorHandler:
+        validateError(moErrorHandler, lErrNo, sErrDescr, "unPack", msOBJECTNAME)
     End Function
 
     ''' <summary>
@@ -384,18 +433,20 @@ errorHandler:
         Dim dtPrevEndEffDate As Date
         ' A True result means another user changed the row since it was loaded. update then
         ' returns False without writing.
-        If checkForDirtyRead(dtBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+        ' The new version begins at the save date; the loaded version, found by its own begin
+        ' date, is the one checked and closed.
+        begEffDate = dtBegEffDate
+        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
             Exit Function
         End If
-        ' The end date is one second before the object's begEffDate, not the dtBegEffDate
-        ' parameter. For example, a begin at midnight gives 23:59:59 of the day before.
+        ' The end date is one second before the new begEffDate. For example, a begin at midnight gives 23:59:59 of the day before.
         dtPrevEndEffDate = DateAdd(DateInterval.Second, _
                                     -1, _
                                     begEffDate)
 
         ' The current row is closed before the new row is inserted. A failed close means nothing
         ' is inserted.
-        If moTranConnect.tran.updtSecAttributeEndDate(msecAttributeId, dtBegEffDate, dtPrevEndEffDate, lErrNo, sErrDescr) Then
+        If moTranConnect.tran.updtSecAttributeEndDate(msecAttributeId, mdtSaveBegEffDate, dtPrevEndEffDate, lErrNo, sErrDescr) Then
             ' The new version is always written active.
             effStatus = "A"
             If moTranConnect.tran.insertSecAttribute(msecAttributeId, mname, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp, theSecApplication.secApplicationId, lErrNo, sErrDescr) Then

@@ -134,6 +134,7 @@ Public Class Panel
     ''' accessor too.
     ''' </summary>
     Sub New()
+        msOBJECTNAME = "Panel"
         msEffectiveDating = "Date"
         Call initializeProperty("id", 0, "mpanelId")
         Call initializeProperty("PanelName", "", "mPanelName")
@@ -276,7 +277,7 @@ getAllInfo_Error:
             Exit Function
         End If
         'UPGRADE_WARNING: Couldn't resolve default property of object oGroup.TheRole. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-        oGroup.TheRole = oRole.colRole
+        oGroup.TheRole = oRole.mcolRoles
 
         getRelatedRoles = True
         Exit Function
@@ -564,9 +565,11 @@ getPanelItemByRoleId_Error:
             Exit Function
         End If
         If goTranconnect.tran.getPanelByPanelItemName(PanelItemName, dtEffDate, saBase, dtPanerItemTable, lErrno, sErrDescr) Then
+            oPanelItem = New PanelItem
             If unPack(oPanelItem, saBase, dtPanerItemTable.Rows.Item(i), 0, lErrno, sErrDescr) = False Then
                 Exit Function
             End If
+            colPanelItem.Add(oPanelItem, CStr(oPanelItem.PanelItemId))
         End If
         getInfoByPanelItemName = True
 

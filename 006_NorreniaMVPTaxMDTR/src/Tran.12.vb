@@ -283,7 +283,7 @@ Partial Public Class Tran
     ''' Filters on mpanelitemname and fills dtTable under the same table name as getPanelByPanelId.
     ''' </summary>
     Public Function getPanelByPanelItemName( _
-	    ByVal panelItemName As Integer, _
+	    ByVal panelItemName As String, _
 	    ByVal dtEffdate As Date, _
 	    ByRef sData(,) As String, _
 	    ByRef dtTable As DataTable, _
@@ -298,7 +298,7 @@ Partial Public Class Tran
         sSQL = sSQL & " From "
         sSQL = sSQL & "T_PanelItem"
         sSQL = sSQL & " Where "
-        sSQL = sSQL & "(mpanelitemname = " & panelItemName & ")"
+        sSQL = sSQL & "(mpanelitemname = '" & Replace(panelItemName, "'", "''") & "')"
         sSQL = sSQL & " AND (meffStatus = 'A')"
         sSQL = sSQL & " AND (" & parseTimeStamp(dtEffdate)
         sSQL = sSQL & " BETWEEN mbegEffDate AND mendEffDate)"

@@ -223,6 +223,94 @@ Public Class CsJobsTests
         Assert.Equal({"R163", "R163", "T522", "L000", "P236", "S532", "0000"},
                      New String() {"Robert", "Rupert", "Tymczak", "Lee", "Pfister", "Smith, John", "123"}.Select(Function(s) Soundex.getSoundexId(s)))
     End Sub
+
+    ''' <summary>The rows of one record, oldest first, as "status end" with the end shown as "-1s"
+    ''' when it closes one second before the next row begins and "open" at 12/31/9999.</summary>
+    Private Function history(ByVal sTable As String, ByVal sIdColumn As String, ByVal lId As Integer) As String()
+        Dim dt As DataTable = Db.table("SELECT meffStatus, mbegEffDate, mendEffDate FROM " & sTable & " WHERE " & sIdColumn & " = :id ORDER BY mbegEffDate", "id", lId)
+        Return Enumerable.Range(0, dt.Rows.Count).Select(Function(i) CStr(dt.Rows(i)(0)) & " " &
+            If(CDate(dt.Rows(i)(2)).Year = 9999, "open", If(i + 1 < dt.Rows.Count AndAlso CDate(dt.Rows(i)(2)) = CDate(dt.Rows(i + 1)(1)).AddSeconds(-1), "-1s", CStr(dt.Rows(i)(2))))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub SecurityRecords_GroupAndRole_CreateSaveAsANewDatedRowAndRetire()
+        Dim oGroup As New SecurityGroup With {.GroupName = "Audit", .Description = "Audit office"}
+        Dim oRole As New Role With {.RoleName = "Auditor", .DefaultForm = "frmAudit", .RoleDescription = "Auditor"}
+        Db.RunWithin(Sub()
+                         Assert.True(save(0, oGroup), sErrDescr)
+                         oRole.GroupId = oGroup.GroupId
+                         Assert.True(save(0, oRole), sErrDescr)
+                         Thread.Sleep(1100)
+                         oGroup.Description = "Audit and review"
+                         oGroup.hasChanged = True
+                         Assert.True(save(0, oGroup), sErrDescr)
+                     End Sub)
+        Assert.NotEqual(0, oGroup.GroupId)
+
+        Dim oLoaded As New SecurityGroup With {.GroupId = oGroup.GroupId}
+        Dim oAnyPanel As New Panel
+        Db.RunWithin(Sub()
+                         Assert.True(oLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAnyPanel.getRelatedRoles(Now, oLoaded, lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         oLoaded.isDeleted = True
+                         Assert.True(save(0, oLoaded), sErrDescr)
+                     End Sub)
+        Assert.Equal("Audit and review", oLoaded.Description)
+        Assert.Equal({"Auditor"}, oLoaded.TheRole.Cast(Of Role)().Select(Function(o) o.RoleName))
+        Assert.Equal({"A -1s", "A -1s", "I open"}, history("T_Group", "mgroupId", oGroup.GroupId))
+    End Sub
+
+    <Fact>
+    Public Sub SecurityRecords_ApplicationAndAttribute_SaveClosesTheCurrentRow()
+        Dim oApp As New SecApplication With {.name = "Budget", .dbUserId = "x", .dsn = "TAXDEV01", .description = "Budget", .IsNew = True}
+        Dim oAttribute As New SecAttribute With {.name = "Region", .theSecApplication = oApp, .isNew = True}
+        ' These two save with their own persist forms, in a transaction of the caller's.
+        Dim oTran As New TranConnect
+        Db.RunWithin(Sub()
+                         Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oApp.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAttribute.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Thread.Sleep(1100)
+        Dim oLoaded As New SecApplication With {.secApplicationId = oApp.secApplicationId}
+        Dim oAttributeLoaded As New SecAttribute With {.secAttributeId = oAttribute.secAttributeId}
+        Db.RunWithin(Sub()
+                         Assert.True(oLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAttributeLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         oLoaded.description = "Budget office"
+                         oLoaded.HasChanged = True
+                         oAttributeLoaded.isDeleted = True
+                         Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oLoaded.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAttributeLoaded.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal({"A -1s", "A open"}, history("T_SecApplication", "msecApplicationId", oApp.secApplicationId))
+        Assert.Equal("Budget office", Db.scalar("SELECT mdescription FROM T_SecApplication WHERE msecApplicationId = :id AND mendEffDate > now()", "id", oApp.secApplicationId))
+        Assert.Equal({"A -1s", "I open"}, history("T_SecAttribute", "msecAttributeId", oAttribute.secAttributeId))
+    End Sub
+
+    <Fact>
+    Public Sub SecurityRecords_PanelsAndTheirItems()
+        Dim oPanel As New Panel With {.PanelName = "Billing", .PanelLevel = 1}
+        Dim oItem As New PanelItem With {.PanelItemName = "BillRun", .FormName = "frmBillRun"}
+        Db.RunWithin(Sub()
+                         Assert.True(save(0, oPanel), sErrDescr)
+                         oItem.PanelId = oPanel.PanelId
+                         Assert.True(save(0, oItem), sErrDescr)
+                     End Sub)
+        Dim colPanels As New Collection, colItems As New Collection
+        Dim oByName As New PanelItem With {.PanelItemName = "BillRun"}
+        Db.RunWithin(Sub()
+                         Assert.True(oPanel.getAllInfo(Now, colPanels, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oByName.getInfoByPanelItemName(Now, colItems, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Dim oLoaded As Panel = colPanels(CStr(oPanel.PanelId))
+        Assert.Equal({"frmBillRun"}, oLoaded.panelItems.Cast(Of PanelItem)().Select(Function(o) o.FormName))
+        Assert.Equal(oItem.PanelItemId, CType(colItems(1), PanelItem).PanelItemId)
+    End Sub
 End Class
 
 ''' <summary>Direct database access for the test data, and a guard for message boxes.</summary>
