@@ -39,7 +39,25 @@ Public Class RoleAttribute
 
     Public theValue As Collection
     Public theAttribute As Collection
-    Public theRole As Collection
+    ''' <summary>
+    ''' The role and the security attribute this record links; create and update write their ids.
+    ''' </summary>
+    Public Property theRole() As Role
+        Get
+            theRole = mtheRole
+        End Get
+        Set(ByVal Value As Role)
+            mtheRole = Value
+        End Set
+    End Property
+    Public Property theSecAttribute() As SecAttribute
+        Get
+            theSecAttribute = mtheSecAttribute
+        End Get
+        Set(ByVal Value As SecAttribute)
+            mtheSecAttribute = Value
+        End Set
+    End Property
 
     '********************************************************************************
     ' Internal Variables
@@ -133,7 +151,14 @@ create_Exit:
 
     End Function
     Public Function getInfo(ByVal dtDate As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
+        ' Loads the version of roleAttributeId in effect on dtDate.
+        Dim sData As String(,)
+        On Error GoTo getInfo_Error
+        If goTranconnect.setContext(False, lErrno, sErrDescr) = False Then Exit Function
+        If goTranconnect.tran.getRoleAttribute(mroleAttributeId, dtDate, sData, lErrno, sErrDescr) = False Then Exit Function
+        Return unPack(sData, lErrno, sErrDescr)
+getInfo_Error:
+        validateError(moErrorHandler, lErrno, sErrDescr, "getInfo", msOBJECTNAME)
     End Function
     Private Function isIdAvailable(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
 
@@ -170,23 +195,91 @@ isIdAvailable_Error:
 
     End Function
     Public Function persist(ByRef oTranConnect As TranConnect, ByVal dtBegEffDate As Date, ByVal sUserId As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
+        ' As SecApplication.persist: dtBegEffDate is the save date, which begins the new version.
+        On Error GoTo persist_Error
+        mbSaveIsNew = IsNew
+        mbSaveIsDeleted = bIsDeleted
+        mbSaveHasChanged = HasChanged
+        mdtSaveChangeTimeStamp = changeTimeStamp
+        mdtSaveBegEffDate = begEffDate
+        moTranConnect = oTranConnect
+        If bIsDeleted And Not IsNew Then
+            changeTimeStamp = dtBegEffDate
+            userId = sUserId
+            If Not retire(dtBegEffDate, lErrno, sErrDescr) Then Exit Function
+        ElseIf Not IsNew And HasChanged Then
+            begEffDate = dtBegEffDate
+            changeTimeStamp = dtBegEffDate
+            userId = sUserId
+            ' update checks and closes the loaded version, found by its begin date.
+            If Not update(mdtSaveBegEffDate, lErrno, sErrDescr) Then Exit Function
+        ElseIf IsNew And Not bIsDeleted Then
+            begEffDate = dtBegEffDate
+            changeTimeStamp = dtBegEffDate
+            userId = sUserId
+            If Not create(begEffDate, lErrno, sErrDescr) Then Exit Function
+        End If
+        IsNew = False
+        bIsDeleted = False
+        HasChanged = False
+        Return True
+persist_Error:
+        validateError(moErrorHandler, lErrno, sErrDescr, "persist", msOBJECTNAME)
     End Function
 
     Public Function resetSavedValues(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
+        IsNew = mbSaveIsNew
+        bIsDeleted = mbSaveIsDeleted
+        HasChanged = mbSaveHasChanged
+        changeTimeStamp = mdtSaveChangeTimeStamp
+        begEffDate = mdtSaveBegEffDate
+        Return True
     End Function
 
     Private Function retire(ByVal dtBegEffDate As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
+        ' As update, but the new version, beginning at dtBegEffDate, is written inactive.
+        Dim dtChangeTimeStamp As Date
+        Dim sEffStatus As String
+        Dim sUserid As String
+        On Error GoTo retire_Error
+        begEffDate = dtBegEffDate
+        If checkForDirtyRead(mdtSaveBegEffDate, sUserid, sEffStatus, dtChangeTimeStamp, lErrno, sErrDescr) = True Then Exit Function
+        If moTranConnect.tran.updtRoleAttributeEndDate(mroleAttributeId, mdtSaveBegEffDate, DateAdd(DateInterval.Second, -1, begEffDate), lErrno, sErrDescr) = False Then Exit Function
+        Me.effStatus = "I"
+        Return moTranConnect.tran.insertRoleAttribute(mroleAttributeId, maccessLevel, mbegEffDate, mendEffDate, muserId,
+                                                      meffStatus, mchangeTimeStamp, mtheRole.RoleId, mtheSecAttribute.secAttributeId, lErrno, sErrDescr)
+retire_Error:
+        validateError(moErrorHandler, lErrno, sErrDescr, "retire", msOBJECTNAME)
     End Function
     Private Function unPack(ByRef sData(,) As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
-
+        ' Row 0 in getRoleAttribute's order: id, access level, begin, end, user, status, stamp, role.
+        On Error GoTo unPack_Error
+        roleAttributeId = CInt(sData(0, 0))
+        accessLevel = CInt(sData(1, 0))
+        begEffDate = CDate(sData(2, 0))
+        endEffDate = CDate(sData(3, 0))
+        userId = sData(4, 0)
+        effStatus = sData(5, 0)
+        changeTimeStamp = CDate(sData(6, 0))
+        If mtheRole Is Nothing Then mtheRole = New Role
+        mtheRole.RoleId = CInt(sData(7, 0))
+        IsNew = False
+        bIsDeleted = False
+        HasChanged = False
+        Return True
+unPack_Error:
+        validateError(moErrorHandler, lErrno, sErrDescr, "unPack", msOBJECTNAME)
     End Function
 
     Private Function unPackDates(ByRef sData(,) As String, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-
+        ' Only row 0 is read: columns 4, 5 and 6 of getRoleAttribute hold user, status and stamp.
+        On Error GoTo unPackDates_Error
+        sUserId = sData(4, 0)
+        sEffStatus = sData(5, 0)
+        dtChangeTimeStamp = CDate(sData(6, 0))
+        Return True
+unPackDates_Error:
+        validateError(moErrorHandler, lErrno, sErrDescr, "unPackDates", msOBJECTNAME)
     End Function
 
     ' Call into the data layer to store

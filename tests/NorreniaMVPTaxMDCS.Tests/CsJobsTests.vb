@@ -262,34 +262,43 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
-    Public Sub SecurityRecords_ApplicationAndAttribute_SaveClosesTheCurrentRow()
+    Public Sub SecurityRecords_ApplicationAttributeAndRoleAttribute_SaveClosesTheCurrentRow()
         Dim oApp As New SecApplication With {.name = "Budget", .dbUserId = "x", .dsn = "TAXDEV01", .description = "Budget", .IsNew = True}
         Dim oAttribute As New SecAttribute With {.name = "Region", .theSecApplication = oApp, .isNew = True}
+        Dim oAccess As New RoleAttribute With {.theRole = New Role With {.RoleId = CsFixture.ROLE}, .theSecAttribute = oAttribute, .accessLevel = 2, .IsNew = True}
         ' These two save with their own persist forms, in a transaction of the caller's.
         Dim oTran As New TranConnect
         Db.RunWithin(Sub()
                          Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oApp.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAttribute.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAccess.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
                          Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
                      End Sub)
         Thread.Sleep(1100)
         Dim oLoaded As New SecApplication With {.secApplicationId = oApp.secApplicationId}
         Dim oAttributeLoaded As New SecAttribute With {.secAttributeId = oAttribute.secAttributeId}
+        Dim oAccessLoaded As New RoleAttribute With {.roleAttributeId = oAccess.roleAttributeId, .theSecAttribute = oAttribute}
         Db.RunWithin(Sub()
                          Assert.True(oLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAttributeLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAccessLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         oAccessLoaded.accessLevel = 3
+                         oAccessLoaded.HasChanged = True
                          oLoaded.description = "Budget office"
                          oLoaded.HasChanged = True
                          oAttributeLoaded.isDeleted = True
                          Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oLoaded.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAttributeLoaded.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAccessLoaded.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
                          Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
                      End Sub)
         Assert.Equal({"A -1s", "A open"}, history("T_SecApplication", "msecApplicationId", oApp.secApplicationId))
         Assert.Equal("Budget office", Db.scalar("SELECT mdescription FROM T_SecApplication WHERE msecApplicationId = :id AND mendEffDate > now()", "id", oApp.secApplicationId))
         Assert.Equal({"A -1s", "I open"}, history("T_SecAttribute", "msecAttributeId", oAttribute.secAttributeId))
+        Assert.Equal({"A -1s", "A open"}, history("T_RoleAttribute", "mroleAttributeId", oAccess.roleAttributeId))
+        Assert.Equal(CsFixture.ROLE, oAccessLoaded.theRole.RoleId)
     End Sub
 
     <Fact>
