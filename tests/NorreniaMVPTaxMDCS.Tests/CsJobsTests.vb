@@ -320,6 +320,25 @@ Public Class CsJobsTests
         Assert.Equal({"frmBillRun"}, oLoaded.panelItems.Cast(Of PanelItem)().Select(Function(o) o.FormName))
         Assert.Equal(oItem.PanelItemId, CType(colItems(1), PanelItem).PanelItemId)
     End Sub
+
+    <Fact>
+    Public Sub DeleteRole_OfARoleWithNoUsers_RetiresItsFunctionsControlsAndItself()
+        Dim oRole As New Role With {.RoleName = "Temp", .GroupId = 900001}
+        Dim oFunction As New RoleFunction With {.PanelItemId = 900001, .DefaultForm = "frmCS2", .CanView = 1}
+        Dim oControl As New RoleControl With {.PanelItemControlId = 900003, .CanEdit = 1}
+        Db.RunWithin(Sub()
+                         Assert.True(save(0, oRole), sErrDescr)
+                         oFunction.Roleid = oRole.RoleId
+                         Assert.True(save(0, oFunction), sErrDescr)
+                         oControl.RoleFunctionId = oFunction.RoleFunctionId
+                         Assert.True(save(0, oControl), sErrDescr)
+                         Thread.Sleep(1100)
+                         Assert.True(oRole.deleteRole(oRole, Now, 0, "tester", lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal({"A -1s", "I open"}, history("T_Role", "mroleId", oRole.RoleId))
+        Assert.Equal({"A -1s", "I open"}, history("T_RoleFunction", "mroleFunctionId", oFunction.RoleFunctionId))
+        Assert.Equal({"A -1s", "I open"}, history("T_RoleControl", "mroleControlId", oControl.RoleControlId))
+    End Sub
 End Class
 
 ''' <summary>Direct database access for the test data, and a guard for message boxes.</summary>
