@@ -573,10 +573,9 @@ Public Class CalendarComponent
             ' New rows start active and open-ended.
             effStatus = "A"
 
-            ' Appending " 23:59:59" makes the period cover its whole last day. This works only
-            ' while endDate has no time part; otherwise CDate raises and create returns False.
+            ' Appending " 23:59:59" to the end day makes the period cover its whole last day.
             If moTranConnect.tran.insertCalendarComponent(mcalendarComponentId, mbegEffDate, mendEffDate _
-                  , parseQuote(mdescr, 1), mbegDate, CDate(mendDate & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp _
+                  , parseQuote(mdescr, 1), mbegDate, CDate(mendDate.Date & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp _
                   , theCalendar.calendarId, theCalendarComponentType.calendarComponentTypeId _
                   , lErrno, sErrDescr) Then
                 create = True
@@ -706,7 +705,7 @@ Public Class CalendarComponent
                 effStatus = "A"
 
                 If moTranConnect.tran.insertCalendarComponent(mcalendarComponentId, mbegEffDate, mendEffDate _
-                    , parseQuote(mdescr, 1), mbegDate, CDate(mendDate & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp, theCalendar.calendarId _
+                    , parseQuote(mdescr, 1), mbegDate, CDate(mendDate.Date & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp, theCalendar.calendarId _
                     , theCalendarComponentType.calendarComponentTypeId, lErrno, sErrDescr) Then
                     update = True
                 End If

@@ -34,7 +34,7 @@ Public Class CsJobsTests
             Db.exec("INSERT INTO T_CalendarComponentType VALUES (:t, :d, 1, :beg, :end, 'setup', 'A', :beg)",
                     "t", iType, "d", "Due date " & iType, "beg", #1/1/2000#, "end", #12/31/9999#)
             Db.exec("INSERT INTO T_CalendarComponent VALUES (:id, 900091, :t, 'Due', :from, :to, :beg, :end, 'setup', 'A', :beg)",
-                    "id", 900090 + iType, "t", iType, "from", New Date(YEAR, iType * 4 - 1, 1), "to", New Date(YEAR, iType * 4 - 1, 28),
+                    "id", 900090 + iType, "t", iType, "from", New Date(YEAR, iType * 4 - 1, 1), "to", New Date(YEAR, iType * 4 - 1, 28, 23, 59, 59),
                     "beg", #1/1/2000#, "end", #12/31/9999#)
         Next
     End Sub
@@ -77,6 +77,7 @@ Public Class CsJobsTests
         Db.RunWithin(Sub()
                          Assert.True(oYear.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
                          oYear.descr = "Tax year 2091 (revised)"
+                         CType(oYear.myCalendarComponents("900092"), CalendarComponent).begDate = New Date(YEAR, 7, 2)
                          Assert.True(oYear.createFlag(YEAR, 17, "closing", , , , lErrno, sErrDescr), sErrDescr)
                          Assert.True(save(YEAR, oYear), sErrDescr)
                      End Sub)
@@ -84,6 +85,8 @@ Public Class CsJobsTests
         Assert.Equal({"Tax year 2091 A", "Tax year 2091 (revised) A"},
                      Db.rows("SELECT mdescr || ' ' || meffStatus FROM T_Calendar WHERE mcalendarId = 900091 ORDER BY mbegEffDate"))
         Assert.Equal(1L, Db.scalar("SELECT count(*) FROM T_Calendar WHERE mcalendarId = 900091 AND mendEffDate < now()"))
+        Assert.Equal({"A -1s", "A open"}, history("T_CalendarComponent", "mcalendarComponentId", 900092))
+        Assert.Equal(New Date(YEAR, 7, 28, 23, 59, 59), Db.scalar("SELECT mendDate FROM T_CalendarComponent WHERE mcalendarComponentId = 900092 AND mbegDate = :d", "d", New Date(YEAR, 7, 2)))
         Assert.Equal({"17 closing"}, Db.rows("SELECT mflagType || ' ' || mnote FROM T_Flag WHERE mobjectId = 900091 AND meffStatus = 'A'"))
     End Sub
 
