@@ -15,7 +15,7 @@ Public Class UserProfile
     Private mactiveGroup As SecurityGroup
     Private mactiveRole As Role
     Public theResponsibility As Collection
-    Private mmyPriorPasswords As Collection
+    Private mmyPriorPasswords As New Collection
 
     Public Property myPriorPasswords() As Collection
         Get
@@ -462,8 +462,7 @@ EndProc:
         oPriorPassword = New PriorPassword
         oPriorPassword.priorPassword = sPassword
         oPriorPassword.theUserProfile = Me
-        ' Requires myPriorPasswords to exist, since it is normally filled by unPackMe;
-        ' otherwise the error handler runs. Entries are added without a key, so the same
+        ' Entries are added without a key, so the same
         ' password can appear more than once.
         Call mmyPriorPasswords.Add(oPriorPassword)
         createNewPriorPassword = True

@@ -1,0 +1,49 @@
+-- The plainest data a first run of the business stack needs (examples/BusinessExample): the
+-- security policy, the application and its database user, one administrator with a group, role
+-- and responsibility, this year's tax calendar for real property, and one real property with its
+-- deeded owner, description and site address. Ids 1; the tests use ids of their own.
+-- Passwords are stored as CS's Encdec gives them (RC4 under the fixed empty key, through the
+-- advapi32 stand-in), one character per byte: 'mvptax' and 'Admin#1'; the application's
+-- database user id 'MVPTAX' likewise.
+
+INSERT INTO T_Policy VALUES (1, 0, 0, 0, 0, 6, 12, 2, 12, 3, 0, 30, 0, 0, 3, 0,
+  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+
+INSERT INTO T_SecApplication VALUES (1, 'MVPTax', E'\u004f\u00c3\u002a\u0076\u004d\u00fe', 'TAXDEV01', 'Tax system',
+  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+
+INSERT INTO T_UserProfile VALUES
+  (1, '2000-01-01', '9999-12-31', 'Application', '2000-01-01', '9999-12-31', 'MVPTAX',
+   E'\u006f\u00e3\u000a\u0056\u006d\u00de', '9999-12-31', 'database user', 0, 0, 3, 0, 0, 0, 'setup', 'A', '2000-01-01'),
+  (2, '2000-01-01', '9999-12-31', 'Administrator', '2000-01-01', '9999-12-31', 'admin',
+   E'\u0043\u00f1\u0017\u004b\u0062\u0085\u0025', '9999-12-31', 'administrator', 0, 0, 3, 0, 0, 0, 'setup', 'A', '2000-01-01');
+
+INSERT INTO T_Group VALUES (1, 'Administration', 'System administration', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+INSERT INTO T_Role VALUES (1, 'Administrator', '', 1, 'System administrator', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+INSERT INTO T_Responsibility VALUES (1, '', 1, 2, 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+
+-- This year's tax calendar (property type 800) and its assessment component (type 4).
+INSERT INTO T_Calendar VALUES (1, EXTRACT(YEAR FROM CURRENT_DATE), 'Tax year', 'TY', 'O', 800,
+  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
+  WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4);
+INSERT INTO T_CalendarComponent VALUES (1, 1, 4, 'Assessment year', date_trunc('year', CURRENT_DATE),
+  date_trunc('year', CURRENT_DATE) + interval '1 year' - interval '1 second',
+  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+
+-- Real property 0100001, all tax years.
+INSERT INTO T_DeededOwner (mdeededownerid, mname, meffstatus, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, muserid, mchangetimestamp)
+  VALUES (1, 'JONES MARY', 'A', 200000000, 999999999, '2000-01-01', '9999-12-31', 'setup', '2000-01-01');
+INSERT INTO T_Property (mpropertyid, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, mpropertytype, mpropertynumber,
+    mmapnumber, mpoliticaltownship, muserid, meffstatus, mchangetimestamp, mdeededownerid, mpropertyclass,
+    mbusinesstypecode, mgroundrentflag, mgroundrentamount, mdelflag)
+  VALUES (1, 200000000, 999999999, '2000-01-01', '9999-12-31', 800, '0100001',
+    'M1', 0, 'setup', 'A', '2000-01-01', 1, 1, 0, 'N', '0', 'N');
+INSERT INTO T_Description (mdescriptionid, mpropertyid, mbegtaxyear, mendtaxyear, meffstatus, mbegeffdate, mendeffdate,
+    mlegaldescription, mlocstrno, mlocstrname, mloccity, mloczipcode, muserid, mchangetimestamp)
+  VALUES (1, 1, 200000000, 999999999, 'A', '2000-01-01', '9999-12-31',
+    'LOT 1 BLOCK 1', '100', 'MAIN', 'BALTIMORE', '21201', 'setup', '2000-01-01');
+INSERT INTO T_SiteAddress (msite_addressid, mpropertyid, mbegtaxyear, mendtaxyear, meffstatus, mbegeffdate, mendeffdate,
+    maddrseq, mstreetnumber, mstreetname, mcity, mstrtzip1, muserid, mchangetimestamp)
+  VALUES (1, 1, 200000000, 999999999, 'A', '2000-01-01', '9999-12-31',
+    1, '100', 'MAIN', 'BALTIMORE', '21201', 'setup', '2000-01-01');
