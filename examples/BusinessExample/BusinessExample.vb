@@ -35,14 +35,15 @@ Module BusinessExample
             Console.WriteLine("Login failed: " & errorText(lErrNo, sErrDescr))
             Return 1
         End If
-        Console.WriteLine("Logged in as " & oSecurity.activeUserProfile.UserName & " (" &
-                          oSecurity.activeUserProfile.activeRole.RoleName & ")")
+        Console.WriteLine("Logged in as " & oSecurity.activeUserProfile.UserExternalId & ", role " &
+                          oSecurity.activeUserProfile.activeRole.RoleName)
 
         ' The user's preferences, else the defaults, for every part.
         Dim oPreference As New Preference
         oPreference.theUserProfile = oSecurity.activeUserProfile
+        lErrNo = 0 : sErrDescr = ""
         If Not oPreference.getInfoByUserProfileId(lErrNo, sErrDescr) Then
-            lErrNo = 0
+            lErrNo = 0 : sErrDescr = ""
             oPreference.getDefaultInfo(lErrNo, sErrDescr)
         End If
         oPreference.setBRPreference()
@@ -50,6 +51,7 @@ Module BusinessExample
         ' The assessment year in effect today, from the tax calendar.
         Dim oCalendar As New MVPCalendar
         Dim sTaxYear As String = ""
+        lErrNo = 0 : sErrDescr = ""
         If Not oCalendar.getTaxYearForAssessments(Now, sTaxYear, lErrNo, sErrDescr) Then
             Console.WriteLine("No tax year: " & errorText(lErrNo, sErrDescr))
             Return 1
@@ -57,6 +59,7 @@ Module BusinessExample
 
         Dim oProperty As New RealProperty
         oProperty.propertyNumber = args(2)
+        lErrNo = 0 : sErrDescr = ""
         If Not oProperty.getInfo(CInt(sTaxYear), lErrNo, sErrDescr) Then
             Console.WriteLine(errorText(lErrNo, sErrDescr))
             Return 1
@@ -69,9 +72,10 @@ Module BusinessExample
         Return 0
     End Function
 
-    ''' <summary>The text of an error number, from CS's error codes, else the description given.</summary>
+    ''' <summary>The description given, else the text of the error number from CS's error codes.</summary>
     Private Function errorText(ByVal lErrNo As Integer, ByVal sErrDescr As String) As String
         If lErrNo = 0 Then Return sErrDescr
+        If sErrDescr <> "" Then Return lErrNo & " " & sErrDescr
         Dim oError As New ErrorHandler
         Dim sText As String = ""
         oError.errorNumber = lErrNo
