@@ -607,6 +607,7 @@ Public Class DataRepository
             col = col + 1
         Next dc
         Dim pRange As String = sHeadEnd
+        col = 0
         nCol = ds.Tables(0).Columns.Count
         nRow = ds.Tables(0).Rows.Count
         ' One 2-D array lets the whole block be written with a single Range assignment starting at
