@@ -69,7 +69,7 @@ Public Class SimulationManager
     ''' <summary>
     ''' Row indexes start at 1, so the Boolean value is always False. Other values shift by the row
     ''' index: row 1 gives Decimal 38.58, Int16 -15355, UInt16 47561, Int32 -559247, UInt32 7829361,
-    ''' Byte 138, and String "str1" followed by the column name. CByte overflows once 137 + index
+    ''' Byte 138, SByte -118, and String "str1" followed by the column name. CByte overflows once 137 + index
     ''' passes 255, which happens from row 119 onward.
     ''' </summary>
     Private Function makeSimulatedValue(ByRef dc As DataColumn, ByVal index As Integer) As Object
@@ -92,7 +92,8 @@ Public Class SimulationManager
             Case ("Byte")
                 Return CByte(137 + index)
             Case ("SByte")
-                Return CByte(137 + index)
+                ' The Byte value's bits read signed: row 1 gives -118.
+                Return CSByte(137 + index - 256)
             Case ("String")
                 Return "str" & index & dc.ColumnName
             Case Else

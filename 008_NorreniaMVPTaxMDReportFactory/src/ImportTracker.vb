@@ -161,8 +161,10 @@ Public Class ImportTracker
 
                 drReport("EVENTNAME") = "Records per Second"
                 strReturn = dbsecondsrec.ToString("F")
+                drReport("EVENTNUM") = 9
                 drReport("EVENTMESSAGE") = strReturn & " recs/sec"
                 drReport("ROWNUMBER") = 99999999
+                addRow(drReport)
 
 
                 drReport = dtReport.NewRow
@@ -170,8 +172,10 @@ Public Class ImportTracker
                 drReport("EVENTCOUNT") = CInt(dbrecsfsec)
                 drReport("EVENTNAME") = "Seconds per Record"
                 strReturn = dbrecsfsec.ToString("F")
+                drReport("EVENTNUM") = 9
                 drReport("EVENTMESSAGE") = strReturn & " secs/rec"
                 drReport("ROWNUMBER") = 99999999
+                addRow(drReport)
 
             End If
         End If
@@ -273,7 +277,7 @@ Public Class ImportTracker
                                 Continue For
                             End If
 
-                            If dr(col) <> dr(col, DataRowVersion.Original) Then
+                            If Not dr(col).Equals(dr(col, DataRowVersion.Original)) Then
                                 bHasChanged = True
 
                                 ' With change details off, any raw difference between current and
