@@ -1,7 +1,8 @@
 -- The plainest data a first run of the business stack needs (examples/BusinessExample): the
 -- security policy, the application and its database user, one administrator with a group, role
 -- and responsibility, this year's tax calendar for real property, and one real property with its
--- deeded owner, description and site address. Ids 1; the tests use ids of their own.
+-- deeded owner, description and site address. Ids 1 and 2; the tests use ids of their own.
+-- Log in as admin / Admin#1 (the policy compares passwords without regard to case); property 0100001.
 -- Passwords are stored as CS's Encdec gives them (RC4 under the fixed empty key, through the
 -- advapi32 stand-in), one character per byte: 'mvptax' and 'Admin#1'; the application's
 -- database user id 'MVPTAX' likewise.
