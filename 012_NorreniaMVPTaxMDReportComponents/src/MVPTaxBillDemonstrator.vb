@@ -136,7 +136,7 @@ Public Class MVPTaxBillDemonstrator
         Dim taxYear As Integer
 
         'get selections from form
-        taxBillCalc = New TaxBillCalculator(Me.connect, Nothing, False, False)
+        taxBillCalc = New TaxBillCalculator(Me.connect, New TaxBillSchedule(Me.connect), False, False)
         ' An empty or non-numeric bill code throws an InvalidCastException here, since no code is
         ' preselected.
         billType = Me.cmbBillType.Text

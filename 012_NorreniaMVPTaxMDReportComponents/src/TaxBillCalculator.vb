@@ -625,7 +625,7 @@ Public Class TaxBillCalculator
                              ByVal PropertyType As Integer, _
                              ByVal TaxYear As Integer, _
                              ByRef StatusLabel As Label, _
-                             ByVal Running As Boolean, _
+                             ByRef Running As Boolean, _
                              ByVal BatchSize As Integer, _
                              ByRef FilePath As String, _
                              Optional ByVal UserId As String = "", _
@@ -1223,7 +1223,7 @@ Public Class TaxBillCalculator
     cmdu.ExecuteNonQuery()
   End Sub
 
-  Private Sub WriteTaxBill(ByVal Running As Boolean, ByVal AllOpen As Boolean, _
+  Private Sub WriteTaxBill(ByRef Running As Boolean, ByVal AllOpen As Boolean, _
       ByVal taxBillsBatch As OracleDataReader)
     Dim NewTotal As DataTable
     Dim result As DataSet

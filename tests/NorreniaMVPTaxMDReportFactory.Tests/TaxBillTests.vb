@@ -1,0 +1,98 @@
+Imports System.Data
+Imports System.Data.OracleClient
+Imports System.IO
+Imports System.Linq
+Imports System.Windows.Forms
+Imports Norrenia.MVPTax.MD.ReportComponents
+Imports Norrenia.MVPTax.MD.ReportLib
+Imports Xunit
+
+''' <summary>RP7 and RP8: tax bill print batches against the database stand-in.</summary>
+Public Class TaxBillTests
+    Implements IClassFixture(Of DbFixture)
+
+    Private ReadOnly moCon As OracleConnection
+
+    Public Sub New(ByVal oDb As DbFixture)
+        moCon = New OracleConnection(DbFixture.CONNECT)
+        moCon.Open()
+    End Sub
+
+    Private Sub Exec(ByVal ParamArray sql() As String)
+        For Each s As String In sql
+            Dim cmd As New OracleCommand(s, moCon)
+            cmd.ExecuteNonQuery()
+        Next
+    End Sub
+
+    Private Function Query(ByVal sql As String) As DataTable
+        Dim dt As New DataTable
+        Dim da As New OracleDataAdapter(sql, moCon)
+        da.Fill(dt)
+        Return dt
+    End Function
+
+    ' RP7: a queued 2006 annual bill (state 1000.00, city 2000.00) goes through the batch; its
+    ' schedule comes from TaxCalc: 1% city discount by July 31, 0.5% by August 31, none at the
+    ' first installment due date of the calendar.
+    <Fact>
+    Public Sub Calculate_WritesTheBatchWithSchedulesFromTaxCalc()
+        Exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MFUNDPROFILEID, MSHORTNAME, MLONGNAME, MTAXRATE, MPRINTORDER, MBEGTAXYEAR, MENDTAXYEAR, MEFFSTATUS, MBEGEFFDATE) VALUES " &
+                 "(70001, 10000, 'STATE', 'State Tax', 0.112, 1, 200000000, 999999999, 'A', '2000-01-01'), (70002, 10100, 'CITY', 'City Tax', 2.28, 2, 200000000, 999999999, 'A', '2000-01-01')",
+             "INSERT INTO T_FUNDPROFILE (mFundProfileId, mFundId, mFundType, mbegTaxYear, mendTaxYear, meffStatus) VALUES " &
+                 "(10000, 9101, '100', 200000000, 999999999, 'A'), (10100, 9102, '100', 200000000, 999999999, 'A')",
+             "INSERT INTO T_CALENDAR (mcalendarId, mtaxYear, meffStatus) VALUES (70001, 2006, 'A')",
+             "INSERT INTO T_CALENDARCOMPONENT (mcalendarComponentId, mcalendarId, mcalendarComponentTypeId, mbegDate, meffStatus) VALUES " &
+                 "(70001, 70001, 2, '2005-09-30', 'A'), (70002, 70001, 3, '2005-12-31', 'A')",
+             "INSERT INTO T_TAXDETAIL (MTAXDETAILID, MTAXYEAR, MBILLTYPE, MBILLSUBTYPE, MHOME_INDICATOR, MPROPERTYID, MBILL_SEQ_NUMBER, MBILLEDSTATUS, MEFFSTATUS, MBEGEFFDATE) VALUES " &
+                 "(70001, 2006, 15600, 'A', 'N', 70001, 1, 1, 'A', '2005-07-01')",
+             "INSERT INTO T_TAXDETAILLINE (MTAXDETAILLINEID, MTAXYEAR, MTAXDETAILID, MPROPERTYID, MTAXSETDETAILSID, MTAXBASIS, MFUNDFLATTAX, MFUNDNETTAX, MEFFSTATUS, MBEGEFFDATE) VALUES " &
+                 "(70001, 2006, 70001, 70001, 70001, 892857, 1000, 1000, 'A', '2005-07-01'), (70002, 2006, 70001, 70001, 70002, 87719, 2000, 2000, 'A', '2005-07-01')",
+             "INSERT INTO T_PRINTSTATUS (MPRINTSTATUSID, mpropertyid, mtaxyear, mbilltype, mPrintStatus, MReqPrintStatus, mPropertyType, meffstatus) VALUES " &
+                 "(70001, 70001, 2006, 15600, 15575, 1, 800, 'A')")
+
+        Dim calc As New TaxBillCalculator(moCon, New TaxBillSchedule(moCon))
+        Dim iBatchId As Integer = calc.Calculate(TaxBillCalculator.QueueTypes.TypeQ, 15600, 800, 2006, New Label, True, 0, Nothing)
+
+        Dim dt As DataTable = Query("SELECT MLINE, MNETAMOUNT, MDELTAAMOUNT, MORIGINALAMOUNT FROM T_REPORTTAXBILLSCHEDULE WHERE MTAXBILLBATCHID = " & iBatchId & " ORDER BY MLINE")
+        Assert.Equal({2980D, 2990D, 3000D}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("MNETAMOUNT"))).ToArray())
+        Assert.Equal(-20D, CDec(dt.Rows(0)("MDELTAAMOUNT")))
+        Assert.Equal(3000D, CDec(dt.Rows(0)("MORIGINALAMOUNT")))
+        Dim bill As DataRow = Query("SELECT MSTATEMENT, MSCHEDULE FROM T_REPORTTAXBILLBATCHDATA WHERE MTAXBILLBATCHID = " & iBatchId).Rows(0)
+        Assert.Contains("Base Total Real Property Tax Levy July 1, 2005 to June 30, 2006 3000.00", CStr(bill("MSTATEMENT")))
+        Assert.StartsWith("A 07/31/2005 2980.00~", CStr(bill("MSCHEDULE")))
+        Assert.Equal(0D, CDec(Query("SELECT MREQPRINTSTATUS FROM T_PRINTSTATUS WHERE MPRINTSTATUSID = 70001").Rows(0)(0)))
+    End Sub
+
+    ' RP8: the batch rows go to numbered .dat files (one bill each here) with a header and the
+    ' wording of master bill type 15600; GetParameters reads the same wording on demand.
+    <Fact>
+    Public Sub Execute_WritesTheBatchToDatFiles_AndGetParametersReadsTheWording()
+        Exec("INSERT INTO T_REPORTTAXBILLBATCHDATA (MTAXBILLBATCHID, MPRINTSTATUSID, MPROPERTYID, MTAXYEAR, MPROPERTYNUMBER, F992_SERVICEFEE) VALUES " &
+                 "(71001, 2, 71002, 2006, '0002-B', NULL), (71001, 1, 71001, 2006, '0001-A', 12.5)",
+             "INSERT INTO T_REPORTTAXBILLPARAMETERS (BillType, mBillType, FieldName, TextValue) VALUES " &
+                 "('Default', 15600, 'mField13A', 'CALL 311'), ('Default', 15600, 'mField001', 'LEVY')")
+        Dim sDir As String = Path.Combine(Path.GetTempPath(), "taxbill-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(sDir)
+
+        Dim exporter As New TaxBillExporter(moCon, Path.Combine(sDir, "bills.dat"), 15600, 71001, "Q"c)
+        exporter.MaxLinesPerFile = 1
+        exporter.Execute(New Label, 2)
+
+        Dim first() As String = File.ReadAllLines(Path.Combine(sDir, "bills_1.dat"))
+        Assert.Contains("|MPROPERTYNUMBER(#2)|", first(0))
+        Assert.EndsWith("|SERVICE_FEE_LABEL(#" & (first(0).Split("|"c).Length - 1) & ")", first(0))
+        Assert.Contains("|0001-A|", first(1))
+        Assert.Contains("|CALL 311|", first(1))
+        Assert.EndsWith("|SERVICE FEE RATE", first(1))
+        Dim second() As String = File.ReadAllLines(Path.Combine(sDir, "bills_2.dat"))
+        Assert.Equal(first(0), second(0))
+        Assert.Contains("|0002-B|", second(1))
+        Assert.EndsWith("|", second(1))
+
+        Dim rp As New ReportParameters
+        TaxBillExporter.GetParameters(moCon, rp, 15601)
+        Assert.Equal("REAL PROPERTY PART YEAR", rp("mField001"))
+        Assert.Equal("CALL 311", rp("mField13A"))
+    End Sub
+End Class
