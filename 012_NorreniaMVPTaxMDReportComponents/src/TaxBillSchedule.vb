@@ -6,10 +6,10 @@ Imports Norrenia.MVPTax.TaxCalc
 ''' </summary>
 ''' <remarks>
 ''' The DataSet returned holds the tables CalcHandler reads (TaxDetail, TaxDetailLine, Payment,
-''' PaymentDetail, tbDueDateData), OverPayment, CalcHandler's result as BalanceDue, and two summaries
-''' of it per tax detail, flag and due date: BalanceDueTable (NetAmountDue is the amount to pay on
-''' that date) and BalanceDueNow (as of the effective date; NetAmountDue is the balance before
-''' interest and discount).
+''' PaymentDetail, tbDueDateData), OverPayment, and CalcHandler's results summed per tax detail,
+''' flag and due date: BalanceDueTable for the due dates (NetAmountDue is the amount to pay on that
+''' date) and BalanceDueNow for the effective date (NetAmountDue is the balance before interest and
+''' discount). BalanceDue is CalcHandler's own table for the effective date.
 ''' </remarks>
 Public Class TaxBillSchedule
   Implements IMvpTaxBillSchedule
@@ -67,8 +67,6 @@ Public Class TaxBillSchedule
 
     Dim BalanceDue As DataTable = Nothing
     CalcHandler.CalculateTaxBill(ds, TaxSet, BalanceDue, iYear, pEffectiveDate)
-    BalanceDue.TableName = "BalanceDue"
-    ds.Tables.Add(BalanceDue)
     ds.Tables.Add(Summarize(BalanceDue, ds.Tables("TaxDetail"), "BalanceDueTable", "mNetAmtDue"))
 
     ' The amount due now: the same calculation with the effective date as the only due date.
@@ -76,6 +74,8 @@ Public Class TaxBillSchedule
     dsNow.Tables("tbDueDateData").Rows.Clear()
     dsNow.Tables("tbDueDateData").Rows.Add(pEffectiveDate, "A")
     CalcHandler.CalculateTaxBill(dsNow, TaxSet, BalanceDue, iYear, pEffectiveDate)
+    BalanceDue.TableName = "BalanceDue"
+    ds.Tables.Add(BalanceDue)
     ds.Tables.Add(Summarize(BalanceDue, ds.Tables("TaxDetail"), "BalanceDueNow", "mBalAmtDue"))
 
     Return ds

@@ -194,10 +194,10 @@ namespace Norrenia.MVPTax.TaxCalc
 			// empty, gives 0.
 			if(billSubType =="S2")
 			{
-				// The rate is stored as a percent, so it is divided by 100 and rounded to two
-				// places. For example, a stored 1.5 becomes 0.02, not 0.015. If no row matches the
-				// year and fund, indexing [0] throws.
-				decimal taxRate = decimal.Round(decimal.Parse(Calculations.TaxSet.Tables["TaxSetDetails"].Select("taxyear = " + Calculations.TaxYear.ToString() + " and mfundprofileid = 10400")[0]["mtaxrate"].ToString())/100,2);
+				// The rate is stored as a percent, so it is divided by 100 and rounded to four
+				// places. For example, a stored 1.5 becomes 0.015. If no row matches the year and
+				// fund, indexing [0] throws.
+				decimal taxRate = decimal.Round(decimal.Parse(Calculations.TaxSet.Tables["TaxSetDetails"].Select("taxyear = " + Calculations.TaxYear.ToString() + " and mfundprofileid = 10400")[0]["mtaxrate"].ToString())/100,4);
 				return grossTaxAmount * taxRate;
 			}
 			else
@@ -216,9 +216,9 @@ namespace Norrenia.MVPTax.TaxCalc
 		{
 			if(billSubType =="S2")
 			{
-				// Same lookup as the city charge but for fund 10500, again rounded to two places
+				// Same lookup as the city charge but for fund 10500, again rounded to four places
 				// after dividing by 100.
-				decimal taxRate = decimal.Round(decimal.Parse(Calculations.TaxSet.Tables["TaxSetDetails"].Select("taxyear = " + Calculations.TaxYear.ToString() + " and mfundprofileid = 10500")[0]["mtaxrate"].ToString())/100,2);
+				decimal taxRate = decimal.Round(decimal.Parse(Calculations.TaxSet.Tables["TaxSetDetails"].Select("taxyear = " + Calculations.TaxYear.ToString() + " and mfundprofileid = 10500")[0]["mtaxrate"].ToString())/100,4);
 				return grossTaxAmount * taxRate;
 			}
 			else
