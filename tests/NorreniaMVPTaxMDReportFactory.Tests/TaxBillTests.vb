@@ -4,6 +4,7 @@ Imports System.IO
 Imports System.Linq
 Imports System.Windows.Forms
 Imports Norrenia.MVPTax.MD.ReportComponents
+Imports Norrenia.MVPTax.MD.ReportFactory
 Imports Norrenia.MVPTax.MD.ReportLib
 Imports Xunit
 
@@ -12,8 +13,10 @@ Public Class TaxBillTests
     Implements IClassFixture(Of DbFixture)
 
     Private ReadOnly moCon As OracleConnection
+    Private ReadOnly moDb As DbFixture
 
     Public Sub New(ByVal oDb As DbFixture)
+        moDb = oDb
         moCon = New OracleConnection(DbFixture.CONNECT)
         moCon.Open()
     End Sub
@@ -32,11 +35,11 @@ Public Class TaxBillTests
         Return dt
     End Function
 
-    ' RP7: a queued 2006 annual bill (state 1000.00, city 2000.00) goes through the batch; its
-    ' schedule comes from TaxCalc: 1% city discount by July 31, 0.5% by August 31, none at the
-    ' first installment due date of the calendar.
+    ' RP7: a queued 2006 annual bill (state 1000.00, city 2000.00) is run from the demonstrator's
+    ' "Calculate" button as the report factory hosts it; the schedule comes from TaxCalc: 1% city
+    ' discount by July 31, 0.5% by August 31, none at the calendar's first installment due date.
     <Fact>
-    Public Sub Calculate_WritesTheBatchWithSchedulesFromTaxCalc()
+    Public Sub PreCalc_WritesTheBatchWithSchedulesFromTaxCalc()
         Exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MFUNDPROFILEID, MSHORTNAME, MLONGNAME, MTAXRATE, MPRINTORDER, MBEGTAXYEAR, MENDTAXYEAR, MEFFSTATUS, MBEGEFFDATE) VALUES " &
                  "(70001, 10000, 'STATE', 'State Tax', 0.112, 1, 200000000, 999999999, 'A', '2000-01-01'), (70002, 10100, 'CITY', 'City Tax', 2.28, 2, 200000000, 999999999, 'A', '2000-01-01')",
              "INSERT INTO T_FUNDPROFILE (mFundProfileId, mFundId, mFundType, mbegTaxYear, mendTaxYear, meffStatus) VALUES " &
@@ -51,9 +54,22 @@ Public Class TaxBillTests
              "INSERT INTO T_PRINTSTATUS (MPRINTSTATUSID, mpropertyid, mtaxyear, mbilltype, mPrintStatus, MReqPrintStatus, mPropertyType, meffstatus) VALUES " &
                  "(70001, 70001, 2006, 15600, 15575, 1, 800, 'A')")
 
-        Dim calc As New TaxBillCalculator(moCon, New TaxBillSchedule(moCon))
-        Dim iBatchId As Integer = calc.Calculate(TaxBillCalculator.QueueTypes.TypeQ, 15600, 800, 2006, New Label, True, 0, Nothing)
+        RunWithin(Sub()
+                      Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+                      oFactory.Make(DbFixture.CatalogRow("Tax Bills", "T", "MVPTaxBillDemonstrator", "TaxBill.rpt"))
+                      Dim frm As frmReportParameters = Application.OpenForms.OfType(Of frmReportParameters)().Single()
+                      Try
+                          frm.cmbTaxYear.SelectedIndex = frm.cmbTaxYear.FindStringExact("2006")
+                          Dim uc As UserControl = frm.myControl.GetBase()
+                          uc.Controls.Find("cmbBillType", True)(0).Text = "15600"
+                          uc.Controls.Find("cmbQueue", True)(0).Text = "Q"
+                          CType(uc.Controls.Find("btnPreCalc", True)(0), Button).PerformClick()
+                      Finally
+                          frm.Close()
+                      End Try
+                  End Sub)
 
+        Dim iBatchId As Integer = CInt(Query("SELECT MTAXBILLBATCHID FROM T_REPORTTAXBILLBATCHDATA WHERE MPROPERTYID = 70001").Rows(0)(0))
         Dim dt As DataTable = Query("SELECT MLINE, MNETAMOUNT, MDELTAAMOUNT, MORIGINALAMOUNT FROM T_REPORTTAXBILLSCHEDULE WHERE MTAXBILLBATCHID = " & iBatchId & " ORDER BY MLINE")
         Assert.Equal({2980D, 2990D, 3000D}, dt.Rows.Cast(Of DataRow).Select(Function(r) CDec(r("MNETAMOUNT"))).ToArray())
         Assert.Equal(-20D, CDec(dt.Rows(0)("MDELTAAMOUNT")))
@@ -62,6 +78,28 @@ Public Class TaxBillTests
         Assert.Contains("Base Total Real Property Tax Levy July 1, 2005 to June 30, 2006 3000.00", CStr(bill("MSTATEMENT")))
         Assert.StartsWith("A 07/31/2005 2980.00~", CStr(bill("MSCHEDULE")))
         Assert.Equal(0D, CDec(Query("SELECT MREQPRINTSTATUS FROM T_PRINTSTATUS WHERE MPRINTSTATUSID = 70001").Rows(0)(0)))
+        ' The demonstrator exports the batch to the working folder.
+        Dim exported() As String = Directory.GetFiles(Environment.CurrentDirectory, "TaxBill_Batch" & iBatchId & "_*_1.dat")
+        Assert.Single(exported)
+        File.Delete(exported(0))
+    End Sub
+
+    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
+    ''' holding it.</summary>
+    Private Sub RunWithin(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              body()
+                                          Catch ex As Exception
+                                              err = ex
+                                          End Try
+                                      End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        Assert.True(t.Join(60000), "no return within 60 seconds (a message box is open)")
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
     ' RP8: the batch rows go to numbered .dat files (one bill each here) with a header and the
