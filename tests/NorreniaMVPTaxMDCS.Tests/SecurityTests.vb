@@ -60,7 +60,10 @@ Public Class CsFixture
                  "id", lUser, "role", ROLE, "beg", dtBeg, "end", dtEnd)
         Next
 
-        exec("INSERT INTO T_Calendar VALUES (900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+        ' This year's calendar, unless the database already holds one (db/90_seed.sql): the calendar
+        ' keeps one per year.
+        exec("INSERT INTO T_Calendar SELECT 900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = :year AND meffStatus = 'A')",
              "year", Today.Year, "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_CalendarComponentType VALUES (4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_CalendarComponent VALUES (900001, 900001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
