@@ -344,6 +344,13 @@ PROC_ERR:
 
 
     Public Function resetSavedValues(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+        ' Puts back what persist saved, after a failed save of the transaction.
+        IsNew = mbSaveIsNew
+        IsDeleted = mbSaveIsDeleted
+        HasChanged = mbSaveHasChanged
+        changeTimeStamp = mdtSaveChangeTimeStamp
+        begEffDate = mdtSaveBegEffDate
+        Return True
     End Function
 
     Private Function retire(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean

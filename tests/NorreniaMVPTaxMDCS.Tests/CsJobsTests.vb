@@ -313,12 +313,14 @@ Public Class CsJobsTests
                          oItem.PanelId = oPanel.PanelId
                          Assert.True(save(0, oItem), sErrDescr)
                      End Sub)
-        Dim colPanels As New Collection, colItems As New Collection
-        Dim oByName As New PanelItem With {.PanelItemName = "BillRun"}
+        Dim colPanels As New Collection, colItems As New Collection, dtControls As DataTable = Nothing
+        Dim oByName As New PanelItem With {.PanelItemName = "BillRun"}, oFormItem As New PanelItem With {.PanelItemId = 900001}
         Db.RunWithin(Sub()
                          Assert.True(oPanel.getAllInfo(Now, colPanels, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oByName.getInfoByPanelItemName(Now, colItems, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oByName.getRelatedPanelItemControls(Now, oFormItem, dtControls, lErrno, sErrDescr), sErrDescr)
                      End Sub)
+        Assert.Equal({"txtName", "btnSave", "txtMemo"}, oFormItem.PanelItemControls.Cast(Of PanelItemControl)().Select(Function(o) o.ControlName))
         Dim oLoaded As Panel = colPanels(CStr(oPanel.PanelId))
         Assert.Equal({"frmBillRun"}, oLoaded.panelItems.Cast(Of PanelItem)().Select(Function(o) o.FormName))
         Assert.Equal(oItem.PanelItemId, CType(colItems(1), PanelItem).PanelItemId)
