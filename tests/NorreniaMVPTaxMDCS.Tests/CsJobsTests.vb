@@ -49,7 +49,7 @@ Public Class CsJobsTests
     End Function
 
     <Fact>
-    Public Sub Calendar_GivesTheYearsDueDatesAndTaxYearCodes_AndSavesAChangeWithItsFlag()
+    Public Sub Calendar_GivesTheYearsDueDatesAndTaxYearCodes()
         Dim oCalendar As New MVPCalendar
         Dim d1 As Date, d2 As Date, lCode As Integer, sYears(,) As String = Nothing
 
@@ -72,7 +72,10 @@ Public Class CsJobsTests
         Dim oOtherType As New MVPCalendar With {.propertyType = 801}
         Db.RunWithin(Sub() Assert.True(oOtherType.getTaxYearByComponentTypeId(New Date(YEAR + 1, 5, 5), 4, iYear, lErrno, sErrDescr), sErrDescr))
         Assert.Equal(YEAR + 1, iYear)
+    End Sub
 
+    <Fact>
+    Public Sub Calendar_PersistSavesTheChangedCalendarWithItsComponentsAndFlags()
         Dim oYear As New MVPCalendar
         Db.RunWithin(Sub()
                          Assert.True(oYear.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
