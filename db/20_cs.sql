@@ -241,7 +241,7 @@ CREATE TABLE T_Calendar (
   mdescr varchar,
   mdescrShort varchar,
   mopenStatus varchar,
-  mpropertyType numeric,
+  mpropertyType numeric DEFAULT 800,  -- TR's insertCalendar writes none; every calendar is 800
   mbegEffDate timestamp,
   mendEffDate timestamp,
   muserId varchar,

@@ -90,6 +90,9 @@ Public Class CsJobsTests
         Assert.Equal(1L, Db.scalar("SELECT count(*) FROM T_Calendar WHERE mcalendarId = 900091 AND mendEffDate < now()"))
         Assert.Equal({"A -1s", "A open"}, history("T_CalendarComponent", "mcalendarComponentId", 900092))
         Assert.Equal(New Date(YEAR, 7, 28, 23, 59, 59), Db.scalar("SELECT mendDate FROM T_CalendarComponent WHERE mcalendarComponentId = 900092 AND mbegDate = :d", "d", New Date(YEAR, 7, 2)))
+        Dim sDescr As String = ""
+        Assert.True(New MVPCalendar().getTaxYearDescription(YEAR, sDescr))
+        Assert.Equal("Tax year 2091 (revised)", sDescr)
         Assert.Equal({"17 closing"}, Db.rows("SELECT mflagType || ' ' || mnote FROM T_Flag WHERE mobjectId = 900091 AND meffStatus = 'A'"))
     End Sub
 
