@@ -14,4 +14,9 @@ fi
 export MONO_IOMAP=all
 bash db/start.sh --reset
 dotnet build Suite.sln
-xvfb-run -a dotnet test Suite.sln --no-build -m:1
+# One test project after another on the shared database, each with its own X server.
+rc=0
+for p in tests/*/*.*proj; do
+  xvfb-run -a dotnet test "$p" --no-build || rc=1
+done
+exit $rc
