@@ -12,6 +12,8 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 export MONO_IOMAP=all
+# Build nodes that stay alive would run the tests later without the X server's DISPLAY.
+export MSBUILDDISABLENODEREUSE=1
 bash db/start.sh --reset
 dotnet build Suite.sln
 # One test project after another on the shared database, each with its own X server.

@@ -20,9 +20,12 @@ Public Class BrJobsFixture
         oConnection.Open()
         exec(oConnection, "DELETE FROM T_CalendarComponent WHERE mcalendarComponentId = 910001")
         exec(oConnection, "DELETE FROM T_Calendar WHERE mcalendarId = 910001")
-        exec(oConnection, "INSERT INTO T_Calendar VALUES (910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+        ' Unless the database already holds this year's calendar (db/90_seed.sql): one calendar a year.
+        exec(oConnection, "INSERT INTO T_Calendar SELECT 910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = :year AND meffStatus = 'A')",
              "year", Today.Year, "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_CalendarComponent VALUES (910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+        exec(oConnection, "INSERT INTO T_CalendarComponent SELECT 910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE EXISTS (SELECT 1 FROM T_Calendar WHERE mcalendarId = 910001)",
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
         exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
