@@ -12,6 +12,13 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 export MONO_IOMAP=all
+# Build nodes that stay alive would run the tests later without the X server's DISPLAY.
+export MSBUILDDISABLENODEREUSE=1
 bash db/start.sh --reset
 dotnet build Suite.sln
-xvfb-run -a dotnet test Suite.sln --no-build
+# One test project after another on the shared database, each with its own X server.
+rc=0
+for p in tests/*/*.*proj; do
+  xvfb-run -a dotnet test "$p" --no-build || rc=1
+done
+exit $rc

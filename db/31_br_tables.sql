@@ -3,7 +3,8 @@
 -- (INSERT column lists, select lists, WHERE columns) and the BR classes register. Oracle
 -- NUMBER -> numeric, DATE -> timestamp, VARCHAR2 -> varchar; unquoted names; plain tables.
 -- Tables of other files are not repeated here: 10_core.sql (T_ClassTableMap, T_Counter,
--- T_ZipCode, T_TransferHistory/From/To/ToParty), 20_cs.sql (security, calendar), 30_br_core.sql
+-- T_ZipCode, T_TransferHistory/From/To/ToParty), 20_cs.sql and 21_cs_jobs.sql (security,
+-- calendar, T_Flag, T_Concurrent), 30_br_core.sql
 -- (T_SysType, T_FundProfile, the Base classes' map rows), 40_balancedue.sql (T_Property,
 -- payments, tax details, remittances...). Views over those tables: 41_br_views.sql.
 
@@ -1877,46 +1878,9 @@ CREATE TABLE T_LENDERPROFILE (
   mchangeTimeStamp timestamp
 );
 
--- BasBr.buildSQLConstruct wraps a field of a case-insensitive search in Ucase(...) (gsUCASE):
--- the schema's upper-casing function. A number has no case: it comes back as the number, to be
+-- BasBr.buildSQLConstruct wraps a field of a case-insensitive search in Ucase(...) (gsUCASE);
+-- 00_compat.sql gives it for text. A number has no case: it comes back as the number, to be
 -- compared with the number the criterion gives (search on T_TransferHistory.mtransferNumber).
-CREATE FUNCTION ucase(s text) RETURNS text LANGUAGE sql IMMUTABLE AS $$
-    SELECT upper(s);
-$$;
-
 CREATE FUNCTION ucase(n numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS $$
     SELECT n;
 $$;
-
--- The flags and record locks BR's property and party saves use through CS's Flag and Concurrent
--- (Tran.insertFlag / getFlagByObjectId; Tran insert/get/deleteConcurrent). These are CS's tables:
--- kept only if 20_cs*.sql has not made them.
-CREATE TABLE IF NOT EXISTS T_Flag (
-  mflagId numeric,
-  mbegTaxYear numeric,
-  mendTaxYear numeric,
-  mbegEffDate timestamp,
-  mendEffDate timestamp,
-  mobjectType varchar,
-  mobjectId numeric,
-  mflagType numeric,
-  mnote varchar,
-  mflagState numeric,
-  mflagOrigin numeric,
-  muserRemovable numeric,
-  muserId varchar,
-  meffStatus varchar,
-  mchangeTimeStamp timestamp
-);
-
-CREATE TABLE IF NOT EXISTS T_Concurrent (
-  mconcurrentId numeric,
-  mlockedTimeStamp timestamp,
-  mmachineId varchar,
-  muserId varchar,
-  mobjectType varchar,
-  mobjectId numeric,
-  mtaxYear numeric,
-  mlockType numeric,
-  mlockingFunction varchar
-);

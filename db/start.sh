@@ -9,7 +9,6 @@
 #   - db/start.sh --reset drops the database and loads it again.
 # Installs nothing (.ci/run installs postgresql-15 and postgresql-15-orafce).
 set -euo pipefail
-
 DB_DIR="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 PGBIN=/usr/lib/postgresql/15/bin
 PGDATA="${MVPTAX_PGDATA:-/var/tmp/mvptax-pg}"
@@ -19,6 +18,9 @@ DBNAME=mvptax
 # Login roles: "sa" is the login of 004's connection string; "mvptax" is the login of the
 # app.config "Prod" connection string.
 ROLES=("sa:YOUR_PASSWORD" "mvptax:mvptax")
+# One run at a time for a cluster: test projects start it side by side.
+exec 9>"$PGDATA.lock"
+flock 9
 
 RESET=0
 [ "${1:-}" = "--reset" ] && RESET=1
@@ -46,7 +48,7 @@ fi
 
 if ! as_owner "$PGBIN/pg_ctl" -D "$PGDATA" status >/dev/null 2>&1; then
   as_owner "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGDATA/server.log" -w -t 60 \
-    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null
+    -o "-p $PGPORT -k $SOCKDIR -c listen_addresses=localhost" start >/dev/null 9>&-   # the server keeps no lock
 fi
 
 for r in "${ROLES[@]}"; do

@@ -461,7 +461,7 @@ Public Class CalendarComponent
 
             ' The query uses only the date part of dtEffDate. The component types are then read as
             ' of the current timestamp.
-            If goTranconnect.tran.getCalendarComponentByComponentType(800, lComponentType, dtEffDate.Date, dtCurrentTimeStamp, saCalendarComponent, lErrno, sErrDescr) Then
+            If goTranconnect.tran.getCalendarComponentByComponentType(lPropertyType, lComponentType, dtEffDate.Date, dtCurrentTimeStamp, saCalendarComponent, lErrno, sErrDescr) Then
                 If Not unPack(saCalendarComponent, dtCurrentTimeStamp, lErrno, sErrDescr) Then
                     Exit Function
                 End If
@@ -573,10 +573,9 @@ Public Class CalendarComponent
             ' New rows start active and open-ended.
             effStatus = "A"
 
-            ' Appending " 23:59:59" makes the period cover its whole last day. This works only
-            ' while endDate has no time part; otherwise CDate raises and create returns False.
+            ' Appending " 23:59:59" to the end day makes the period cover its whole last day.
             If moTranConnect.tran.insertCalendarComponent(mcalendarComponentId, mbegEffDate, mendEffDate _
-                  , parseQuote(mdescr, 1), mbegDate, CDate(mendDate & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp _
+                  , parseQuote(mdescr, 1), mbegDate, CDate(mendDate.Date & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp _
                   , theCalendar.calendarId, theCalendarComponentType.calendarComponentTypeId _
                   , lErrno, sErrDescr) Then
                 create = True
@@ -706,7 +705,7 @@ Public Class CalendarComponent
                 effStatus = "A"
 
                 If moTranConnect.tran.insertCalendarComponent(mcalendarComponentId, mbegEffDate, mendEffDate _
-                    , parseQuote(mdescr, 1), mbegDate, CDate(mendDate & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp, theCalendar.calendarId _
+                    , parseQuote(mdescr, 1), mbegDate, CDate(mendDate.Date & " 23:59:59"), muserId, meffStatus, mchangeTimeStamp, theCalendar.calendarId _
                     , theCalendarComponentType.calendarComponentTypeId, lErrno, sErrDescr) Then
                     update = True
                 End If

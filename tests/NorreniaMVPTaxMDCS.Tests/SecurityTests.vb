@@ -60,7 +60,10 @@ Public Class CsFixture
                  "id", lUser, "role", ROLE, "beg", dtBeg, "end", dtEnd)
         Next
 
-        exec("INSERT INTO T_Calendar VALUES (900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+        ' This year's calendar, unless the database already holds one (db/90_seed.sql): the calendar
+        ' keeps one per year.
+        exec("INSERT INTO T_Calendar SELECT 900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = :year AND meffStatus = 'A')",
              "year", Today.Year, "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_CalendarComponentType VALUES (4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_CalendarComponent VALUES (900001, 900001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
@@ -134,6 +137,9 @@ Public Class SecurityTests
         Assert.Equal(0, lErrno)
         Assert.Equal("Assessment", oSecurity.activeUserProfile.activeGroup.GroupName)
         Assert.Equal("Clerk", oSecurity.activeUserProfile.activeRole.RoleName)
+        Dim bSuperUser As Boolean = True
+        Assert.True(oSecurity.isSuperUser(bSuperUser, lErrno, sErrDescr))
+        Assert.False(bSuperUser)
     End Sub
 
     <Fact>
@@ -173,11 +179,12 @@ Public Class SecurityTests
     End Sub
 
     ''' <summary>
-    ''' The form getSecurityControls is given: its controls sit in panel2.
+    ''' The form getSecurityControls and GetFormControls are given: its controls sit in panel2.
     ''' </summary>
     Public Class CS2Form
         Inherits Form
         Public panel2 As New System.Windows.Forms.Panel
+        Public MainMenu1 As New MainMenu
         Public Sub New()
             Name = "frmCS2"
             Controls.Add(panel2)
@@ -213,5 +220,21 @@ Public Class SecurityTests
         Assert.True(oForm.panel2.Controls("txtMemo").Enabled)
         Assert.False(oForm.panel2.Controls("txtOther").Enabled)
         oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GetFormControls_ListsTheFileMenuInControlsTxt()
+        Dim oForm As New CS2Form
+        Dim oFile As New MenuItem("File")
+        oFile.MenuItems.Add("Open")
+        oFile.MenuItems.Add("Exit")
+        oForm.MainMenu1.MenuItems.Add(New MenuItem("Help"))
+        oForm.MainMenu1.MenuItems.Add(oFile)
+        Directory.CreateDirectory("C:\Nordelin".Replace("\"c, Path.DirectorySeparatorChar))   ' the folder it writes to
+
+        SecuritySystem.GetFormControls(oForm)
+
+        Assert.Equal({"File :: 1 :: True :: True", "Open :: 0 :: True :: True", "Exit :: 1 :: True :: True"},
+                     File.ReadAllLines("C:\Nordelin\controls.txt"))
     End Sub
 End Class
