@@ -2113,6 +2113,16 @@ L1:
     End Function
 
     ''' <summary>
+    ''' Saves the party as Base does, then its flags (createFlag, removeFlag, storeNSFFlag), as
+    ''' RealProperty saves its own.
+    ''' </summary>
+    Public Overrides Function Persist(ByVal oTranConnect As CS.TranConnect, ByVal iTaxYear As Integer, ByVal dtEffDate As Date, _
+                                      ByVal sUserId As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = vbNullString) As Boolean
+        If Not MyBase.Persist(oTranConnect, iTaxYear, dtEffDate, sUserId, lErrNo, sErrDescr) Then Return False
+        Return persistFlag(dtEffDate, sUserId, lErrNo, sErrDescr)
+    End Function
+
+    ''' <summary>
     ''' Saves every flag in mcolFlag, including those marked deleted, against this party.
     ''' </summary>
     Private Function persistFlag(ByRef vEffDate As Object, _

@@ -115,11 +115,11 @@ Public Class BrJobsTests
     End Sub
 
     ''' <summary>A new party with its name and address, saved.</summary>
-    Private Function newParty(ByVal sName As String) As Party
+    Private Function newParty(ByVal sName As String, Optional ByVal iNSFValue As Integer = 0) As Party
         Dim oParty As New Party
         Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
         Assert.True(oParty.storeInfo(sName, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
-                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, iNSFValue, 0, lErrNo, sErrDescr), sErrDescr)
         Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Return oParty
     End Function
@@ -307,5 +307,15 @@ Public Class BrJobsTests
         Assert.True(CType(colOwners(1), MultipleOwner).getMultipleOwnerAsXML(sXml, lErrNo, sErrDescr), sErrDescr)
         Assert.Contains("<mpartyId>" & oParty.partyId & "</mpartyId>", sXml)
         Assert.Contains("<mpercentOfOwnership>50</mpercentOfOwnership>", sXml)
+    End Sub
+
+    <Fact>
+    Public Sub BR2_PartyWithABadCheck_KeepsItsNSFFlag()
+        Dim oParty As Party = newParty("NSF" & oRandom.Next(100000, 999999), 1)
+
+        Dim oRead As New Party
+        oRead.partyId = oParty.partyId
+        Assert.True(oRead.getInfo(Now, 4, lErrNo, sErrDescr), sErrDescr) ' flags of the billing year
+        Assert.True(oRead.flagExists(10012)) ' giNSFFLAG
     End Sub
 End Class
