@@ -47,3 +47,19 @@ CREATE VIEW V_REPORTATTRIBUTESBYREPORTNAME AS
     FROM T_REPORTATTRIBUTE a JOIN T_REPORTCATALOG c ON c.REPORTID = a.REPORTID;
 
 INSERT INTO T_REPORTCATALOG (REPORTID, REPORTNAME, REPORTDESCRIPTION) VALUES (0, 'default', 'Attributes every report gets');
+
+-- The 'default' attributes ReportFormatter gives every report: fonts of the report areas, number
+-- formats and the page.
+INSERT INTO T_REPORTATTRIBUTE (REPORTID, REPORTAREA, ATTRIBUTENAME, ATTRIBUTEVALUE) VALUES
+  (0, 'detail', 'fontface', 'Arial'),
+  (0, 'detail', 'fontsize', '9'),
+  (0, 'pheader', 'fontface', 'Arial'),
+  (0, 'pheader', 'fontsize', '10'),
+  (0, 'pheader', 'fontstyle', 'bold'),
+  (0, 'currencyfield', 'decimalplaces', '2'),
+  (0, 'numberfield', 'decimalplaces', '0'),
+  (0, 'page', 'orientation', 'portrait'),
+  (0, 'page', 'topMargin', '720'),
+  (0, 'page', 'bottomMargin', '720'),
+  (0, 'page', 'leftMargin', '720'),
+  (0, 'page', 'rightMargin', '720');

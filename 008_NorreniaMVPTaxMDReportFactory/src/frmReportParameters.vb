@@ -84,6 +84,8 @@ Public Class frmReportParameters
             Trace.WriteLine("frmReportParameters.btnOK_Click() ... There is no ParameterInterface specified")
 
         Else
+            ' A control that validates its input keeps the dialog open while the input is invalid.
+            If TypeOf myControl Is IMvpValidationComponent AndAlso Not CType(myControl, IMvpValidationComponent).ValidateInput() Then Exit Sub
             ' The form is hidden before calling the factory and closed only once the callback
             ' returns. With no return format the dialog stays open.
             If myControl.ReturnsSql() AndAlso myControl.ReturnsParameters Then

@@ -124,7 +124,7 @@ Public Class MVPParamAdjustmentDetail
                     rows = Nothing
                 End If
                 mRP("pAdjustments") = adjs
-                mRP("Criteria", ReportLib.ReportParameters.Types.STRING) &= description
+                mRP("Criteria", ReportLib.ReportParameters.Types.STRING) = mRP("Criteria") & description
             Catch ex As Exception
                 ' On failure the message is shown and mRP is returned with only the keys set so
                 ' far.

@@ -3,8 +3,8 @@ Imports Norrenia.MVPTax.MD.ReportLib
 
 
 ''' <summary>
-''' Two-list picker whose right list (ListBox2) holds the chosen items. Loading fills ListBox2,
-''' so every item starts out chosen until the user moves it left.
+''' Two-list picker whose right list (ListBox2) holds the chosen items. Loading fills the left
+''' list (ListBox1), and the user moves the chosen items right.
 ''' </summary>
 Public Class MVPSpecialAssessment
     Implements IMvpParameterComponent
@@ -114,15 +114,15 @@ Public Class MVPSpecialAssessment
         daData = New OracleDataAdapter(strSQL, cnn)
         daData.Fill(tblData)
 
-        ListBox2.BeginUpdate()
+        ListBox1.BeginUpdate()
         For Each dr In tblData.Rows
             di = New MVPDataItem
             di.Name = dr(2) & " - " & dr(1)
             ' The detail ID must fit in Integer.
             di.Value = dr(3)
-            ListBox2.Items.Add(di)
+            ListBox1.Items.Add(di)
         Next
-        ListBox2.EndUpdate()
+        ListBox1.EndUpdate()
 
     End Sub
     Private bReady As Boolean = False

@@ -67,7 +67,7 @@ Partial Public Class MVPStateOfMaryland
             rp("p_strDate", ReportParameters.Types.user) = month.Name.Substring(0, 3) & ". " & intYear.ToString
             rp("p_intReportNum", ReportParameters.Types.user) = txtRptNum.Text
             ' rptType.ToString returns the type's Name.
-            rp("Criteria", ReportParameters.Types.user) = "Type = " & rptType.ToString & ", Number = "
+            rp("Criteria", ReportParameters.Types.user) = "Type = " & rptType.ToString & ", Number = " & txtRptNum.Text
             Return rp
         End Get
         Set(ByVal Value As Norrenia.MVPTax.MD.ReportLib.ReportParameters)

@@ -25,7 +25,6 @@ Public Class MVPTaxBillBatch
 
     Public Property Parameters() As ReportLib.ReportParameters Implements IMvpParameterComponent.Parameters
         Get
-            ' The setter discards its value, so this is the only place rp is created.
             If rp Is Nothing Then
                 rp = New ReportParameters
             End If
@@ -50,7 +49,7 @@ Public Class MVPTaxBillBatch
         End Get
 
         Set(ByVal Value As ReportLib.ReportParameters)
-            ' Noop at this time
+            rp = Value
         End Set
 
     End Property

@@ -119,6 +119,9 @@ Public Class MVPparamReconciliationReport
                   "                      and  to_date ('" & Me.mcEnd.Value.ToShortDateString() & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS') "
         End If
+        If Me.batchNumberTB.Text.Trim.Length > 0 Then
+            lSql = lSql & " and tr.mBatchNumber = " & CInt(Me.batchNumberTB.Text.Trim)
+        End If
         ' All five keys follow in the user's order. Example:
         ' "mPaymentSource,ict.mFileDate,tr.mBatchNumber,tr.mcasheffectivedate,tr.mcashprocessdate".
         lSql = lSql & " ORDER BY " & GetSortOrderBy()

@@ -1,0 +1,287 @@
+-- The report catalog's entries for the parameter controls of 012 (one report per control, named as
+-- RegsterSecurityRoles registers it; RPTFILENAME is its security name), each with the plainest
+-- query over the tables its name points to, taking the control's parameters; and the tables
+-- the controls fill their lists from that no other file defines.
+
+-- Import runs (002 CS InterfaceControl).
+CREATE TABLE T_INTERFACECONTROL (
+  minterfacecontrolid numeric,
+  minterfacetype varchar,
+  mfilename varchar,
+  mfilereference varchar,
+  mfiledate timestamp,
+  miostep varchar,
+  miostatus varchar,
+  miomessage varchar,
+  mbegeffdate timestamp,
+  mendeffdate timestamp,
+  muserid varchar,
+  meffstatus varchar,
+  mchangetimestamp timestamp
+);
+
+-- A tax year's tax set details with their fund, as the report controls list them.
+CREATE TABLE T_REPORTTAXSETDETAILS (
+  mtaxyear numeric,
+  mtaxsetdetailsid numeric,
+  mfundid numeric,
+  mfundtype numeric,
+  mlongname varchar,
+  mtaxrate numeric
+);
+
+-- The batch list of MVPAuditVerification.
+ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mtaxyear numeric;
+ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mbilltype numeric;
+ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mdatecreated timestamp;
+ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mrecordcount numeric;
+
+-- The tax years the parameter form lists (frmReportParameters preselects next year), each with
+-- its tax-year period (July 1 to June 30) as component types 1 and 4, that MVPNewConstruction and
+-- MVPparamBillingAdjustment check date ranges against.
+INSERT INTO T_Calendar (mcalendarId, mtaxYear, mdescr, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp)
+  SELECT 5200 + y, y, 'Tax Year ' || y, TIMESTAMP '2000-01-01', TIMESTAMP '9999-12-31', 'mvptax', 'A', LOCALTIMESTAMP
+    FROM generate_series(extract(year FROM LOCALTIMESTAMP)::int - 5, extract(year FROM LOCALTIMESTAMP)::int + 1) y;
+INSERT INTO T_CalendarComponent (mcalendarComponentId, mcalendarId, mcalendarComponentTypeId, mdescr, mbegDate, mendDate,
+                                 mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp)
+  SELECT mcalendarId * 10 + t, mcalendarId, t, 'Tax Year Period',
+         make_timestamp(mtaxYear::int - 1, 7, 1, 0, 0, 0), make_timestamp(mtaxYear::int, 6, 30, 23, 59, 59),
+         TIMESTAMP '2000-01-01', TIMESTAMP '9999-12-31', 'mvptax', 'A', LOCALTIMESTAMP
+    FROM T_Calendar, (VALUES (1), (4)) c(t) WHERE mdescr = 'Tax Year ' || mtaxYear;
+
+-- PK_ReportAssessment.SummaryOfAssessments(p_intTaxYear, p_curResult OUT REF CURSOR): the tax
+-- year's active tax bases summed by assessment group (the Summary Of Assessments report).
+CREATE SCHEMA pk_reportassessment;
+
+CREATE FUNCTION pk_reportassessment.summaryofassessments(p_inttaxyear numeric, OUT p_curresult refcursor) AS $$
+BEGIN
+    OPEN p_curresult FOR
+        SELECT t.MGROUP, COUNT(*) AS MPROPERTIES, SUM(t.MCURR_TAXBASE) AS MTAXBASE
+          FROM T_SDAT_REAL_TAXVALUES t
+         WHERE t.MTAXYEAR = p_inttaxyear
+           AND t.MEFFSTATUS = 'A'
+         GROUP BY t.MGROUP
+         ORDER BY t.MGROUP;
+END;
+$$ LANGUAGE plpgsql;
+
+INSERT INTO T_REPORTCATALOG (REPORTID, REPORTNAME, RPTFILENAME, REPORTDESCRIPTION, SQLCOMMANDTYPE, SQLCOMMANDTEXT, FORMCLASSNAME, RESULTFILEPATH) VALUES
+  (5201, 'Audit Verification Report For Bills Printed', 'repPAAuditVerForBillsPrin.rpt', 'Audit Verification Report For Bills Printed', 'T',
+   'SELECT BC.* FROM T_REPORTTAXBILLBATCHCONTROL BC WHERE BC.MTAXBILLBATCHID = :pBatchId', 'MVPAuditVerification', '/tmp'),
+  (5202, 'Report List by Name', 'repReportListbyName.rpt', 'Report List by Name', 'T',
+   'SELECT REPORTNAME, REPORTDESCRIPTION, FORMCLASSNAME FROM V_REPORTCATALOG WHERE REPORTID > 0 ORDER BY REPORTNAME', 'MVPChooseSQLSet', '/tmp'),
+  (5203, 'Overpayment By Tax Year', 'repPABreakDwnOverPmtsByYr.rpt', 'Overpayment By Tax Year', 'T',
+   'SELECT MTAXYEAR, COUNT(*) AS MCOUNT, SUM(MAMOUNT) AS MAMOUNT FROM T_OVERPAYMENT WHERE MEFFSTATUS = ''A'' GROUP BY MTAXYEAR ORDER BY MTAXYEAR', 'MVPChooseTaxYears', '/tmp'),
+  (5204, 'Res/Comm File Maintenance Audit Trail', 'repResCommFileMaintAuditTrail.rpt', 'Res/Comm File Maintenance Audit Trail', 'T',
+   'SELECT p.MPROPERTYNUMBER, t.MTAXYEAR, t.MCURR_TAXBASE, t.MASSMT_CHANGE_REASON, t.MCHANGETIMESTAMP FROM T_SDAT_REAL_TAXVALUES t, T_PROPERTY p WHERE p.MPROPERTYID = t.MPROPERTYID AND p.MPROPERTYTYPE = :p_intPropType AND t.MCHANGETIMESTAMP >= :p_dtImportDate ORDER BY p.MPROPERTYNUMBER', 'MVPComResAudit', '/tmp'),
+  (5205, 'Res/Comm File Maintenance Balance Listing', 'repResCommFileMaintBalance.rpt', 'Res/Comm File Maintenance Balance Listing', 'T',
+   'SELECT t.MGROUP, COUNT(*) AS MPROPERTIES, SUM(t.MCURR_TAXBASE) AS MTAXBASE FROM T_SDAT_REAL_TAXVALUES t, T_PROPERTY p WHERE p.MPROPERTYID = t.MPROPERTYID AND p.MPROPERTYTYPE = :p_intPropType AND t.MCHANGETIMESTAMP >= :p_dtImportDate GROUP BY t.MGROUP', 'MVPComResBalance', '/tmp'),
+  (5206, 'Distribution of Overpayment', 'repPADistributionOfOverpay.rpt', 'Distribution of Overpayment', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MAMOUNT, MSTATEAMOUNT, MOPSTATUS FROM T_OVERPAYMENT WHERE MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYNUMBER', 'MVPDistOverpay', '/tmp'),
+  (5207, 'Overpayment Report', 'repPAOverpaymentReport.rpt', 'Overpayment Report', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MAMOUNT, MOPSOURCE, MOPSTATUS, MREASON FROM T_OVERPAYMENT WHERE MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYNUMBER', 'MVPOverpay', '/tmp'),
+  (5208, 'Real Property File Maintenance Audit List', 'repRPropFileMaintAudit.rpt', 'Real Property File Maintenance Audit List', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MCURR_TAXBASE, MASSMT_CHANGE_REASON, MCHANGETIMESTAMP FROM T_SDAT_REAL_TAXVALUES WHERE MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYID', 'MVPRPMainAuditTrail', '/tmp'),
+  (5209, 'Listing Of Revised Bill Processing', 'repPAListOfRevisedBillPro.rpt', 'Listing Of Revised Bill Processing', 'T',
+   'SELECT MTAXBILLBATCHID, MTAXYEAR, MBILLTYPE, MRECORDCOUNT, MDATECREATED FROM T_REPORTTAXBILLBATCHCONTROL WHERE MDATECREATED BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MTAXBILLBATCHID', 'MVPListRevisedBillPro', '/tmp'),
+  (5210, 'Financial Interface Detail', 'repINFinancialIntDetail.rpt', 'Financial Interface Detail', 'T',
+   'SELECT p.MPROPERTYNUMBER, p.MTAXYEAR, p.MAMT_PAID, p.MPAY_DATE FROM T_PAYMENT p, T_PROPERTY pr WHERE pr.MPROPERTYID = p.MPROPERTYID AND pr.MPROPERTYTYPE = :p_intPropertyType AND p.MPAY_DATE BETWEEN :p_dtStart AND :p_dtEnd ORDER BY p.MPROPERTYNUMBER', 'MVPFinancialDetail', '/tmp'),
+  (5211, 'Financial Interface Summary', 'repINFinancialIntSum.rpt', 'Financial Interface Summary', 'T',
+   'SELECT p.MTAXYEAR, COUNT(*) AS MPAYMENTS, SUM(p.MAMT_PAID) AS MAMT_PAID FROM T_PAYMENT p, T_PROPERTY pr WHERE pr.MPROPERTYID = p.MPROPERTYID AND pr.MPROPERTYTYPE = :p_intPropertyType AND p.MPAY_DATE BETWEEN :p_dtStart AND :p_dtEnd GROUP BY p.MTAXYEAR', 'MVPFinancialSumm', '/tmp'),
+  (5212, 'Real Property Report', 'repPARealPropertyReport.rpt', 'Real Property Report', 'T',
+   'SELECT MPROPERTYNUMBER, MPROPERTYTYPE, MCHANGETIMESTAMP FROM T_PROPERTY WHERE MCHANGETIMESTAMP BETWEEN :pStartDate AND :pEndDate ORDER BY MPROPERTYNUMBER', 'MVPFromToDates', '/tmp'),
+  (5213, 'HTC Redemption', 'repPAHTCRedemption.rpt', 'HTC Redemption', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MHOMEOWNERPGTOTALCR_1693 FROM T_SDAT_REAL_INQUIRY WHERE MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYID', 'MVPHTCRedemption', '/tmp'),
+  (5214, 'HTC Verification', 'repPAHTCVerification.rpt', 'HTC Verification', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MHOMEOWNERPGTOTALCR_1693 FROM T_SDAT_REAL_INQUIRY WHERE MHOMEOWNERPGTOTALCR_1693 <> 0 AND MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYID', 'MVPHTCVerification', '/tmp'),
+  (5215, 'Interface Activity Report', 'repInterfaceActivityReport.rpt', 'Interface Activity Report', 'T',
+   'SELECT MINTERFACECONTROLID, MINTERFACETYPE, MFILENAME, MFILEDATE, MIOSTATUS, MIOMESSAGE FROM T_INTERFACECONTROL WHERE MINTERFACETYPE = :pRType AND MBEGEFFDATE >= :pBegEffDate ORDER BY MFILEDATE', 'MVPInterfaceName', '/tmp'),
+  (5216, 'Interface Test', 'repInterfaceTest.rpt', 'Interface Test', 'T',
+   'SELECT MINTERFACECONTROLID, MINTERFACETYPE, MFILENAME, MFILEDATE, MIOSTATUS, MIOMESSAGE FROM T_INTERFACECONTROL WHERE MINTERFACETYPE = :pRType AND MINTERFACECONTROLID = :pInterfaceControlId', 'MVPInterfaceTest', '/tmp'),
+  (5217, 'New Construction', 'repASNewConstruction.rpt', 'New Construction', 'T',
+   'SELECT MPROPERTYNUMBER, MNEWCONSTRUCTION, MCHANGETIMESTAMP FROM T_PROPERTY WHERE MNEWCONSTRUCTION > 0 AND MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYNUMBER', 'MVPNewConstruction', '/tmp'),
+  (5218, 'Real Prop File Maint Change Sheet Listing', 'repRPropFileMaintChangeSheet.rpt', 'Real Prop File Maint Change Sheet Listing', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MASSMT_CHANGE_NO, MASSMT_CHANGE_REASON, MCHANGETIMESTAMP FROM T_SDAT_REAL_TAXVALUES WHERE MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYID', 'MVPPARPFileMaintChangeSh', '/tmp'),
+  (5219, 'Adjustment Detail', 'repPAAdjustmentDetail.rpt', 'Adjustment Detail', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MCHANGEFIELD, MCHANGEDFIELDFROM, MCHANGEDFIELDTO, MLEDGERCREATEDATE FROM T_GENERALLEDGER WHERE MLEDGERCREATEDATE BETWEEN :pBegDate AND :pEndDate ORDER BY MPROPERTYID', 'MVPParamAdjustmentDetail', '/tmp'),
+  (5220, 'Personal Import Combined Total Report', 'repINPerlImpCombinedTotal.rpt', 'Personal Import Combined Total Report', 'T',
+   'SELECT MINTERFACECONTROLID, MFILENAME, MFILEDATE, MIOSTATUS FROM T_INTERFACECONTROL WHERE translate(:plistOfICID, ''()'', '',,'') LIKE ''%,'' || MINTERFACECONTROLID || '',%'' ORDER BY MFILEDATE', 'MVPParamPerlImpCombinedTotal', '/tmp'),
+  (5221, 'Special Benefits District Payment Recap', 'repPASpecBenDistPmtRecap.rpt', 'Special Benefits District Payment Recap', 'T',
+   'SELECT MTAXYEAR, MFUNDID, MLONGNAME, MTAXRATE FROM T_REPORTTAXSETDETAILS WHERE MFUNDID = :p_SpecBenFundID ORDER BY MTAXYEAR', 'MVPparamSpecBenDistPmtRecap', '/tmp'),
+  (5222, 'Special Benefits District Revision', 'repPASpecBenDistRevision.rpt', 'Special Benefits District Revision', 'T',
+   'SELECT MLONGNAME, MTAXRATE, MBEGTAXYEAR, MENDTAXYEAR FROM T_TAXSETDETAILS WHERE translate(:pSpDist, ''()'', '',,'') LIKE ''%,'' || MFUNDPROFILEID || '',%'' ORDER BY MBEGTAXYEAR', 'MVPparamSpecBenDistRevision', '/tmp'),
+  (5223, 'Revised Bill Production List', 'repPARevisedBillProList.rpt', 'Revised Bill Production List', 'T',
+   'SELECT MTAXBILLBATCHID, MTAXYEAR, MBILLTYPE, MRECORDCOUNT, MDATECREATED FROM T_REPORTTAXBILLBATCHCONTROL ORDER BY MTAXBILLBATCHID', 'MVPPrintingOptions', '/tmp'),
+  (5224, 'Property Listing', 'repPropertyListing.rpt', 'Property Listing', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MGROUP, MCURR_TAXBASE FROM T_SDAT_REAL_TAXVALUES WHERE :p_cAssessGrp IN (''All'', MGROUP) ORDER BY MPROPERTYID', 'MVPPropertyListing', '/tmp'),
+  (5225, 'Report List By Specification', 'repReportListBySpecification.rpt', 'Report List By Specification', 'U',
+   NULL, 'MVPSQLListbox', '/tmp'),
+  (5226, 'Real Property Sales History', 'repRealPropertySalesHistory.rpt', 'Real Property Sales History', 'T',
+   'SELECT MPROPERTYID, MTAXYEAR, MLUC_GROUP, MLANDUSE_CODE, MCURR_TAXBASE FROM T_SDAT_REAL_TAXVALUES WHERE MCHANGETIMESTAMP BETWEEN :p_dtBegin AND :p_dtEnd ORDER BY MPROPERTYID', 'MVPSalesHistory', '/tmp'),
+  (5227, 'Special Assessments', 'repPASpecialAssessment2.rpt', 'Special Assessments', 'T',
+   'SELECT MTAXSETDETAILSID, MLONGNAME, MBILLTYPE, MTAXRATE FROM T_TAXSETDETAILS WHERE translate(:p_strSAGList, ''()'', '',,'') LIKE ''%,'' || MTAXSETDETAILSID || '',%'' ORDER BY MLONGNAME', 'MVPSpecialAssessment', '/tmp'),
+  (5228, 'Aging Report', 'repPAAgingReport.rpt', 'Aging Report', 'T',
+   'SELECT MTAXYEAR, COUNT(*) AS MBILLS, SUM(MBALANCE_DUE) AS MBALANCE_DUE FROM T_TAXDETAIL WHERE MEFFSTATUS = ''A'' AND MBALANCE_DUE > 0 GROUP BY MTAXYEAR ORDER BY MTAXYEAR', 'MVPStartEndDate', '/tmp'),
+  (5229, 'State Of Maryland', 'repPAStateOfMaryland.rpt', 'State Of Maryland', 'T',
+   'SELECT MTAXYEAR, COUNT(*) AS MPAYMENTS, SUM(MAMT_PAID) AS MAMT_PAID FROM T_PAYMENT WHERE MPAY_DATE BETWEEN :p_dtStart AND :p_dtEnd GROUP BY MTAXYEAR ORDER BY MTAXYEAR', 'MVPStateOfMaryland', '/tmp'),
+  (5230, 'State Of State Overpayments', 'repPAStatemtOfStOverPmts.rpt', 'State Of State Overpayments', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MSTATEAMOUNT, MOPSTATUS FROM T_OVERPAYMENT WHERE MSTATEAMOUNT <> 0 AND MCHANGETIMESTAMP BETWEEN :p_dtStart AND :p_dtEnd ORDER BY MPROPERTYNUMBER', 'MVPStateStateOverpay', '/tmp'),
+  (5231, 'Summary Of Assessments', 'repSummaryOfAssessments.rpt', 'Summary Of Assessments', 'P',
+   'PK_ReportAssessment.SummaryOfAssessments', 'MVPSummaryAssessments', '/tmp'),
+  (5232, 'Summary Of FCV, Exemptions, And Taxbases', 'repSummaryOfFCVExemptionsAndTaxbases.rpt', 'Summary Of FCV, Exemptions, And Taxbases', 'T',
+   'SELECT MGROUP, SUM(MCFCV_LAND + MCFCV_IMPR) AS MFCV, SUM(MCITY_EXEMPT_ASSESSMENT) AS MEXEMPT, SUM(MCURR_TAXBASE) AS MTAXBASE FROM T_SDAT_REAL_TAXVALUES WHERE MTAXYEAR = :p_intTaxYear AND :p_strAssessGrp IN (''All'', MGROUP) GROUP BY MGROUP ORDER BY MGROUP', 'MVPSummaryFCVExTax', '/tmp'),
+  (5233, 'Audit Verification Report For Bills Generated', 'repPAAuditVerForBillsGen.rpt', 'Audit Verification Report For Bills Generated', 'T',
+   'SELECT BC.* FROM T_REPORTTAXBILLBATCHCONTROL BC WHERE BC.MTAXBILLBATCHID = :pBatchId', 'MVPTaxBillBatch', '/tmp'),
+  (5234, 'Tax Bill Summary', 'repPATaxBillSummary.rpt', 'Tax Bill Summary', 'T',
+   'SELECT MTAXYEAR, MBILLTYPE, COUNT(*) AS MBILLS, SUM(MAMOUNT) AS MAMOUNT FROM T_TAXDETAIL WHERE MEFFSTATUS = ''A'' GROUP BY MTAXYEAR, MBILLTYPE ORDER BY MTAXYEAR, MBILLTYPE', 'MVPTaxBillDemonstrator', '/tmp'),
+  (5235, 'Adjusted Tax Base', 'repASAdjustedTaxbase.rpt', 'Adjusted Tax Base', 'T',
+   'SELECT p.MPROPERTYNUMBER, t.MTAXYEAR, t.MCURR_TAXBASE FROM T_SDAT_REAL_TAXVALUES t, T_PROPERTY p WHERE p.MPROPERTYID = t.MPROPERTYID AND t.MTAXYEAR = :pTaxYear AND p.MPROPERTYNUM1 LIKE :pWard || ''%'' ORDER BY p.MPROPERTYNUMBER', 'MVPTaxYearAndWard', '/tmp'),
+  (5236, 'Abstract Of Value And Taxes', 'repPAAbstractOfValAndTax.rpt', 'Abstract Of Value And Taxes', 'T',
+   'SELECT MBILLTYPE, COUNT(*) AS MBILLS, SUM(MAMOUNT) AS MAMOUNT, SUM(MBALANCE_DUE) AS MBALANCE_DUE FROM T_TAXDETAIL WHERE MTAXYEAR = :pTaxYear AND MEFFSTATUS = ''A'' GROUP BY MBILLTYPE ORDER BY MBILLTYPE', 'MVPTaxYearOnly', '/tmp'),
+  (5237, 'Taxpayer Listing', 'repPATaxPayerListing.rpt', 'Taxpayer Listing', 'T',
+   'SELECT MPROPERTYID, SUM(MAMOUNT) AS MAMOUNT FROM T_TAXDETAIL WHERE MTAXYEAR = :pTaxYear AND MEFFSTATUS = ''A'' GROUP BY MPROPERTYID ORDER BY SUM(MAMOUNT) DESC', 'MVPTaxpayerListing', '/tmp'),
+  (5238, 'Real Property Valuation Listing', 'repRealPropertyValuationListing.rpt', 'Real Property Valuation Listing', 'T',
+   'SELECT MPROPERTYID, MCFCV_LAND, MCFCV_IMPR, MCURR_TAXBASE FROM T_SDAT_REAL_TAXVALUES WHERE MTAXYEAR = :p_intTaxYear ORDER BY MPROPERTYID', 'MVPValuationListing', '/tmp'),
+  (5239, 'Ten Day Notice for Erronerous Refund', 'repTenDayNoticeforErronerousRefund.rpt', 'Ten Day Notice for Erronerous Refund', 'T',
+   'SELECT MPROPERTYNUMBER, MREFUNDCHECKNUMBER, MCHECKISSUANCEDATE, MCHECKAMOUNT FROM T_REFUNDS WHERE MPROPERTYNUMBER = :pPropNum AND MREFUNDCHECKNUMBER = :pCheckNum', 'MVPparam10DayNotice', '/tmp'),
+  (5240, 'Adjustment Summary', 'repPAAdjustmentSummary.rpt', 'Adjustment Summary', 'T',
+   'SELECT MTAXYEAR, MCHANGEFIELD, COUNT(*) AS MADJUSTMENTS FROM T_GENERALLEDGER WHERE MLEDGERCREATEDATE BETWEEN :pBegDate AND :pEndDate GROUP BY MTAXYEAR, MCHANGEFIELD ORDER BY MTAXYEAR', 'MVPparamAdjustmentSummary', '/tmp'),
+  (5241, 'Bad Check Report', 'repPABadCheckReport.rpt', 'Bad Check Report', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MAMT_PAID, MBADCHECKREASON, MPAY_DATE FROM T_PAYMENT WHERE MBADCHECKREASON IS NOT NULL AND MPAY_DATE BETWEEN :pBegDate AND :pEndDate ORDER BY MPROPERTYNUMBER', 'MVPparamBadCheck', '/tmp'),
+  (5242, 'Billing Adjustment Report', 'repBillingAdjustment.rpt', 'Billing Adjustment Report', 'T',
+   'SELECT MPROPERTYID, MCHANGEFIELD, MCHANGEDFIELDFROM, MCHANGEDFIELDTO, MLEDGERCREATEDATE FROM T_GENERALLEDGER WHERE MTAXYEAR = :pTaxYear AND MLEDGERCREATEDATE BETWEEN :pDtBegin AND :pDtEnd ORDER BY MPROPERTYID', 'MVPparamBillingAdjustment', '/tmp'),
+  (5243, 'Lender Profile Listing', 'repLenderProfileListing.rpt', 'Lender Profile Listing', 'T',
+   'SELECT MLENDERCODE, MNAME, MADDRESS1, MCITY, MPHONE FROM T_LENDER ORDER BY MNAME', 'MVPparamBlank', '/tmp'),
+  (5244, 'Deduction Listing', 'repASDeductionListReport.rpt', 'Deduction Listing', 'T',
+   'SELECT p.MPROPERTYNUMBER, t.MCITY_EXEMPT_CLASS, t.MCITY_EXEMPT_ASSESSMENT FROM T_SDAT_REAL_TAXVALUES t, T_PROPERTY p WHERE p.MPROPERTYID = t.MPROPERTYID AND t.MCITY_EXEMPT_ASSESSMENT <> 0 AND t.MTAXYEAR = :pTaxYear AND p.MPROPERTYNUM1 LIKE :pWard || ''%'' ORDER BY p.MPROPERTYNUMBER', 'MVPparamDeductionListReport', '/tmp'),
+  (5245, 'Distribution Report', 'repDistributionReport.rpt', 'Distribution Report', 'T',
+   'SELECT p.MTAXYEAR, SUM(d.MAMOUNT) AS MAMOUNT FROM T_PAYMENTDETAIL d, T_PAYMENT p WHERE p.MPAYMENTID = d.MPAYMENTID AND p.MPAY_DATE BETWEEN :pStartDate AND :pEndDate GROUP BY p.MTAXYEAR ORDER BY p.MTAXYEAR', 'MVPparamDistReport', '/tmp'),
+  (5246, 'Find Screen Results', 'repFindScreenResults.rpt', 'Find Screen Results', 'T',
+   'SELECT MPROPERTYID, MPROPERTYNUMBER, MPROPERTYTYPE FROM T_PROPERTY WHERE MENDTAXYEAR >= :pEndTaxYear ORDER BY MPROPERTYNUMBER', 'MVPparamFindScreenResults', '/tmp'),
+  (5247, 'Fund Adjustment Report', 'repPAFundAdjustment.rpt', 'Fund Adjustment Report', 'T',
+   'SELECT MPROPERTYID, MTAXSETDETAILSID, MCHANGEDFIELDFROM, MCHANGEDFIELDTO, MLEDGERCREATEDATE FROM T_GENERALLEDGER WHERE MTAXYEAR = :pTaxYear AND MLEDGERCREATEDATE BETWEEN :pBegSearchDate AND :pEndSearchDate ORDER BY MPROPERTYID', 'MVPparamFundAdjust', '/tmp'),
+  (5248, 'Property Sales Listing', 'repPropertySalesListing.rpt', 'Property Sales Listing', 'T',
+   'SELECT MPROPERTYID, MLUC_GROUP, MASSESSORID, MCURR_TAXBASE FROM T_SDAT_REAL_TAXVALUES WHERE MTAXYEAR = :pTaxYear AND MCHANGETIMESTAMP BETWEEN :pDeedBeginDate AND :pDeedEndDate ORDER BY MPROPERTYID', 'MVPparamListingPropertySales', '/tmp'),
+  (5249, 'Payment Distribution Listing', 'repPAPayDistributionList.rpt', 'Payment Distribution Listing', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MAMT_PAID, MPAYMENTSOURCE, MPAY_DATE FROM T_PAYMENT WHERE MPAY_DATE BETWEEN :pBegDate AND :pEndDate ORDER BY MPAY_DATE', 'MVPparamPayDist', '/tmp'),
+  (5250, 'Personal Property Analysis', 'repPAPersonalPropAnalysis.rpt', 'Personal Property Analysis', 'T',
+   'SELECT t.MTAXYEAR, COUNT(*) AS MBILLS, SUM(t.MAMOUNT) AS MAMOUNT, SUM(t.MBALANCE_DUE) AS MBALANCE_DUE FROM T_TAXDETAIL t WHERE t.MTAXYEAR = :pTaxYear AND t.MEFFSTATUS = ''A'' GROUP BY t.MTAXYEAR', 'MVPparamPersonalPropAnalysis', '/tmp'),
+  (5251, 'Reconciliation Report', 'repPAReconciliationReport.rpt', 'Reconciliation Report', 'U',
+   NULL, 'MVPparamReconciliationReport', '/tmp'),
+  (5252, 'Personal Property By Status', 'repMAReportByStatus.rpt', 'Personal Property By Status', 'T',
+   'SELECT MPROPERTYID, MPROPERTYNUMBER, MPROPERTYTYPE, MEFFSTATUS FROM T_PROPERTY ORDER BY MPROPERTYNUMBER', 'MVPparamReportByStatus', '/tmp'),
+  (5253, 'Selected Property Listing', 'repSelectedPropertyListing.rpt', 'Selected Property Listing', 'T',
+   'SELECT MPROPERTYID, MPROPERTYNUMBER, MPROPERTYNUM1 FROM T_PROPERTY WHERE MPROPERTYNUM1 BETWEEN :p_cWardBeginning AND :p_cWardEnding ORDER BY MPROPERTYNUMBER', 'MVPparamSelectedPropertyListing', '/tmp'),
+  (5254, 'Tax Credit Report', 'repPATaxCreditReport.rpt', 'Tax Credit Report', 'T',
+   'SELECT MTAXYEAR, MFUNDID, MLONGNAME, MTAXRATE FROM T_REPORTTAXSETDETAILS WHERE MTAXYEAR = :pTaxYear AND MFUNDID = :pFundId', 'MVPparamTaxCredit', '/tmp'),
+  (5255, 'Tax Rate Setup', 'repTaxRateSetup.rpt', 'Tax Rate Setup', 'T',
+   'SELECT MTAXSETDETAILSID, MLONGNAME, MTAXRATE, MBEGTAXYEAR, MENDTAXYEAR FROM T_TAXSETDETAILS WHERE MPROPERTYTYPE = :pPropertyType AND MBILLTYPE = :pBillType AND MENDTAXYEAR >= :pEndTaxYear ORDER BY MPRINTORDER', 'MVPparamTaxRateSetup', '/tmp'),
+  (5256, 'LenderExport Cover Letter', 'repPATaxSaleByLenderLtr.rpt', 'LenderExport Cover Letter', 'T',
+   'SELECT MLENDERCODE, MNAME, MADDRESS1, MADDRESS2, MCITY FROM T_LENDER WHERE MNAME = :LenderName', 'MVPparamTaxSaleByLenderLtr', '/tmp'),
+  (5257, 'Transaction History', 'repTRTransactionHistory.rpt', 'Transaction History', 'T',
+   'SELECT MPROPERTYNUMBER, MTAXYEAR, MAMT_PAID, MSTATUS, MPAY_DATE FROM T_PAYMENT WHERE MPAY_DATE BETWEEN :pStartDate AND :pEndDate ORDER BY MPAY_DATE', 'MVPparamTransactionHistory', '/tmp'),
+  (5258, 'Fund Profile Report', 'repFundProfileReport.rpt', 'Fund Profile Report', 'T',
+   'SELECT MFUNDPROFILEID, MFUNDID, MFUNDTYPE, MRATEFACTOR, MBEGTAXYEAR, MENDTAXYEAR FROM T_FUNDPROFILE WHERE :p_intTaxYear BETWEEN MBEGTAXYEAR AND MENDTAXYEAR ORDER BY MFUNDID', 'MVPFundProfile', '/tmp'),
+  (5259, 'Transfer Activity', 'repTRTransferActivity.rpt', 'Transfer Activity', 'T',
+   'SELECT MPROPERTYNUMBER, MDEEDEDOWNERID, MUSERID, MCHANGETIMESTAMP FROM T_PROPERTY WHERE MCHANGETIMESTAMP BETWEEN :pStartDate AND :pEndDate ORDER BY MCHANGETIMESTAMP', 'MVPparamTransferActivity', '/tmp'),
+  (5260, 'User ID Report', 'repUserIDReport.rpt', 'User ID Report', 'U',
+   NULL, 'MVPparamUserIDReport', '/tmp');
+
+-- A listing printed straight from the catalog, with no parameter control (SQLCOMMANDTYPE B).
+INSERT INTO T_REPORTCATALOG (REPORTID, REPORTNAME, RPTFILENAME, REPORTDESCRIPTION, SQLCOMMANDTYPE, SQLCOMMANDTEXT, FORMCLASSNAME, RESULTFILEPATH) VALUES
+  (5261, 'Street Name List', 'repStreetNameList.rpt', 'Street Name List', 'B',
+   'SELECT DISTINCT MPROPERTYNUM1 AS MWARD FROM T_PROPERTY ORDER BY 1', NULL, '/tmp');
+
+INSERT INTO T_REPORTPARAMETER (REPORTID, PARAMETERNAME, PARAMETERDATATYPE, PARAMETERDATASIZE, PARAMETEROPTIONAL, PARAMETERDEFAULT) VALUES
+  (5201, 'pBatchId', 'number', 10, 'I', '0'),
+  (5204, 'p_intPropType', 'number', 10, 'I', NULL),
+  (5204, 'p_dtImportDate', 'date', NULL, 'I', NULL),
+  (5205, 'p_intPropType', 'number', 10, 'I', NULL),
+  (5205, 'p_dtImportDate', 'date', NULL, 'I', NULL),
+  (5206, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5206, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5207, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5207, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5208, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5208, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5209, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5209, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5210, 'p_intPropertyType', 'number', 10, 'I', NULL),
+  (5210, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5210, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5211, 'p_intPropertyType', 'number', 10, 'I', NULL),
+  (5211, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5211, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5212, 'pStartDate', 'date', NULL, 'I', NULL),
+  (5212, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5213, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5213, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5214, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5214, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5215, 'pRType', 'varchar', 30, 'I', NULL),
+  (5215, 'pBegEffDate', 'date', NULL, 'I', NULL),
+  (5216, 'pRType', 'varchar', 30, 'I', NULL),
+  (5216, 'pInterfaceControlId', 'number', 10, 'I', NULL),
+  (5217, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5217, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5218, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5218, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5219, 'pBegDate', 'date', NULL, 'I', NULL),
+  (5219, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5220, 'plistOfICID', 'varchar', 4000, 'I', NULL),
+  (5221, 'p_SpecBenFundID', 'number', 10, 'I', NULL),
+  (5222, 'pSpDist', 'varchar', 4000, 'I', NULL),
+  (5224, 'p_cAssessGrp', 'varchar', 10, 'I', 'All'),
+  (5226, 'p_dtBegin', 'date', NULL, 'I', NULL),
+  (5226, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5227, 'p_strSAGList', 'varchar', 4000, 'I', NULL),
+  (5229, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5229, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5230, 'p_dtStart', 'date', NULL, 'I', NULL),
+  (5230, 'p_dtEnd', 'date', NULL, 'I', NULL),
+  (5231, 'p_intTaxYear', 'number', 10, 'I', NULL),
+  (5231, 'p_curResult', 'cursor', NULL, 'O', NULL),
+  (5232, 'p_intTaxYear', 'number', 10, 'I', NULL),
+  (5232, 'p_strAssessGrp', 'varchar', 10, 'I', 'All'),
+  (5233, 'pBatchId', 'number', 10, 'I', '0'),
+  (5235, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5235, 'pWard', 'varchar', 10, 'I', NULL),
+  (5236, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5237, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5238, 'p_intTaxYear', 'number', 10, 'I', NULL),
+  (5239, 'pPropNum', 'varchar', 30, 'I', NULL),
+  (5239, 'pCheckNum', 'varchar', 30, 'I', NULL),
+  (5240, 'pBegDate', 'date', NULL, 'I', NULL),
+  (5240, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5241, 'pBegDate', 'date', NULL, 'I', NULL),
+  (5241, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5242, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5242, 'pDtBegin', 'date', NULL, 'I', NULL),
+  (5242, 'pDtEnd', 'date', NULL, 'I', NULL),
+  (5244, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5244, 'pWard', 'varchar', 10, 'I', NULL),
+  (5245, 'pStartDate', 'date', NULL, 'I', NULL),
+  (5245, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5246, 'pEndTaxYear', 'number', 10, 'I', NULL),
+  (5247, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5247, 'pBegSearchDate', 'date', NULL, 'I', NULL),
+  (5247, 'pEndSearchDate', 'date', NULL, 'I', NULL),
+  (5248, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5248, 'pDeedBeginDate', 'date', NULL, 'I', NULL),
+  (5248, 'pDeedEndDate', 'date', NULL, 'I', NULL),
+  (5249, 'pBegDate', 'date', NULL, 'I', NULL),
+  (5249, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5250, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5253, 'p_cWardBeginning', 'varchar', 10, 'I', NULL),
+  (5253, 'p_cWardEnding', 'varchar', 10, 'I', NULL),
+  (5254, 'pTaxYear', 'number', 10, 'I', NULL),
+  (5254, 'pFundId', 'number', 10, 'I', NULL),
+  (5255, 'pPropertyType', 'number', 10, 'I', NULL),
+  (5255, 'pBillType', 'number', 10, 'I', NULL),
+  (5255, 'pEndTaxYear', 'number', 10, 'I', NULL),
+  (5256, 'LenderName', 'varchar', 255, 'I', NULL),
+  (5257, 'pStartDate', 'date', NULL, 'I', NULL),
+  (5257, 'pEndDate', 'date', NULL, 'I', NULL),
+  (5258, 'p_intTaxYear', 'number', 10, 'I', NULL),
+  (5259, 'pStartDate', 'date', NULL, 'I', NULL),
+  (5259, 'pEndDate', 'date', NULL, 'I', NULL);
