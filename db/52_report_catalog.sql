@@ -30,24 +30,22 @@ CREATE TABLE T_REPORTTAXSETDETAILS (
   mtaxrate numeric
 );
 
--- The batch list of MVPAuditVerification.
-ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mtaxyear numeric;
-ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mbilltype numeric;
-ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mdatecreated timestamp;
-ALTER TABLE T_REPORTTAXBILLBATCHCONTROL ADD COLUMN IF NOT EXISTS mrecordcount numeric;
+-- A fund's type is a number (100 special assessment, 400 credit) where the controls and TR
+-- compare it.
+ALTER TABLE T_FundProfile ALTER COLUMN mFundType TYPE numeric USING mFundType::numeric;
 
 -- The tax years the parameter form lists (frmReportParameters preselects next year), each with
--- its tax-year period (July 1 to June 30) as component types 1 and 4, that MVPNewConstruction and
--- MVPparamBillingAdjustment check date ranges against.
+-- its tax-year period (component type 1, July 1 to June 30) that MVPNewConstruction checks date
+-- ranges against.
 INSERT INTO T_Calendar (mcalendarId, mtaxYear, mdescr, mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp)
   SELECT 5200 + y, y, 'Tax Year ' || y, TIMESTAMP '2000-01-01', TIMESTAMP '9999-12-31', 'mvptax', 'A', LOCALTIMESTAMP
     FROM generate_series(extract(year FROM LOCALTIMESTAMP)::int - 5, extract(year FROM LOCALTIMESTAMP)::int + 1) y;
 INSERT INTO T_CalendarComponent (mcalendarComponentId, mcalendarId, mcalendarComponentTypeId, mdescr, mbegDate, mendDate,
                                  mbegEffDate, mendEffDate, muserId, meffStatus, mchangeTimeStamp)
-  SELECT mcalendarId * 10 + t, mcalendarId, t, 'Tax Year Period',
+  SELECT mcalendarId, mcalendarId, 1, 'Tax Year Period',
          make_timestamp(mtaxYear::int - 1, 7, 1, 0, 0, 0), make_timestamp(mtaxYear::int, 6, 30, 23, 59, 59),
          TIMESTAMP '2000-01-01', TIMESTAMP '9999-12-31', 'mvptax', 'A', LOCALTIMESTAMP
-    FROM T_Calendar, (VALUES (1), (4)) c(t) WHERE mdescr = 'Tax Year ' || mtaxYear;
+    FROM T_Calendar WHERE mdescr = 'Tax Year ' || mtaxYear;
 
 -- PK_ReportAssessment.SummaryOfAssessments(p_intTaxYear, p_curResult OUT REF CURSOR): the tax
 -- year's active tax bases summed by assessment group (the Summary Of Assessments report).

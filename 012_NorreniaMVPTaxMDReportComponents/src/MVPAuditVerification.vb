@@ -136,7 +136,7 @@ Public Class MVPAuditVerification
         FillBillBatchList()
     End Sub
 
-    Private Sub TaxYearCombo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TaxYearCombo.TextChanged
+    Private Sub TaxYearCombo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TaxYearCombo.TextChanged, TaxYearCombo.SelectedIndexChanged
         FillBillBatchList()
     End Sub
 

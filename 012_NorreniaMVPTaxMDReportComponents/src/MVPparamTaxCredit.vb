@@ -165,7 +165,7 @@ Public Class MVPparamTaxCredit
         FillCreditCodeCombo()
     End Sub
 
-    Private Sub TaxYearCombo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TaxYearCombo.TextChanged
+    Private Sub TaxYearCombo_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TaxYearCombo.TextChanged, TaxYearCombo.SelectedIndexChanged
         FillCreditCodeCombo()
     End Sub
 

@@ -1,0 +1,234 @@
+Imports System.Data
+Imports System.Data.OracleClient
+Imports System.IO
+Imports System.Linq
+Imports System.Threading
+Imports System.Windows.Forms
+Imports CrystalDecisions.CrystalReports.Engine
+Imports Norrenia.MVPTax.MD.ReportComponents
+Imports Norrenia.MVPTax.MD.ReportFactory
+Imports Xunit
+
+' The report tests show forms; they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A report session on its own UI thread, within a time limit, with the catalog's reports folder.
+''' A timer there closes the viewer (keeping the text of the document it shows) and any message
+''' box (keeping its caption), so modal windows do not hold the test.
+''' </summary>
+Public Class UiSession
+    Public ReadOnly Viewed As New List(Of String)
+    Public ReadOnly Messages As New List(Of String)
+    Public Factory As ReportFactory
+    Private ReadOnly mStart As DateTime = DateTime.Now.AddSeconds(-1)
+
+    Public Shared ReadOnly TaxYear As Integer = DateTime.Now.Year + 1
+
+    Public Shared Sub Execute(ByVal ParamArray sql() As String)
+        Using cn As New OracleConnection(DbFixture.CONNECT)
+            cn.Open()
+            For Each s As String In sql
+                Call New OracleCommand(s, cn).ExecuteNonQuery()
+            Next
+        End Using
+    End Sub
+
+    Public Function ParameterForm() As frmReportParameters
+        Return Application.OpenForms.OfType(Of frmReportParameters)().LastOrDefault(Function(f) Not f.IsDisposed AndAlso f.Visible)
+    End Function
+
+    Public Shared Sub Press(ByVal frm As Form)
+        CType(frm.AcceptButton, Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Shared Function Child(ByVal frm As frmReportParameters, ByVal name As String) As Control
+        Return frm.myControl.GetBase().Controls.Find(name, True).Single()
+    End Function
+
+    ''' <summary>The text of the PDF the factory saved for the report in RESULTFILEPATH since the session began, or Nothing.</summary>
+    Public Function Saved(ByVal reportName As String) As String
+        Dim f As FileInfo = New DirectoryInfo("/tmp").GetFiles(reportName & "*.PDF").Where(Function(x) x.LastWriteTime >= mStart).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
+        Return If(f Is Nothing, Nothing, File.ReadAllText(f.FullName))
+    End Function
+
+    Public Sub Run(ByVal body As Action(Of UiSession))
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler closer.Tick, AddressOf CloseModal
+                                closer.Start()
+                                Try
+                                    Factory = New ReportFactory(DbFixture.CONNECT, Path.Combine(DbFixture.RepoRoot(), "reports"), DbFixture.CONNECT, "tester")
+                                    body(Me)
+                                Catch ex As Exception
+                                    err = ex
+                                Finally
+                                    closer.Stop()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+                                        f.Dispose()
+                                    Next
+                                End Try
+                            End Sub)
+        t.IsBackground = True
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Assert.True(t.Join(120000), "no return within 120 seconds")
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    Private Sub CloseModal(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If TypeOf f Is frmReportViewer Then
+                Dim viewer As CrystalDecisions.Windows.Forms.CrystalReportViewer = f.Controls.OfType(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)().First()
+                Viewed.Add(CType(viewer.ReportSource, ReportDocument).ToText())
+                f.Close()
+            ElseIf Not TypeOf f Is frmReportParameters AndAlso f.Modal Then
+                Messages.Add(f.Text)
+                f.Close()
+            End If
+        Next
+    End Sub
+End Class
+
+Public Class RunReportTests
+    Implements IClassFixture(Of DbFixture)
+
+    Public Sub New(ByVal oDb As DbFixture)
+    End Sub
+
+    <Fact>
+    Public Sub Make_RunsTheReportThroughItsControl_ToTheViewerAndAPdf_AndPrintsTypeB()
+        Dim sPrintDir As String = Path.Combine(Path.GetTempPath(), "mvptax-print-" & Guid.NewGuid.ToString("N"))
+        UiSession.Execute("INSERT INTO T_SDAT_REAL_TAXVALUES (mpropertyid, mtaxyear, mgroup, mcurr_taxbase, meffstatus) VALUES (95201, " & UiSession.TaxYear & ", 'R52', 1500, 'A')",
+                          "INSERT INTO T_PROPERTY (mpropertyid, mbegeffdate, mpropertynumber, mpropertynum1) VALUES (95201, LOCALTIMESTAMP, '52-000001', 'W52')")
+        Dim ui As New UiSession
+        Try
+            Environment.SetEnvironmentVariable("MVPTAX_PRINT_DIR", sPrintDir)
+            ui.Run(Sub(s)
+                       ' A stored procedure report with a parameter control.
+                       s.Factory.Make("Summary Of Assessments")
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       Assert.IsType(Of MVPSummaryAssessments)(frm.myControl)
+                       UiSession.Press(frm)
+                       Assert.True(frm.IsDisposed)
+                       ' A type B report with no control goes to the printer.
+                       s.Factory.Make("Street Name List")
+                   End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("MVPTAX_PRINT_DIR", Nothing)
+            UiSession.Execute("DELETE FROM T_SDAT_REAL_TAXVALUES WHERE mpropertyid = 95201", "DELETE FROM T_PROPERTY WHERE mpropertyid = 95201")
+        End Try
+
+        Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Viewed.Single())
+        Assert.Contains("Formula UserName = ""tester""", ui.Viewed.Single())
+        Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Saved("Summary Of Assessments"))
+        Assert.Contains("W52", File.ReadAllText(Directory.GetFiles(sPrintDir).Single()))
+        Assert.Contains("W52", ui.Saved("Street Name List"))
+    End Sub
+
+    ''' <summary>
+    ''' Every control of the catalog opens in the parameter form and fills its lists; OK then makes
+    ''' the report from what it hands the factory. Controls that return nothing keep the form open,
+    ''' as do those whose choice is missing here; the SQL list hands its SQL, which is empty.
+    ''' </summary>
+    <Fact>
+    Public Sub EveryCatalogControl_OpensFromItsRow_AndItsOkHandsTheFactoryItsChoices()
+        Dim keepOpen() As String = {"MVPChooseSQLSet", "MVPChooseTaxYears", "MVPPrintingOptions", "MVPStartEndDate", "MVPAuditVerification", "MVPSpecialAssessment", "MVPparam10DayNotice"}
+        Dim failures As New List(Of String)
+        UiSession.Execute("INSERT INTO T_LENDER (mlenderid, mname, mlendercode, meffstatus) VALUES (95201, 'Lender 52', 'L52', 'A')",
+                          "INSERT INTO T_REPORTTAXSETDETAILS (mtaxyear, mfundid, mfundtype, mlongname) VALUES (" & UiSession.TaxYear & ", 9201, 400, 'Credit 52')")
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       Dim catalog() As DataRow = s.Factory.getCatalog().Select("FORMCLASSNAME IS NOT NULL")
+                       Assert.Equal(60, catalog.Length)
+                       For Each dr As DataRow In catalog
+                           Dim sName As String = dr("REPORTNAME").ToString
+                           Dim sControl As String = dr("FORMCLASSNAME").ToString
+                           s.Viewed.Clear()
+                           s.Messages.Clear()
+                           Dim frm As frmReportParameters = Nothing
+                           Try
+                               s.Factory.Make(dr)
+                               frm = s.ParameterForm()
+                               If Not String.Equals(frm.myControl.GetType().Name, sControl, StringComparison.OrdinalIgnoreCase) Then failures.Add(sName & ": hosts " & frm.myControl.GetType().Name)
+                               If sControl = "MVPInterfaceTest" Then UiSession.Child(frm, "tbICID").Text = "1"
+                               UiSession.Press(frm)
+                               Dim bMade As Boolean = s.Viewed.Count > 0 OrElse s.Saved(sName) IsNot Nothing
+                               Dim bOpen As Boolean = Not frm.IsDisposed AndAlso frm.Visible
+                               If bOpen <> keepOpen.Contains(sControl) OrElse bMade = bOpen Then failures.Add(sName & ": report made " & bMade & ", form open " & bOpen)
+                               If s.Messages.Count > 0 AndAlso Not keepOpen.Contains(sControl) Then failures.Add(sName & ": message " & String.Join("|", s.Messages))
+                           Catch ex As Exception
+                               If Not (sControl = "MVPSQLListbox" AndAlso ex.Message.StartsWith("DataRepository.getDataset(  )")) Then failures.Add(sName & ": " & ex.Message)
+                           Finally
+                               If frm IsNot Nothing Then frm.Dispose()
+                           End Try
+                       Next
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_LENDER WHERE mlenderid = 95201", "DELETE FROM T_REPORTTAXSETDETAILS WHERE mfundid = 9201")
+        End Try
+        Assert.Equal("", String.Join(Environment.NewLine, failures))
+    End Sub
+
+    <Fact>
+    Public Sub SelectionControl_RefusesOkWithoutOne_AndReportsTheItemsChosen()
+        UiSession.Execute("INSERT INTO T_CONTROLTABLE (taxbillingyear) VALUES (" & UiSession.TaxYear & ")",
+                          "INSERT INTO T_FUNDPROFILE (mfundprofileid, mfundid, mfundtype, mendtaxyear) VALUES (95201, 9252, '100', 999999999)",
+                          "INSERT INTO T_TAXSETDETAILS (mtaxsetdetailsid, mbegeffdate, mfundprofileid, mfileindicator, mendtaxyear, mlongname, mbilltype) VALUES (95201, LOCALTIMESTAMP, 95201, 'F', 999999999, 'Sidewalk 52', 15600)")
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make("Special Assessments")
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       UiSession.Press(frm)
+                       Assert.True(frm.Visible)
+                       Assert.Null(s.Saved("Special Assessments"))
+
+                       CType(UiSession.Child(frm, "btnRightAll"), Button).PerformClick()
+                       UiSession.Press(frm)
+                       Assert.True(frm.IsDisposed)
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_CONTROLTABLE WHERE taxbillingyear = " & UiSession.TaxYear, "DELETE FROM T_FUNDPROFILE WHERE mfundprofileid = 95201", "DELETE FROM T_TAXSETDETAILS WHERE mtaxsetdetailsid = 95201")
+        End Try
+        Assert.Contains("95201" & vbTab & "Sidewalk 52", ui.Saved("Special Assessments"))
+    End Sub
+
+    <Fact>
+    Public Sub NewConstruction_RefusesADateRangeAcrossTaxYears()
+        Dim ui As New UiSession
+        ui.Run(Sub(s)
+                   s.Factory.Make("New Construction")
+                   Dim frm As frmReportParameters = s.ParameterForm()
+                   Dim dtStart As DateTimePicker = CType(UiSession.Child(frm, "mcStart"), DateTimePicker)
+                   Dim dtEnd As DateTimePicker = CType(UiSession.Child(frm, "mcEnd"), DateTimePicker)
+                   dtStart.Value = New Date(UiSession.TaxYear - 1, 6, 1)
+                   dtEnd.Value = New Date(UiSession.TaxYear - 1, 8, 1)
+                   UiSession.Press(frm)
+                   Assert.True(frm.Visible)
+                   Assert.Equal("Date Range cannot span Tax Years", UiSession.Child(frm, "lblErrors").Text)
+
+                   dtStart.Value = New Date(UiSession.TaxYear - 1, 7, 1)
+                   UiSession.Press(frm)
+                   Assert.True(frm.IsDisposed)
+               End Sub)
+        Assert.NotNull(ui.Saved("New Construction"))
+    End Sub
+
+    ''' <summary>The catalog rows of these controls name no query: the report comes from the control's SQL.</summary>
+    <Theory>
+    <InlineData("Reconciliation Report", "MBATCHNUMBER")>
+    <InlineData("User ID Report", "MUSERID")>
+    Public Sub SqlControls_HandTheirSql_NotParameters(ByVal sReport As String, ByVal sColumn As String)
+        Dim ui As New UiSession
+        ui.Run(Sub(s)
+                   s.Factory.Make(sReport)
+                   Assert.True(s.ParameterForm().myControl.ReturnsSql())
+                   UiSession.Press(s.ParameterForm())
+               End Sub)
+        Assert.Contains(sColumn, ui.Saved(sReport))
+    End Sub
+End Class
