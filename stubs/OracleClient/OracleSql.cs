@@ -14,7 +14,9 @@
 //   - an ODBC escape "{ fn X(...) }" (006 Tran.3.vb:42 through TransactionLog's gsUCASE) loses its
 //     braces; ucase() is in db/00_compat.sql;
 //   - a subquery in FROM or JOIN with no alias (004 Tran.vb GetGLPaymentDetail/GetGLOverPayment,
-//     GeneralLedger.ProcessingNominalOver) gets one, which PostgreSQL requires.
+//     GeneralLedger.ProcessingNominalOver) gets one, which PostgreSQL requires;
+//   - a table name in parentheses after FROM (012 MVPparamTaxSaleByLenderLtr "from(t_lender)")
+//     loses them, which PostgreSQL requires.
 using System.Collections.Generic;
 using System.Text;
 
@@ -38,6 +40,8 @@ namespace System.Data.OracleClient
         {
             if (string.IsNullOrEmpty(sql)) return sql;
             string s = Text.RegularExpressions.Regex.Replace(sql, @"\{\s*fn\s+([^{}]*?)\s*\}", "$1",
+                Text.RegularExpressions.RegexOptions.IgnoreCase);
+            s = Text.RegularExpressions.Regex.Replace(s, @"\bFROM\s*\(\s*([A-Za-z_][\w$#.]*)\s*\)", "FROM $1 ",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
             for (int guard = 0; guard < 50; guard++)
             {
