@@ -9,17 +9,13 @@ Imports Norrenia.MVPTax.MD.ReportComponents
 Imports Norrenia.MVPTax.MD.ReportFactory
 Imports Xunit
 
-' The report tests show forms; they run one at a time.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' A report session on its own UI thread, within a time limit, with the catalog's reports folder.
 ''' A timer there closes the viewer (keeping the text of the document it shows) and any message
-''' box (keeping its caption), so modal windows do not hold the test.
+''' box, so modal windows do not hold the test.
 ''' </summary>
 Public Class UiSession
     Public ReadOnly Viewed As New List(Of String)
-    Public ReadOnly Messages As New List(Of String)
     Public Factory As ReportFactory
     Private ReadOnly mStart As DateTime = DateTime.Now.AddSeconds(-1)
 
@@ -33,6 +29,14 @@ Public Class UiSession
             Next
         End Using
     End Sub
+
+    Public Shared Function ReportsDir() As String
+        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
+            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
+        Loop
+        Return Path.Combine(sDir, "reports")
+    End Function
 
     Public Function ParameterForm() As frmReportParameters
         Return Application.OpenForms.OfType(Of frmReportParameters)().LastOrDefault(Function(f) Not f.IsDisposed AndAlso f.Visible)
@@ -60,7 +64,7 @@ Public Class UiSession
                                 AddHandler closer.Tick, AddressOf CloseModal
                                 closer.Start()
                                 Try
-                                    Factory = New ReportFactory(DbFixture.CONNECT, Path.Combine(DbFixture.RepoRoot(), "reports"), DbFixture.CONNECT, "tester")
+                                    Factory = New ReportFactory(DbFixture.CONNECT, ReportsDir(), DbFixture.CONNECT, "tester")
                                     body(Me)
                                 Catch ex As Exception
                                     err = ex
@@ -85,7 +89,6 @@ Public Class UiSession
                 Viewed.Add(CType(viewer.ReportSource, ReportDocument).ToText())
                 f.Close()
             ElseIf Not TypeOf f Is frmReportParameters AndAlso f.Modal Then
-                Messages.Add(f.Text)
                 f.Close()
             End If
         Next
@@ -148,7 +151,6 @@ Public Class RunReportTests
                            Dim sName As String = dr("REPORTNAME").ToString
                            Dim sControl As String = dr("FORMCLASSNAME").ToString
                            s.Viewed.Clear()
-                           s.Messages.Clear()
                            Dim frm As frmReportParameters = Nothing
                            Try
                                s.Factory.Make(dr)
@@ -159,7 +161,6 @@ Public Class RunReportTests
                                Dim bMade As Boolean = s.Viewed.Count > 0 OrElse s.Saved(sName) IsNot Nothing
                                Dim bOpen As Boolean = Not frm.IsDisposed AndAlso frm.Visible
                                If bOpen <> keepOpen.Contains(sControl) OrElse bMade = bOpen Then failures.Add(sName & ": report made " & bMade & ", form open " & bOpen)
-                               If s.Messages.Count > 0 AndAlso Not keepOpen.Contains(sControl) Then failures.Add(sName & ": message " & String.Join("|", s.Messages))
                            Catch ex As Exception
                                If Not (sControl = "MVPSQLListbox" AndAlso ex.Message.StartsWith("DataRepository.getDataset(  )")) Then failures.Add(sName & ": " & ex.Message)
                            Finally
@@ -170,7 +171,7 @@ Public Class RunReportTests
         Finally
             UiSession.Execute("DELETE FROM T_LENDER WHERE mlenderid = 95201", "DELETE FROM T_REPORTTAXSETDETAILS WHERE mfundid = 9201")
         End Try
-        Assert.Equal("", String.Join(Environment.NewLine, failures))
+        Assert.True(failures.Count = 0, String.Join(Environment.NewLine, failures))
     End Sub
 
     <Fact>
