@@ -11,8 +11,8 @@ Imports Xunit
 
 ''' <summary>
 ''' A report session on its own UI thread, within a time limit, with the catalog's reports folder.
-''' A timer there closes the viewer (keeping the text of the document it shows) and any message
-''' box, so modal windows do not hold the test.
+''' A timer there turns the viewer's report to landscape and closes it (keeping the text of the
+''' document it shows), and closes any message box, so modal windows do not hold the test.
 ''' </summary>
 Public Class UiSession
     Public ReadOnly Viewed As New List(Of String)
@@ -86,6 +86,8 @@ Public Class UiSession
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
             If TypeOf f Is frmReportViewer Then
                 Dim viewer As CrystalDecisions.Windows.Forms.CrystalReportViewer = f.Controls.OfType(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)().First()
+                ' Format, Landscape
+                f.Menu.MenuItems(0).MenuItems(0).PerformClick()
                 Viewed.Add(CType(viewer.ReportSource, ReportDocument).ToText())
                 f.Close()
             ElseIf Not TypeOf f Is frmReportParameters AndAlso f.Modal Then
@@ -125,6 +127,7 @@ Public Class RunReportTests
         End Try
 
         Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Viewed.Single())
+        Assert.StartsWith("Report repSummaryOfAssessments  (Landscape)", ui.Viewed.Single())
         Assert.Contains("Formula UserName = ""tester""", ui.Viewed.Single())
         Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Saved("Summary Of Assessments"))
         Assert.Contains("W52", File.ReadAllText(Directory.GetFiles(sPrintDir).Single()))
