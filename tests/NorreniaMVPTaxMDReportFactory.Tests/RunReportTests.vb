@@ -222,6 +222,28 @@ Public Class RunReportTests
         Assert.NotNull(ui.Saved("New Construction"))
     End Sub
 
+    <Fact>
+    Public Sub Reconciliation_ReportsTheBatchNumberGiven()
+        UiSession.Execute("INSERT INTO T_INTERFACECONTROL (minterfacecontrolid, minterfacetype, mfiledate, meffstatus, mendeffdate) VALUES (95201, 'R0122', CURRENT_DATE, 'A', '9999-12-31')",
+                          "INSERT INTO T_PROPERTY (mpropertyid, mbegeffdate, mendeffdate, mbegtaxyear, mendtaxyear, mpropertytype, mpropertynumber, meffstatus) VALUES (95201, LOCALTIMESTAMP, '9999-12-31', 0, 999999999, 800, '52-1', 'A')",
+                          "INSERT INTO T_REMITTANCE (mremittanceid, mbegeffdate, mendeffdate, minterfacecontrolid, mpropertyid, mtaxyear, mbatchnumber, mamountpaid, mvpprocessstatus) VALUES " &
+                          "(95201, LOCALTIMESTAMP, '9999-12-31', 95201, 95201, 2027, 512, 10, 'P'), (95202, LOCALTIMESTAMP, '9999-12-31', 95201, 95201, 2027, 513, 20, 'P')")
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make("Reconciliation Report")
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       UiSession.Child(frm, "batchNumberTB").Text = "512"
+                       UiSession.Press(frm)
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_REMITTANCE WHERE mremittanceid IN (95201, 95202)", "DELETE FROM T_PROPERTY WHERE mpropertyid = 95201", "DELETE FROM T_INTERFACECONTROL WHERE minterfacecontrolid = 95201")
+        End Try
+        Dim sReport As String = ui.Saved("Reconciliation Report")
+        Assert.Contains(vbLf & "512" & vbTab & "10", sReport)
+        Assert.DoesNotContain(vbLf & "513" & vbTab, sReport)
+    End Sub
+
     ''' <summary>The catalog rows of these controls name no query: the report comes from the control's SQL.</summary>
     <Theory>
     <InlineData("Reconciliation Report", "MBATCHNUMBER")>
