@@ -191,7 +191,9 @@ Public Class RunReportTests
                        Assert.True(frm.Visible)
                        Assert.Null(s.Saved("Special Assessments"))
 
-                       CType(UiSession.Child(frm, "btnRightAll"), Button).PerformClick()
+                       ' The loaded items are offered on the left; one is moved right.
+                       CType(UiSession.Child(frm, "ListBox1"), ListBox).SelectedIndex = 0
+                       CType(UiSession.Child(frm, "btnRight"), Button).PerformClick()
                        UiSession.Press(frm)
                        Assert.True(frm.IsDisposed)
                    End Sub)
