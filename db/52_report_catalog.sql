@@ -3,23 +3,6 @@
 -- query over the tables its name points to, taking the control's parameters; and the tables
 -- the controls fill their lists from that no other file defines.
 
--- Import runs (002 CS InterfaceControl).
-CREATE TABLE T_INTERFACECONTROL (
-  minterfacecontrolid numeric,
-  minterfacetype varchar,
-  mfilename varchar,
-  mfilereference varchar,
-  mfiledate timestamp,
-  miostep varchar,
-  miostatus varchar,
-  miomessage varchar,
-  mbegeffdate timestamp,
-  mendeffdate timestamp,
-  muserid varchar,
-  meffstatus varchar,
-  mchangetimestamp timestamp
-);
-
 -- A tax year's tax set details with their fund, as the report controls list them.
 CREATE TABLE T_REPORTTAXSETDETAILS (
   mtaxyear numeric,
