@@ -23,12 +23,15 @@ INSERT INTO T_Group VALUES (1, 'Administration', 'System administration', '2000-
 INSERT INTO T_Role VALUES (1, 'Administrator', '', 1, 'System administrator', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 INSERT INTO T_Responsibility VALUES (1, '', 1, 2, 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 
--- This year's tax calendar (property type 800) and its assessment component (type 4).
-INSERT INTO T_Calendar VALUES (1, EXTRACT(YEAR FROM CURRENT_DATE), 'Tax year', 'TY', 'O', 800,
-  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+-- This year's tax calendar (property type 800), unless the report catalog's years hold it (one
+-- calendar a year), and its assessment component (type 4).
+INSERT INTO T_Calendar SELECT 1, EXTRACT(YEAR FROM CURRENT_DATE), 'Tax year', 'TY', 'O', 800,
+  '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
+  WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = EXTRACT(YEAR FROM CURRENT_DATE));
 INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
   WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4);
-INSERT INTO T_CalendarComponent VALUES (1, 1, 4, 'Assessment year', date_trunc('year', CURRENT_DATE),
+INSERT INTO T_CalendarComponent VALUES (1, (SELECT min(mcalendarId) FROM T_Calendar WHERE mtaxYear = EXTRACT(YEAR FROM CURRENT_DATE)),
+  4, 'Assessment year', date_trunc('year', CURRENT_DATE),
   date_trunc('year', CURRENT_DATE) + interval '1 year' - interval '1 second',
   '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 
