@@ -12,13 +12,13 @@ if [ -n "$need" ]; then
   DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi
 export MONO_IOMAP=all
-# Build nodes that stay alive would run the tests later without the X server's DISPLAY.
-export MSBUILDDISABLENODEREUSE=1
 bash db/start.sh --reset
-dotnet build Suite.sln
-# One test project after another on the shared database, each with its own X server.
+# The build and the tests share one X server, so every process they start has its DISPLAY;
+# test projects run one after another on the shared database.
+xvfb-run -a bash -c '
+dotnet build Suite.sln || exit 1
 rc=0
 for p in tests/*/*.*proj; do
-  xvfb-run -a dotnet test "$p" --no-build || rc=1
+  dotnet test "$p" --no-build || rc=1
 done
-exit $rc
+exit $rc'
