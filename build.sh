@@ -13,5 +13,12 @@ if [ -n "$need" ]; then
 fi
 export MONO_IOMAP=all
 bash db/start.sh --reset
-dotnet build Suite.sln
-xvfb-run -a dotnet test Suite.sln --no-build -m:1
+# The build and the tests share one X server, so every process they start has its DISPLAY;
+# test projects run one after another on the shared database.
+xvfb-run -a bash -c '
+dotnet build Suite.sln || exit 1
+rc=0
+for p in tests/*/*.*proj; do
+  dotnet test "$p" --no-build || rc=1
+done
+exit $rc'

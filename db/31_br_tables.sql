@@ -3,7 +3,8 @@
 -- (INSERT column lists, select lists, WHERE columns) and the BR classes register. Oracle
 -- NUMBER -> numeric, DATE -> timestamp, VARCHAR2 -> varchar; unquoted names; plain tables.
 -- Tables of other files are not repeated here: 10_core.sql (T_ClassTableMap, T_Counter,
--- T_ZipCode, T_TransferHistory/From/To/ToParty), 20_cs.sql (security, calendar), 30_br_core.sql
+-- T_ZipCode, T_TransferHistory/From/To/ToParty), 20_cs.sql and 21_cs_jobs.sql (security,
+-- calendar, T_Flag, T_Concurrent), 30_br_core.sql
 -- (T_SysType, T_FundProfile, the Base classes' map rows), 40_balancedue.sql (T_Property,
 -- payments, tax details, remittances...). Views over those tables: 41_br_views.sql.
 
@@ -913,17 +914,19 @@ CREATE TABLE T_PAYMENTFREEZE (
   msequencenumber numeric
 );
 
+-- Column order as RealProperty.updatePendingDelteTable's positional insert gives its values: id,
+-- begin and end dates, tax year, status, change time, user, requester, property, delete status.
 CREATE TABLE T_PENDINGDELETE (
-  mstatus numeric,
-  meffstatus varchar,
-  mbegeffdate timestamp,
-  mendeffdate timestamp,
-  mtaxyear numeric,
   mPendingDeleteId numeric,
+  mbegEffDate timestamp,
+  mendEffDate timestamp,
+  mTaxYear numeric,
+  meffStatus varchar,
+  mchangeTimeStamp timestamp,
+  muserId varchar,
   mRequester varchar,
   mPropertyId numeric,
-  muserId varchar,
-  mchangeTimeStamp timestamp
+  mStatus numeric
 );
 
 CREATE TABLE T_PERMISSIVEFEE (
@@ -1874,3 +1877,10 @@ CREATE TABLE T_LENDERPROFILE (
   meffStatus varchar,
   mchangeTimeStamp timestamp
 );
+
+-- BasBr.buildSQLConstruct wraps a field of a case-insensitive search in Ucase(...) (gsUCASE);
+-- 00_compat.sql gives it for text. A number has no case: it comes back as the number, to be
+-- compared with the number the criterion gives (search on T_TransferHistory.mtransferNumber).
+CREATE FUNCTION ucase(n numeric) RETURNS numeric LANGUAGE sql IMMUTABLE AS $$
+    SELECT n;
+$$;
