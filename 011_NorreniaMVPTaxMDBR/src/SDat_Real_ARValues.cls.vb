@@ -1032,12 +1032,12 @@ ErrorHandler:
     End Function
 
     ''' <summary>
-    ''' Copies row values into any object that exposes mColProperties and mColDBNames, resolved
-    ''' late-bound. Null columns are skipped and the existing value stays, whereas unPackme resets
+    ''' Copies row values into the properties of an SDat_Real_ARValues object that have a column.
+    ''' Null columns are skipped and the existing value stays, whereas unPackme resets
     ''' it. HasChanged and IsLoaded are not touched; only isNew and isDeleted are cleared.
     ''' </summary>
     Public Function LoadUpdatesInCollection( _
-        ByRef obj As Object, _
+        ByRef obj As SDat_Real_ARValues, _
         ByVal dtRow As DataRow) As Boolean
 
         Try
@@ -1079,7 +1079,7 @@ ErrorHandler:
     ''' whatever was set before.
     ''' </summary>
     Public Function LoadNewInCollection( _
-        ByRef obj As Object, _
+        ByRef obj As SDat_Real_ARValues, _
         ByRef dtRow As DataRow) As Boolean
 
         Try

@@ -36,10 +36,10 @@ Public Class SQLWhereUsed
 
     Public Property colSQLWhereUsed() As Collection
         Get
-            colSQLWhereUsed = mColProperties.Item("colSQLWhereUsed")
+            colSQLWhereUsed = mcolSQLWhereUsed
         End Get
         Set(ByVal Value As Collection)
-            mColProperties.Item("colSQLWhereUsed") = Value
+            mcolSQLWhereUsed = Value
         End Set
     End Property
 
@@ -114,10 +114,10 @@ Public Class SQLWhereUsed
             If goCalendar.effTaxYearByTaxYear(iTaxYear, lEffTaxYear, lErrno, sErrDescr) Then
                 Call goTranConnect.setContext()
                 If goTranConnect.tran.getAllSQLWhereUsed(Me.sysTypeCategoryId, lEffTaxYear, sArray, dt, lErrno, sErrDescr) Then
-                    ' Each entry occupies one index of the second dimension of sArray.
-                    For i = LBound(sArray, 2) To UBound(sArray, 2)
+                    ' Each entry is one row of dt.
+                    For i = 0 To dt.Rows.Count - 1
                         oSQLWhereUsed = New SQLWhereUsed
-                        If Unpack(oSQLWhereUsed, sArray, dt.Rows(0), i, lErrno, sErrDescr) Then
+                        If Unpack(oSQLWhereUsed, sArray, dt.Rows(i), i, lErrno, sErrDescr) Then
                             ' Entries are keyed by id as a string. The collection is never
                             ' cleared, so a repeated id, including one from a second call, makes
                             ' Collection.Add raise an ArgumentException. This Try has no Catch, so

@@ -136,6 +136,22 @@ Public Class BrRefTests
                       Assert.Equal(2000, oChanged.bfcv_land)
                       Assert.Equal("C1", oChanged.countyexemptclass_880)
 
+                      ' The assessed values of the same import load and save the same way.
+                      Dim dtArFeed As DataTable = Nothing
+                      Assert.True((New SDat_Real_ARValues).getInfo(iPropertyId, TAXYEAR, Now, dtArFeed, lErrNo, sErrDescr), sErrDescr)
+                      Dim oArRow As DataRow = dtArFeed.NewRow()
+                      oArRow("MPROPERTYID") = iPropertyId
+                      oArRow("MTAXYEAR") = TAXYEAR
+                      oArRow("MBFCV_LAND") = 3000
+                      Dim oAr As New SDat_Real_ARValues
+                      Assert.True(oAr.LoadNewInCollection(oAr, oArRow))
+                      Assert.True(oAr.Persist(oTranConnect, TAXYEAR, Now, "import", lErrNo, sErrDescr), sErrDescr)
+                      Thread.Sleep(1100)
+                      Dim oArRead As New SDat_Real_ARValues
+                      dt = Nothing
+                      Assert.True(oArRead.getInfo(iPropertyId, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(3000, oArRead.bfcv_land)
+
                       ' RpmHistory reads the imported values through PK_RPMHISTORY and writes its snapshot.
                       Using oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
                           oConnection.Open()
@@ -178,7 +194,7 @@ Public Class BrRefTests
     End Sub
 
     <Fact>
-    Public Sub SysType_LookupByCategory_FindsTheCodesIdAndDescription()
+    Public Sub SysType_LookupByCategory_FindsTheCodesIdDescriptionAndWhereUsed()
         RunWithin(Sub()
                       Dim iCategory As Integer = oRandom.Next(20000, 32000)
                       Dim oType As New SysType
@@ -195,6 +211,19 @@ Public Class BrRefTests
                       Assert.Equal("Bravo", oLookup.getDescrByTypeCode(TAXYEAR, lErrNo, sErrDescr))
                       oLookup.typeCode = "Z"
                       Assert.Equal(0, oLookup.getTypeIdByCode(TAXYEAR, lErrNo, sErrDescr))
+
+                      ' Where the category is used: one entry per table column.
+                      For Each sColumn As String In New String() {"mstate", "mcountry"}
+                          Dim oUse As New SQLWhereUsed
+                          oUse.sysTypeCategoryId = iCategory
+                          oUse.SQLTableName = "T_Party"
+                          oUse.SQLColumnName = sColumn
+                          Assert.True(oUse.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Next
+                      Dim oCategory As New SysTypeCategory
+                      oCategory.sysTypeCategoryId = iCategory
+                      Assert.True(oCategory.getAllSQLWhereUsed(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(2, oCategory.colSQLWhereUsed.Count)
                   End Sub)
     End Sub
 
