@@ -214,14 +214,17 @@ Public Class DTCMain
     ''' mdatatableDTCMain and mdatatableDTCTran must each hold a row, because Rows(0) is read and
     ''' this method has no handler. Only their first rows are used. The detail table may be empty,
     ''' and then no details are written. One timestamp is taken and passed to every Persist call.
+    ''' The rows are saved in one transaction, together or not at all; True when all are saved.
     ''' </summary>
     Public Function saveDTCrows(ByRef oTranConnect As TranConnect, ByRef mdatatableDTCMain As DataTable, ByRef mdatatableDTCTran As DataTable, ByRef mdatatableDTCTranDetail As DataTable, ByVal sUserId As String, Optional ByVal bNewDelinquency As Boolean = False) As Boolean
         Dim dtTransTimeStamp As Date
         Dim oDTCTran As New DTCTran
         Dim datarowTranDetail As DataRow
         Dim oDTCTranDetail As DTCTranDetail
+        Dim bSaved As Boolean = True
 
         saveDTCrows = False
+        If Not oTranConnect.setContext(True) Then Exit Function
 
 
         ' Time stamp all db changes using the timestamp generated from the server via goOSInfo
@@ -235,14 +238,14 @@ Public Class DTCMain
         If bNewDelinquency Then
             ' A new delinquency is inserted.
             Me.IsNew = True
-            Me.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
+            bSaved = Me.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
         ElseIf Me.Status = 900 Then
             ' Status 900 is saved as a change to the existing record, with HasChanged forced even
             ' if no setter ran. With any other status the master is not saved and keeps the id
             ' from its row.
             Me.IsNew = False
             Me.HasChanged = True
-            Me.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
+            bSaved = Me.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
         End If
 
         oDTCTran.Unpack(oDTCTran, Nothing, mdatatableDTCTran.Rows(0), 0)
@@ -262,7 +265,7 @@ Public Class DTCMain
         End If
         oDTCTran.IsNew = True
 
-        oDTCTran.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
+        bSaved = bSaved AndAlso oDTCTran.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
 
         'save DTCTranDetail
         For Each datarowTranDetail In mdatatableDTCTranDetail.Rows
@@ -273,9 +276,15 @@ Public Class DTCMain
             oDTCTranDetail.ChangeTimeStamp = DateTime.Now
             oDTCTranDetail.IsNew = True
             oDTCTranDetail.DTCTranId = oDTCTran.Id
-            oDTCTranDetail.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
+            bSaved = bSaved AndAlso oDTCTranDetail.Persist(oTranConnect, 0, dtTransTimeStamp, sUserId)
             oDTCTranDetail = Nothing
         Next
+
+        If bSaved Then
+            saveDTCrows = oTranConnect.setComplete(True)
+        Else
+            oTranConnect.setAbort()
+        End If
 
     End Function
 

@@ -1,0 +1,61 @@
+-- 011 BR jobs BR5-BR7 and BR11 (payments, delinquent-tax collection, tax bill data, report data):
+-- what their SQL needs that the other db files do not define. The views over 40_balancedue.sql's
+-- tables are in 42_br_payments_views.sql, which loads after it.
+
+-- Tran.getAllDTCFundsxRef (DTCMain.getAllDTCFundsxRef) reads the active fund cross-references.
+ALTER TABLE T_DTCFUNDSXREF ADD COLUMN IF NOT EXISTS status varchar;
+
+-- DTCMain keeps its DTC year as a number (DTCMain.DTCYear: dtNow.Year).
+ALTER TABLE T_DTCMAIN ALTER COLUMN mdtcyear TYPE numeric USING extract(year FROM mdtcyear);
+
+-- The control table is one row; DTCPayment.getReceiptNumber reads the last receipt number
+-- issued from it and stores the next.
+INSERT INTO T_CONTROLTABLE (DelTaxReceiptNo)
+SELECT 0 WHERE NOT EXISTS (SELECT 1 FROM T_CONTROLTABLE);
+UPDATE T_CONTROLTABLE SET DelTaxReceiptNo = 0 WHERE DelTaxReceiptNo IS NULL;
+
+-- Tran.getIVRReference (TaxSet.getIVRReference): the phone-payment reference of a property's bill
+-- for a tax year, as TaxBillPrint.getIVRReference builds it from the property number
+-- (nnnnX-gggY): the year's last two digits, the number's first four characters, its fifth as a
+-- letter position (A = 01, blank = 00), the group's first three characters and its fourth as a
+-- letter position. The property row is the one in force for the year (tax year code yyyy99999).
+-- Empty when the property or either part of its number is missing.
+CREATE OR REPLACE FUNCTION FN_IVRREFNUMBER(p_year varchar, p_propertyid numeric, OUT v_return varchar)
+LANGUAGE plpgsql STABLE AS $$
+DECLARE
+    sNumber varchar;
+    sNo varchar;
+    sSuffix varchar;
+BEGIN
+    v_return := '';
+    SELECT mpropertynumber INTO sNumber FROM T_PROPERTY
+     WHERE mpropertyid = p_propertyid AND meffstatus = 'A'
+       AND (trim(p_year) || '99999')::numeric BETWEEN mbegtaxyear AND mendtaxyear
+     LIMIT 1;
+    sNo := substr(sNumber, 1, 5);
+    sSuffix := substr(sNumber, 7);
+    IF coalesce(trim(sNo), '') = '' OR coalesce(trim(sSuffix), '') = '' THEN
+        RETURN;
+    END IF;
+    v_return := substr(trim(p_year), 3) || substr(sNo, 1, 4)
+        || CASE WHEN trim(substr(sNo, 5, 1)) = '' THEN '00' ELSE to_char(ascii(upper(substr(sNo, 5, 1))) - 64, 'FM00') END
+        || substr(sSuffix, 1, 3)
+        || CASE WHEN trim(substr(sSuffix, 4, 1)) = '' THEN '00' ELSE to_char(ascii(upper(substr(sSuffix, 4, 1))) - 64, 'FM00') END;
+END;
+$$;
+
+-- Tran.getDistribution (Miscellaneous.getDistribution) reports payments by week: the week
+-- (Sunday to Saturday) holding a payment date, cut to the report's from and to dates.
+CREATE OR REPLACE FUNCTION FN_DistRptWeekStartingDate(p_date timestamp, p_from timestamp)
+RETURNS timestamp LANGUAGE plpgsql IMMUTABLE AS $$
+BEGIN
+    RETURN greatest(date_trunc('day', p_date) - extract(dow FROM p_date)::int * interval '1 day', p_from);
+END;
+$$;
+
+CREATE OR REPLACE FUNCTION FN_DistRptWeekEndingDate(p_date timestamp, p_to timestamp)
+RETURNS timestamp LANGUAGE plpgsql IMMUTABLE AS $$
+BEGIN
+    RETURN least(date_trunc('day', p_date) + (6 - extract(dow FROM p_date)::int) * interval '1 day', p_to);
+END;
+$$;

@@ -1,0 +1,202 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports System.Threading
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' BR's jobs BR5-BR7 and BR11 (payments, delinquent-tax collection, tax bill data, report data)
+''' through BR's own classes, as a caller uses them, on the started database.
+''' </summary>
+Public Class BrPaymentsTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private Shared ReadOnly LONGAGO As Date = #1/1/2000#
+    Private Shared ReadOnly OPEN As Date = #12/31/9999#
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oRandom As New Random
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+
+    Public Sub New()
+        ' BR and CS share one connection, as a caller links them.
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call (New MVPCalendar).EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>Rows the lookups read; :b and :e are the open-ended effective dates.</summary>
+    Private Shared Sub exec(ByVal sSql As String, ParamArray aParams() As Object)
+        Using oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+            oConnection.Open()
+            Dim oCommand As New OracleCommand(sSql, oConnection)
+            oCommand.Parameters.Add(New OracleParameter("b", LONGAGO))
+            oCommand.Parameters.Add(New OracleParameter("e", OPEN))
+            For i As Integer = 0 To UBound(aParams) Step 2
+                oCommand.Parameters.Add(New OracleParameter(CStr(aParams(i)), aParams(i + 1)))
+            Next
+            oCommand.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead
+    ''' of holding it.</summary>
+    Private Shared Sub within(ByVal body As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                            End Sub)
+        t.IsBackground = True
+        t.Start()
+        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    ''' <summary>A real property with a bill (tax detail) of one line for the year; returns its id,
+    ''' which is also the id of the bill and its line.</summary>
+    Private Function newBilledProperty(ByVal sNumber As String) As Integer
+        Dim lProp As Integer = oRandom.Next(100000000, 999999999)
+        exec("INSERT INTO T_PROPERTY (MPROPERTYID, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MPROPERTYTYPE, MPROPERTYNUMBER, MEFFSTATUS) " &
+             "VALUES (:p, 200000000, 999999999, :b, :e, 800, :n, 'A')", "p", lProp, "n", sNumber)
+        exec("INSERT INTO T_TAXDETAIL (MTAXDETAILID, MTAXYEAR, MBILLTYPE, MPROPERTYID, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :y, 15600, :p, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+        exec("INSERT INTO T_TAXDETAILLINE (MTAXDETAILLINEID, MTAXDETAILID, MTAXYEAR, MPROPERTYID, MTAXSETDETAILSID, MFUNDNETTAX, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :p, :y, :p, 300000, 500, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+        Return lProp
+    End Function
+
+    ''' <summary>A payment on the property's bill line, paid today; a voided one carries a reason.</summary>
+    Private Sub pay(ByVal lProp As Integer, ByVal lPayment As Integer, ByVal dAmount As Decimal, ByVal iVoidReason As Integer)
+        exec("INSERT INTO T_PAYMENT (MPAYMENTID, MTAXYEAR, MPROPERTYID, MREMITTANCEID, MAMT_PAID, MSTATUS, MVOIDREASON, MEFFECTIVE_DATE, MPAY_DATE, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:id, :y, :p, :p, :amt, 'P', :v, :today, :today, :b, :e, 'A')", "id", lPayment, "y", TAXYEAR, "p", lProp, "amt", dAmount, "v", iVoidReason, "today", Today)
+        exec("INSERT INTO T_PAYMENTDETAIL (MPAYMENTDETAILID, MAMOUNT, MPAYMENTID, MTAXDETAILLINEID, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:id, :amt, :id, :p, :b, :e, 'A')", "id", lPayment, "amt", dAmount, "p", lProp)
+    End Sub
+
+    <Fact>
+    Public Sub BR5_PaymentHistory_OfAProperty_IsReadThroughEachLookup()
+        Dim lProp As Integer = newBilledProperty("10001-001")
+        exec("INSERT INTO T_REMITTANCE (MREMITTANCEID, MPROPERTYID, MTAXYEAR, MBATCHNUMBER, MAMOUNTPAID, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :p, :y, 7, 150, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+        pay(lProp, lProp, 100, 0)
+        pay(lProp, lProp + 1, 50, 3)
+        exec("INSERT INTO T_OVERPAYMENT (MOVERPAYMENTID, MTAXYEAR, MPROPERTYID, MPAYMENTID, MAMOUNT, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :y, :p, :p, 10, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+        exec("INSERT INTO T_REFUNDS (MREFUNDID, MTAXYEAR, MPROPERTYID, MOVERPAYMENTID, MAMOUNT, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :y, :p, :p, 10, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+        exec("INSERT INTO T_PAYMENTFREEZE (MPAYMENTFREEZEID, MTAXYEAR, MPROPERTYID, MTAXDETAILID, MFREEZEFROMDATE, MFREEZETODATE, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, :y, :p, :p, :b, :e, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+
+        within(Sub()
+                   Dim oPayment As New Payment
+                   Dim dt As DataTable = Nothing
+                   oPayment.PropertyId = lProp
+                   Assert.True(oPayment.getAllPaymentsInfo(dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(2, dt.Rows.Count)
+                   ' Only the payment that was not voided is a payment on the bill.
+                   dt = Nothing
+                   Assert.True(oPayment.getPaymentsForBill(lProp, 15600, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(lProp, CInt(Assert.Single(dt.Rows)("MPAYMENTID")))
+
+                   Dim oDetail As New PaymentDetail
+                   dt = Nothing
+                   Assert.True(oDetail.GetAllPaymentDetailByPropId(lProp, dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(2, dt.Rows.Count)
+
+                   Dim oRemittance As New Remittance
+                   oRemittance.RemittanceID = lProp
+                   dt = Nothing
+                   Assert.True(oRemittance.getInfo(dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(150D, CDec(Assert.Single(dt.Rows)("MAMOUNTPAID")))
+
+                   Dim oOverPayment As New OverPayment
+                   dt = Nothing
+                   Assert.True(oOverPayment.getAllOverPaymentByPropId(lProp, dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(lProp, oOverPayment.PaymentId)
+
+                   Dim oRefunds As New Refunds
+                   dt = Nothing
+                   Assert.True(oRefunds.getRefundsByPropId(lProp, dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(10D, CDec(Assert.Single(dt.Rows)("MAMOUNT")))
+
+                   Dim oFreeze As New PaymentFreeze
+                   oFreeze.PropertyID = lProp
+                   dt = Nothing
+                   Assert.True(oFreeze.getPaymentFreezeInfoByPropertyID(dt, Now, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(lProp, oFreeze.TAXDETAILID)
+               End Sub)
+    End Sub
+
+    ''' <summary>A new delinquency's master, transaction and detail tables, as the lookups give them.</summary>
+    Private Function dtcTables(ByVal sNumber As String, ByVal ParamArray aFunds() As Integer) As DataSet
+        Dim ds As New DataSet
+        Call (New DTCMain).getInfoByPropertyNumber(sNumber, ds, "DTCMain")
+        Call (New DTCTran).getInfoByPropertyNumber(sNumber, ds, "DTCTran")
+        Call (New DTCTranDetail).getInfoByPropertyNumber(sNumber, ds, "DTCTranDetail")
+        Dim oMain As DataRow = ds.Tables("DTCMain").NewRow()
+        oMain("MDTCMAINID") = 0 : oMain("MTRANSDATE") = Today : oMain("MSTATUS") = 100 : oMain("MDTCYEAR") = TAXYEAR
+        oMain("MPROPERTYID") = 0 : oMain("MPROPERTYNUMBER") = sNumber
+        ds.Tables("DTCMain").Rows.Add(oMain)
+        Dim oTran As DataRow = ds.Tables("DTCTran").NewRow()
+        oTran("MDTCTRANID") = 0 : oTran("MDTCMAINID") = 0 : oTran("MDTCTRANSACTIONTYPE") = 1 : oTran("MDTCTRANSACTIONDATE") = Today
+        oTran("MDTCTRANSACTIONID") = 0 : oTran("MDTCWORKFLOWACTIVITY") = 1 : oTran("MDTCWORKFLOWSTEP") = 1
+        ds.Tables("DTCTran").Rows.Add(oTran)
+        For Each iFund As Integer In aFunds
+            Dim oDetail As DataRow = ds.Tables("DTCTranDetail").NewRow()
+            oDetail("MDTCTRANDETAILID") = 0 : oDetail("MDTCTRANID") = 0 : oDetail("MDTCFUNDID") = iFund : oDetail("MAMOUNT") = 25 : oDetail("MPENAMOUNT") = 1
+            ds.Tables("DTCTranDetail").Rows.Add(oDetail)
+        Next
+        Return ds
+    End Function
+
+    <Fact>
+    Public Sub BR6_SaveDTCrows_WritesTheDelinquencyWithItsTransactionAndDetails_AndIssuesReceiptNumbers()
+        Dim sNumber As String = "D" & oRandom.Next(1000000, 9999999)
+        within(Sub()
+                   Dim ds As DataSet = dtcTables(sNumber, 9101, 9102)
+                   Dim oMain As New DTCMain
+                   Assert.True(oMain.saveDTCrows(oTranConnect, ds.Tables("DTCMain"), ds.Tables("DTCTran"), ds.Tables("DTCTranDetail"), "tester", True))
+
+                   Dim dsRead As New DataSet
+                   Assert.True((New DTCMain).getInfoByPropertyNumber(sNumber, dsRead, "DTCMain"))
+                   Assert.True((New DTCTran).getInfoByPropertyNumber(sNumber, dsRead, "DTCTran"))
+                   Assert.True((New DTCTranDetail).getInfoByPropertyNumber(sNumber, dsRead, "DTCTranDetail"))
+                   Assert.Equal(oMain.Id, CInt(Assert.Single(dsRead.Tables("DTCMain").Rows)("MDTCMAINID")))
+                   Dim lTranId As Integer = CInt(Assert.Single(dsRead.Tables("DTCTran").Rows)("MDTCTRANID"))
+                   Assert.Equal(oMain.Id, CInt(dsRead.Tables("DTCTran").Rows(0)("MDTCMAINID")))
+                   Assert.Equal(2, dsRead.Tables("DTCTranDetail").Rows.Count)
+                   Assert.All(dsRead.Tables("DTCTranDetail").Rows.Cast(Of DataRow), Sub(r) Assert.Equal(lTranId, CInt(r("MDTCTRANID"))))
+
+                   ' A counter payment takes the next receipt number.
+                   Dim iFirst As Integer = (New DTCPayment).getReceiptNumber()
+                   Assert.NotEqual(0, iFirst)
+                   Assert.Equal(iFirst + 1, (New DTCPayment).getReceiptNumber())
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DTCrows_WhenADetailCannotBeSaved_NoneOfTheRowsAreSaved()
+        Dim sNumber As String = "D" & oRandom.Next(1000000, 9999999)
+        within(Sub()
+                   Dim ds As DataSet = dtcTables(sNumber)
+                   ' The caller's detail table holds a good amount and one that is no number.
+                   Dim dtDetail As DataTable = ds.Tables("DTCTranDetail")
+                   dtDetail.Columns("MAMOUNT").DataType = GetType(String)
+                   For Each sAmount As String In New String() {"25", "twenty"}
+                       Dim oDetail As DataRow = dtDetail.NewRow()
+                       oDetail("MDTCTRANDETAILID") = 0 : oDetail("MDTCTRANID") = 0 : oDetail("MDTCFUNDID") = 9101 : oDetail("MAMOUNT") = sAmount : oDetail("MPENAMOUNT") = 0
+                       dtDetail.Rows.Add(oDetail)
+                   Next
+                   Assert.False((New DTCMain).saveDTCrows(oTranConnect, ds.Tables("DTCMain"), ds.Tables("DTCTran"), ds.Tables("DTCTranDetail"), "tester", True))
+
+                   Dim dsRead As New DataSet
+                   Assert.False((New DTCMain).getInfoByPropertyNumber(sNumber, dsRead, "DTCMain"))
+                   Assert.False((New DTCTran).getInfoByPropertyNumber(sNumber, dsRead, "DTCTran"))
+               End Sub)
+    End Sub
+End Class
