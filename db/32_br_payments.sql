@@ -8,11 +8,16 @@ ALTER TABLE T_DTCFUNDSXREF ADD COLUMN IF NOT EXISTS status varchar;
 -- DTCMain keeps its DTC year as a number (DTCMain.DTCYear: dtNow.Year).
 ALTER TABLE T_DTCMAIN ALTER COLUMN mdtcyear TYPE numeric USING extract(year FROM mdtcyear);
 
--- The control table is one row; DTCPayment.getReceiptNumber reads the last receipt number
--- issued from it and stores the next.
-INSERT INTO T_CONTROLTABLE (DelTaxReceiptNo)
-SELECT 0 WHERE NOT EXISTS (SELECT 1 FROM T_CONTROLTABLE);
-UPDATE T_CONTROLTABLE SET DelTaxReceiptNo = 0 WHERE DelTaxReceiptNo IS NULL;
+-- BillSetup keeps a bill-print box's number as text (BillSetup.Boxnumber).
+ALTER TABLE T_TAXBILLPRINTSETUP ALTER COLUMN mboxnumber TYPE varchar;
+
+-- The control table is one row: the billing year (Tran.TaxSetDetails and AllocationDetails, for
+-- TaxSet, read the rates of the ten years before it up to it) and the last receipt number issued
+-- (DTCPayment.getReceiptNumber stores the next).
+INSERT INTO T_CONTROLTABLE (TAXBILLINGYEAR, DelTaxReceiptNo)
+SELECT extract(year FROM current_date), 0 WHERE NOT EXISTS (SELECT 1 FROM T_CONTROLTABLE);
+UPDATE T_CONTROLTABLE SET TAXBILLINGYEAR = coalesce(TAXBILLINGYEAR, extract(year FROM current_date)),
+       DelTaxReceiptNo = coalesce(DelTaxReceiptNo, 0);
 
 -- Tran.getIVRReference (TaxSet.getIVRReference): the phone-payment reference of a property's bill
 -- for a tax year, as TaxBillPrint.getIVRReference builds it from the property number

@@ -353,6 +353,7 @@ Partial Public Class Tran
 
         sSql = " Select  TAXBILLINGYEAR From T_CONTROLTABLE"
 
+        oADORecordset = Nothing
         moPersist.execFillDataTable(sTblName, oADORecordset, sSql)
 
         If Not oADORecordset Is Nothing Then
@@ -368,6 +369,7 @@ Partial Public Class Tran
                 ' picked by lEffTaxYear, so every pass selects against the same effective year.
                 sSql = " SELECT " & lYearCnt & " AS TaxYear,T_T.mTaxSetDetailsId ID,t_t.mpropertytype PropType,t_t.mbilltype, t_f.mfundid, t_s.mtypecode, t_t.mtaxrate, t_t.mintrate, t_t.mdisc1rate, t_t.mdisc2rate, t_t.mfileindicator, t_f.mratefactor, t_f.mfundtype, t_f.mmultiplier,t_f.mjuryhierarchy FROM T_TAXSETDETAILS t_t, T_FUNDPROFILE t_f, T_SYSTYPE t_s WHERE (t_t.mfundprofileid = t_f.mfundprofileid) AND (t_f.mfundid = t_s.msystypeid) AND (" & lEffTaxYear & " Between T_T.Mbegtaxyear And T_T.mendTaxYear) and (T_T.meffstatus = 'A')  AND (" & lEffTaxYear & " Between  T_F.Mbegtaxyear And T_f.mendTaxYear) and (T_F.meffstatus ='A')  AND (" & lEffTaxYear & " Between  T_S.Mbegtaxyear and T_S.mendTaxYear ) and ( T_S.meffstatus = 'A') ORDER BY t_t.mpropertytype,t_t.mbilltype, t_f.mfundtype, t_f.mfundid "
 
+                oADORecordset = Nothing
                 moPersist.execFillDataTable(sTblName, oADORecordset, sSql)
                 For Each oRecord In oADORecordset.Rows
                     Dim orecord1 As DataRow

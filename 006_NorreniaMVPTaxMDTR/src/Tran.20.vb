@@ -60,11 +60,12 @@ Partial Public Class Tran
             Next ol
         End If
 
-        odtMainTable = New DataTable
+        If odtMainTable Is Nothing Then odtMainTable = New DataTable
 
         '2. Get the billing year, for loop to populate the table
 
         sSql = " Select  TAXBILLINGYEAR From T_CONTROLTABLE"
+        odtTable = Nothing
         moPersist.execFillDataTable(sTblName, odtTable, sSql, Nothing)
 
         If Not IsNothing(odtTable) Then
@@ -93,6 +94,7 @@ Partial Public Class Tran
                        & "  Order By " _
                        & " mbilltype, mpaymenttype, mallocationorder  "
 
+                odtTable = Nothing
                 moPersist.execFillDataTable(sTblName, odtTable, sSql, Nothing)
                 For Each odr In odtTable.Rows
                     odrNewRow = odtMainTable.NewRow()

@@ -303,7 +303,7 @@ Partial Public Class Tran
         sSQL = sSQL & " TB.MTAXBILLPRINTSETUPID, TB.MBEGEFFDATE, TB.MCHANGETIMESTAMP, " & _
         "TB.MUSERID, TB.meffStatus, TB.MENDEFFDATE, TB.MBEGTAXYEAR,TB.MENDTAXYEAR,TS1.mdescr as MDBILLTYPE,"
         sSQL = sSQL + " TS2.mdescr as MDNOTIFICATIONTYPE,MBILLTYPE,MNOTIFICAIONTYPE, "
-        sSQL = sSQL & " MBOXNUMBER,MBOXTEXT"
+        sSQL = sSQL & " MBOXNUMBER,MBOXTEXT,MLABELTEXT"
         sSQL = sSQL & " From "
         sSQL = sSQL & "T_TAXBILLPRINTSETUP TB , T_SysType TS1 ,T_SysType TS2"
         sSQL = sSQL & " Where "
@@ -314,9 +314,7 @@ Partial Public Class Tran
         ' type in either category is dropped.
         sSQL = sSQL & " AND (TB.MBILLTYPE = TS1.MSYSTYPEID and TS1.MSYSTYPECATEGORYID = 9930)"
         sSQL = sSQL & " AND (TB.MNOTIFICAIONTYPE = TS2.MSYSTYPEID and TS2.MSYSTYPECATEGORYID = 9950)"
-        ' The setup id is compared with MTAXBILLSETUPID, and that column must exist on
-        ' T_TAXBILLPRINTSETUP for the statement to run.
-        sSQL = sSQL & " AND (TB.MTAXBILLSETUPID=" & SetupID & ")"
+        sSQL = sSQL & " AND (TB.MTAXBILLPRINTSETUPID=" & SetupID & ")"
         sSQL = sSQL & " AND (" & Parser.parseTimeStamp(dtEffDate)
         sSQL = sSQL & " BETWEEN TB.mbegEffDate AND TB.mendEffDate)"
 

@@ -43,9 +43,9 @@ Public Class BillSetup
 			SETUPID = mColProperties.Item("id")
 		End Get
 		Set(ByVal Value As Integer)
-			If mColProperties.Item("SETUPID") <> Value Then
+			If mColProperties.Item("id") <> Value Then
 				HasChanged = True
-				mColProperties.Item("SETUPID") = Value
+				mColProperties.Item("id") = Value
 			End If
 		End Set
 	End Property

@@ -25,6 +25,9 @@ Public Class TaxDetailLine
         InitializeProperty("FundNetTax", 0, "mfundNetTax")
         InitializeProperty("ERNDISCOUNT", 0, "MERNDISCOUNT")
         InitializeProperty("ACCRUEIP", 0, "MACCRUEIP")
+        ' The fund's code and type have no column in T_TaxDetailLine: they are kept, not saved.
+        InitializeProperty("FundCode", 0)
+        InitializeProperty("FundType", "")
         ' PaidStatus is kept in a field, not in mColProperties. Every new instance starts with
         ' this value, and changing it never raises HasChanged.
         _paidStatus = 15590

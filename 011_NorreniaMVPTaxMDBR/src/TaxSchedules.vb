@@ -49,14 +49,14 @@ Public Class TaxSchedules
     End Property
     Public Property taxschedulesid() As Integer
         Get
-            Return mColProperties.Item("taxschedulesid")
+            Return mColProperties.Item("id")
         End Get
         Set(ByVal Value As Integer)
             ' Same rule as the other setters: HasChanged is set only on an actual change and
             ' is never cleared here.
-            If mColProperties.Item("taxschedulesid") <> Value Then
+            If mColProperties.Item("id") <> Value Then
                 HasChanged = True
-                mColProperties.Item("taxschedulesid") = Value
+                mColProperties.Item("id") = Value
             End If
         End Set
     End Property

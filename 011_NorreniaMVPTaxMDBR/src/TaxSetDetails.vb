@@ -116,22 +116,22 @@ Public Class TaxSetDetails
         Me.InitializeProperty("paccountdisccr", " ", "mpaccountdisccr")
     End Sub
     ''' <summary>
-    ''' Reads and writes the "taxSetDetailId" key.
+    ''' Reads and writes the "id" key.
     ''' </summary>
     Public Property TaxSetDetailId() As Integer
         Get
             ' The stored Object is converted to Integer on return. A non-numeric stored value
             ' raises InvalidCastException here rather than when it was stored.
-            Return Me.mColProperties.Item("taxSetDetailId")
+            Return Me.mColProperties.Item("id")
         End Get
         Set(ByVal Value As Integer)
             ' Compares before writing, so assigning the value already held leaves HasChanged
             ' as it was. HasChanged is only ever set to True in this class and never cleared.
-            If Me.mColProperties.Item("taxSetDetailId") <> Value Then
+            If Me.mColProperties.Item("id") <> Value Then
                 ' The flag is raised before the store. If the store throws, the record is
                 ' still marked changed.
                 Me.HasChanged = True
-                Me.mColProperties.Item("taxSetDetailId") = Value
+                Me.mColProperties.Item("id") = Value
             End If
         End Set
     End Property

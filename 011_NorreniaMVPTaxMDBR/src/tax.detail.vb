@@ -16,9 +16,7 @@ Public Class TaxDetail
 
 
     ''' <summary>
-    ''' Builds a tax detail and gives a starting value to each key registered below. Keys such
-    ''' as fee, penalty, district, the SPA fields and the district ids are not registered here,
-    ''' so this constructor gives them no default.
+    ''' Builds a tax detail and gives a starting value to each key registered below.
     ''' </summary>
     Public Sub New()
 
@@ -53,6 +51,38 @@ Public Class TaxDetail
         ' LegacyMVP starts as "M" and InterestCode as "1", both stored as strings.
         InitializeProperty("LegacyMVP", "M", "MLEGACYMVP")
         InitializeProperty("InterestCode", "1", "mInterest_Code")
+        ' The bill's other values have no column in T_TaxDetail: they are kept, not saved.
+        InitializeProperty("taxDetailType", 0)
+        InitializeProperty("spaDetailType", 0)
+        InitializeProperty("spaValue", 0)
+        InitializeProperty("spaId", 0)
+        InitializeProperty("fee", 0)
+        InitializeProperty("penalty", 0)
+        InitializeProperty("fee2", 0)
+        InitializeProperty("fee3", 0)
+        InitializeProperty("basis", 0)
+        InitializeProperty("overrideamount", 0)
+        InitializeProperty("originalPrinciple", 0)
+        InitializeProperty("balanceOfPrinciple", 0)
+        InitializeProperty("installmentAmount", 0)
+        InitializeProperty("deferChargeReason", 0)
+        InitializeProperty("district", 0)
+        InitializeProperty("schoolDistrict", 0)
+        InitializeProperty("months", 0)
+        InitializeProperty("assessedLand", 0)
+        InitializeProperty("assessedBldg", 0)
+        InitializeProperty("exemptLand", 0)
+        InitializeProperty("exemptBldg", 0)
+        InitializeProperty("taxDiscount", 0)
+        InitializeProperty("taxFlat", 0)
+        InitializeProperty("taxPen1", 0)
+        InitializeProperty("taxPen2", 0)
+        InitializeProperty("billCommCd", 0)
+        InitializeProperty("tifDistrictId", 0)
+        InitializeProperty("eRADistrictId", 0)
+        InitializeProperty("masterPageNumber", "")
+        InitializeProperty("Comment", "")
+        InitializeProperty("PaymentDate", dtNow)
 
     End Sub
 

@@ -199,4 +199,72 @@ Public Class BrPaymentsTests
                    Assert.False((New DTCTran).getInfoByPropertyNumber(sNumber, dsRead, "DTCTran"))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub BR7_TaxBillData_OfAProperty_IsReadWithItsRatesSetupAndIVRReference()
+        Dim lProp As Integer = newBilledProperty("1234A-567B")
+        ' A fund (a code row of category 9000 with its profile) billed at a rate for real property.
+        Dim iFund As Integer = oRandom.Next(1, 1000000000)
+        exec("INSERT INTO T_SYSTYPE (MSYSTYPEID, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MTYPECODE, MDESCR, MEFFSTATUS, MSYSTYPECATEGORYID) " &
+             "VALUES (:f, 200000000, 999999999, :b, :e, 'F', 'Fund', 'A', 9000)", "f", iFund)
+        exec("INSERT INTO T_FUNDPROFILE (MFUNDPROFILEID, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MFUNDID, MFUNDTYPE, MRATEFACTOR, MMULTIPLIER, MJURYHIERARCHY, MEFFSTATUS) " &
+             "VALUES (:f, 200000000, 999999999, :b, :e, :f, '100', 1, 1, 1, 'A')", "f", iFund)
+        ' A bill-print setup row for real property bills, whose types are codes of categories 9930
+        ' and 9950.
+        For Each iCategory As Integer In New Integer() {9930, 9950}
+            exec("INSERT INTO T_SYSTYPE (MSYSTYPEID, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MTYPECODE, MDESCR, MEFFSTATUS, MSYSTYPECATEGORYID) " &
+                 "VALUES (:f, 200000000, 999999999, :b, :e, 'T', 'Type', 'A', :c)", "f", iFund + iCategory - 9929, "c", iCategory)
+        Next
+
+        within(Sub()
+                   Dim dt As DataTable = Nothing
+                   Assert.True((New TaxDetail).getBillInfo(lProp, 15600, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(lProp, CInt(Assert.Single(dt.Rows)("MTAXDETAILID")))
+                   dt = Nothing
+                   Assert.True((New TaxDetailLine).GetTDLForPropTaxYear(lProp, TAXYEAR, dt, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(15600, CInt(Assert.Single(dt.Rows)("MBILLTYPE")))
+
+                   Dim oRate As New TaxSetDetails
+                   oRate.FundProfileId = iFund
+                   oRate.TaxRate = 1.5D
+                   oRate.propertytype = 800
+                   oRate.billtype = 15600
+                   Assert.True(oRate.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                   Dim oTaxSet As New TaxSet
+                   oTaxSet.EffYear = oRate.BegTaxYear
+                   oTaxSet.EffDate = Now
+                   Assert.True(oTaxSet.getDataTaxSetDetails("TaxSet", lErrNo, sErrDescr), sErrDescr)
+                   Dim oRows() As DataRow = CType(oTaxSet.DataSet, DataSet).Tables("TaxSet").Select("ID = " & oRate.TaxSetDetailId)
+                   ' The rate stands once for each of the ten years before the billing year and the year itself.
+                   Assert.Equal(11, oRows.Length)
+                   Assert.Equal(1.5D, CDec(oRows(0)("MTAXRATE")))
+
+                   Dim oSetup As New BillSetup
+                   oSetup.BillType = iFund + 1
+                   oSetup.NotificationType = iFund + 21
+                   oSetup.BoxText = "Pay by phone"
+                   Assert.True(oSetup.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                   Dim colSetup As Collection = Nothing
+                   Assert.True(oSetup.getBillSetUPInfoId(oSetup.SETUPID, Now, colSetup, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal("Pay by phone", CType(colSetup(1), BillSetup).BoxText)
+
+                   Assert.Equal(Right(CStr(TAXYEAR), 2) & "12340156702", (New TaxSet).getIVRReference(lProp, TAXYEAR, lErrNo, sErrDescr))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IVRReference_IsTheYearTheNumberAndTheGroupWithLettersAsAlphabetPositions()
+        Dim oPrint As New TaxBillPrint
+        oPrint.taxYear = 2011
+        oPrint.billType = 15600
+        oPrint.PropertyNumber = "1234A-567B"
+        Assert.Equal("1112340156702", oPrint.getIVRReference())
+        oPrint.PropertyNumber = "0042 -001 "
+        Assert.Equal("1100420000100", oPrint.getIVRReference())
+        ' The bill print's reference and the database's (TaxSet, for bills of a property) agree.
+        Dim lProp As Integer = newBilledProperty("0042Z-001C")
+        oPrint.PropertyNumber = "0042Z-001C"
+        oPrint.taxYear = TAXYEAR
+        within(Sub() Assert.Equal(oPrint.getIVRReference(), (New TaxSet).getIVRReference(lProp, TAXYEAR)))
+    End Sub
 End Class
