@@ -58,7 +58,7 @@ Public Class BrPaymentsTests
     End Sub
 
     ''' <summary>A real property with a bill (tax detail) of one line for the year; returns its id,
-    ''' which is also the id of the bill and its line.</summary>
+    ''' which is also the id of the bill, its line and the line's tax set detail.</summary>
     Private Function newBilledProperty(ByVal sNumber As String) As Integer
         Dim lProp As Integer = oRandom.Next(100000000, 999999999)
         exec("INSERT INTO T_PROPERTY (MPROPERTYID, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MPROPERTYTYPE, MPROPERTYNUMBER, MEFFSTATUS) " &
@@ -66,7 +66,7 @@ Public Class BrPaymentsTests
         exec("INSERT INTO T_TAXDETAIL (MTAXDETAILID, MTAXYEAR, MBILLTYPE, MPROPERTYID, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
              "VALUES (:p, :y, 15600, :p, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
         exec("INSERT INTO T_TAXDETAILLINE (MTAXDETAILLINEID, MTAXDETAILID, MTAXYEAR, MPROPERTYID, MTAXSETDETAILSID, MFUNDNETTAX, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
-             "VALUES (:p, :p, :y, :p, 300000, 500, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
+             "VALUES (:p, :p, :y, :p, :p, 500, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
         Return lProp
     End Function
 
@@ -266,5 +266,24 @@ Public Class BrPaymentsTests
         oPrint.PropertyNumber = "0042Z-001C"
         oPrint.taxYear = TAXYEAR
         within(Sub() Assert.Equal(oPrint.getIVRReference(), (New TaxSet).getIVRReference(lProp, TAXYEAR)))
+    End Sub
+
+    <Fact>
+    Public Sub BR11_DistributionReport_SumsTheWeeksPaymentsByFund()
+        Dim sNumber As String = "2" & oRandom.Next(1000, 9999) & "-001"
+        Dim lProp As Integer = newBilledProperty(sNumber)
+        exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MBEGTAXYEAR, MENDTAXYEAR, MLONGNAME, MACCOUNTCR, MBILLTYPE, MPROPERTYTYPE, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
+             "VALUES (:p, 200000000, 999999999, 'City Tax', '4100', 15600, 800, :b, :e, 'A')", "p", lProp)
+        pay(lProp, lProp, 100, 0)
+        pay(lProp, lProp + 1, 40, 0)
+        within(Sub()
+                   Dim dt As DataTable = Nothing
+                   Assert.True(Miscellaneous.getDistribution(dt, Today.AddDays(-7), Today, False, TAXYEAR * 100000, 0, 0, 0, 0, 0, 1, sNumber))
+                   Dim oRow As DataRow = Assert.Single(dt.Rows)
+                   Assert.Equal(140D, CDec(oRow("AMOUNT")))
+                   Assert.Equal("City Tax", CStr(oRow("FUNDNAME")))
+                   ' The payments' week runs from its Sunday to its Saturday, cut at the report's last day.
+                   Assert.Equal(Today.AddDays(-Today.DayOfWeek).ToString("MM/dd/yyyy") & " thru " & Today.ToString("MM/dd/yyyy"), CStr(oRow("WEEKDATE")))
+               End Sub)
     End Sub
 End Class
