@@ -8,8 +8,9 @@ ALTER TABLE T_DTCFUNDSXREF ADD COLUMN IF NOT EXISTS status varchar;
 -- DTCMain keeps its DTC year as a number (DTCMain.DTCYear: dtNow.Year).
 ALTER TABLE T_DTCMAIN ALTER COLUMN mdtcyear TYPE numeric USING extract(year FROM mdtcyear);
 
--- BillSetup keeps a bill-print box's number as text (BillSetup.Boxnumber).
-ALTER TABLE T_TAXBILLPRINTSETUP ALTER COLUMN mboxnumber TYPE varchar;
+-- A fund's type is a number: Tran.GetPercentOfAccount and the other fund queries compare it
+-- with 100, 200 and 400.
+ALTER TABLE T_FundProfile ALTER COLUMN mFundType TYPE numeric USING nullif(trim(mFundType), '')::numeric;
 
 -- The control table is one row: the billing year (Tran.TaxSetDetails and AllocationDetails, for
 -- TaxSet, read the rates of the ten years before it up to it) and the last receipt number issued

@@ -10,7 +10,7 @@ Imports Xunit
 ''' through BR's own classes, as a caller uses them, on the started database.
 ''' </summary>
 Public Class BrPaymentsTests
-    Implements IClassFixture(Of BrJobsFixture)
+    Implements IClassFixture(Of DbFixture)
 
     Private Shared ReadOnly LONGAGO As Date = #1/1/2000#
     Private Shared ReadOnly OPEN As Date = #12/31/9999#
@@ -242,6 +242,7 @@ Public Class BrPaymentsTests
                    Dim oSetup As New BillSetup
                    oSetup.BillType = iFund + 1
                    oSetup.NotificationType = iFund + 21
+                   oSetup.Boxnumber = "7"
                    oSetup.BoxText = "Pay by phone"
                    Assert.True(oSetup.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
                    Dim colSetup As Collection = Nothing
