@@ -65,3 +65,37 @@ BEGIN
     RETURN least(date_trunc('day', p_date) + (6 - extract(dow FROM p_date)::int) * interval '1 day', p_to);
 END;
 $$;
+
+-- The journals of earlier changes and cash (Tran.GetJournalInfo and CheckJournalInfo, for
+-- Miscellaneous): the columns their lists show.
+ALTER TABLE JRNLALL ADD COLUMN IF NOT EXISTS mchangetimestamp timestamp, ADD COLUMN IF NOT EXISTS mop_name varchar,
+  ADD COLUMN IF NOT EXISTS mbatch varchar, ADD COLUMN IF NOT EXISTS msheet varchar,
+  ADD COLUMN IF NOT EXISTS mland_from numeric, ADD COLUMN IF NOT EXISTS mland_to numeric,
+  ADD COLUMN IF NOT EXISTS mimpr_from numeric, ADD COLUMN IF NOT EXISTS mimpr_to numeric,
+  ADD COLUMN IF NOT EXISTS mid_amt numeric, ADD COLUMN IF NOT EXISTS mxtype_from varchar,
+  ADD COLUMN IF NOT EXISTS mxtype_to varchar, ADD COLUMN IF NOT EXISTS mstxcd_from varchar,
+  ADD COLUMN IF NOT EXISTS mstxcd_to varchar, ADD COLUMN IF NOT EXISTS mtaxbase_from numeric,
+  ADD COLUMN IF NOT EXISTS mtaxbase_to numeric, ADD COLUMN IF NOT EXISTS mreason_code varchar;
+ALTER TABLE JN16 ADD COLUMN IF NOT EXISTS mchangetimestamp timestamp, ADD COLUMN IF NOT EXISTS mop_name varchar,
+  ADD COLUMN IF NOT EXISTS mbatch varchar, ADD COLUMN IF NOT EXISTS msheet varchar,
+  ADD COLUMN IF NOT EXISTS mtrans_code varchar, ADD COLUMN IF NOT EXISTS mid_amt numeric,
+  ADD COLUMN IF NOT EXISTS mcurr_from numeric, ADD COLUMN IF NOT EXISTS mcurr_to numeric,
+  ADD COLUMN IF NOT EXISTS mbase_to numeric, ADD COLUMN IF NOT EXISTS mtaxbase_from numeric,
+  ADD COLUMN IF NOT EXISTS mtaxbase_to numeric, ADD COLUMN IF NOT EXISTS mar_prev_taxbase numeric,
+  ADD COLUMN IF NOT EXISTS mar_city_tax numeric, ADD COLUMN IF NOT EXISTS mar_state_tax numeric,
+  ADD COLUMN IF NOT EXISTS mreason_code varchar;
+ALTER TABLE JN29 ADD COLUMN IF NOT EXISTS mop_name varchar, ADD COLUMN IF NOT EXISTS mbatch varchar,
+  ADD COLUMN IF NOT EXISTS mcity_adj_from numeric, ADD COLUMN IF NOT EXISTS mcity_adj_to numeric,
+  ADD COLUMN IF NOT EXISTS mstate_adj_from numeric, ADD COLUMN IF NOT EXISTS mstate_adj_to numeric,
+  ADD COLUMN IF NOT EXISTS mreason_code varchar;
+ALTER TABLE JN50 ADD COLUMN IF NOT EXISTS mchangetimestamp timestamp, ADD COLUMN IF NOT EXISTS mop_name varchar,
+  ADD COLUMN IF NOT EXISTS mbatch varchar, ADD COLUMN IF NOT EXISTS msheet varchar,
+  ADD COLUMN IF NOT EXISTS mcatc_from numeric, ADD COLUMN IF NOT EXISTS mcatc_to numeric,
+  ADD COLUMN IF NOT EXISTS msatc_from numeric, ADD COLUMN IF NOT EXISTS msatc_to numeric,
+  ADD COLUMN IF NOT EXISTS mcatc_amt_from numeric, ADD COLUMN IF NOT EXISTS mcatc_amt_to numeric,
+  ADD COLUMN IF NOT EXISTS msatc_amt_from numeric, ADD COLUMN IF NOT EXISTS msatc_amt_to numeric,
+  ADD COLUMN IF NOT EXISTS mchtc_amt_from numeric, ADD COLUMN IF NOT EXISTS mchtc_amt_to numeric,
+  ADD COLUMN IF NOT EXISTS mshtc_amt_from numeric, ADD COLUMN IF NOT EXISTS mshtc_amt_to numeric;
+-- The cash journals' batch numbers are numbers (to_char(MBATCH_NUM)).
+ALTER TABLE DSCS ALTER COLUMN mbatch_num TYPE numeric USING nullif(trim(mbatch_num), '')::numeric;
+ALTER TABLE RPCS ALTER COLUMN mbatch_num TYPE numeric USING nullif(trim(mbatch_num), '')::numeric;

@@ -78,9 +78,8 @@ Partial Public Class Tran
             ' This makes eleven passes, from ten years before the billing year up to the billing
             ' year itself. For example, a billing year of 2024 gives 2014 through 2024.
             For lTempTaxYear = (lTaxYear - 10) To lTaxYear
-                ' The TaxYear column holds the billing year read from the control table, not the
-                ' lEffTaxYear used in the filters.
-                sSql = "SELECT " & lTaxYear & " AS TaxYear," _
+                ' The TaxYear column holds the pass's year, not the lEffTaxYear used in the filters.
+                sSql = "SELECT " & lTempTaxYear & " AS TaxYear," _
                        & "t_a.mbilltype,t_a.mpaymenttype, t_a.mprioryearsind," _
                        & "t_a.mallocationorder,  t_a.mfundprofileid,t_a.mint_indicator, " _
                        & " t_s.mdescr,t_a.mbegtaxyear, t_a.mendtaxyear,t_s.mbegtaxyear, t_s.mendtaxyear" _

@@ -127,7 +127,7 @@ Partial Public Class Tran
             rsTemp = New DataTable
             ' Only bill type 15600 counts toward slot 7. The nonzero-bill-type branch runs the
             ' same count for the caller's bill type instead.
-            sSQL = "SELECT  count(*) as Total" & " FROM JN29" & " where mpropertyid = " & iPropertyid & " and MTAXYEAR = '" & iTaxYear & "' and mbilltype = 15600 order by mchangetimestamp desc"
+            sSQL = "SELECT  count(*) as Total" & " FROM JN29" & " where mpropertyid = " & iPropertyid & " and MTAXYEAR = '" & iTaxYear & "' and mbilltype = 15600"
 
             If moPersist.execFillDataTable("Journal", rsTemp, sSQL, Nothing) Then
                 If CInt(rsTemp.Rows(0)(0)) > 0 Then
@@ -198,7 +198,7 @@ Partial Public Class Tran
             End If
 
             rsTemp = New DataTable
-            sSQL = "SELECT  count(*) as Total" & " FROM JN29" & " where mpropertyid = " & iPropertyid & " and MTAXYEAR = '" & iTaxYear & "' and mbilltype = " & iBillType & " order by mchangetimestamp desc"
+            sSQL = "SELECT  count(*) as Total" & " FROM JN29" & " where mpropertyid = " & iPropertyid & " and MTAXYEAR = '" & iTaxYear & "' and mbilltype = " & iBillType
 
             If moPersist.execFillDataTable("Journal", rsTemp, sSQL, Nothing) Then
                 If CInt(rsTemp.Rows(0)(0)) > 0 Then

@@ -270,7 +270,7 @@ Public Class BrPaymentsTests
     End Sub
 
     <Fact>
-    Public Sub BR11_DistributionReport_SumsTheWeeksPaymentsByFund()
+    Public Sub BR11_DistributionReportAndJournals_OfAProperty()
         Dim sNumber As String = "2" & oRandom.Next(1000, 9999) & "-001"
         Dim lProp As Integer = newBilledProperty(sNumber)
         exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MBEGTAXYEAR, MENDTAXYEAR, MLONGNAME, MACCOUNTCR, MBILLTYPE, MPROPERTYTYPE, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
@@ -285,6 +285,16 @@ Public Class BrPaymentsTests
                    Assert.Equal("City Tax", CStr(oRow("FUNDNAME")))
                    ' The payments' week runs from its Sunday to its Saturday, cut at the report's last day.
                    Assert.Equal(Today.AddDays(-Today.DayOfWeek).ToString("MM/dd/yyyy") & " thru " & Today.ToString("MM/dd/yyyy"), CStr(oRow("WEEKDATE")))
+
+                   ' A change journal with an entry is starred in the list of journals and reads back.
+                   exec("INSERT INTO JRNLALL (MTRANS_CODE, MPROPERTYID, MTAXYEAR, MCHANGETIMESTAMP, MLAND_FROM, MLAND_TO) VALUES ('14', :p, :y, :b, 100, 150)", "p", lProp, "y", TAXYEAR)
+                   Dim sJournals(10) As String
+                   Assert.True(Miscellaneous.CheckJournalInfo(lProp, TAXYEAR, sJournals))
+                   Assert.Equal("*Changes to Taxable Current FCV (14)*", sJournals(0))
+                   Assert.Equal("Changes to Exempt Current FCV (24)", sJournals(1))
+                   dt = Nothing
+                   Assert.True(Miscellaneous.GetJournalInfo(sJournals(0), lProp, TAXYEAR, dt))
+                   Assert.Equal(150D, CDec(Assert.Single(dt.Rows)("LAND TO")))
                End Sub)
     End Sub
 End Class
