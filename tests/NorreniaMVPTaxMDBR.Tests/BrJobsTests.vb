@@ -20,9 +20,12 @@ Public Class BrJobsFixture
         oConnection.Open()
         exec(oConnection, "DELETE FROM T_CalendarComponent WHERE mcalendarComponentId = 910001")
         exec(oConnection, "DELETE FROM T_Calendar WHERE mcalendarId = 910001")
-        exec(oConnection, "INSERT INTO T_Calendar VALUES (910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
+        ' Unless the database already holds this year's calendar (db/90_seed.sql): one calendar a year.
+        exec(oConnection, "INSERT INTO T_Calendar SELECT 910001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = :year AND meffStatus = 'A')",
              "year", Today.Year, "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_CalendarComponent VALUES (910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
+        exec(oConnection, "INSERT INTO T_CalendarComponent SELECT 910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg " &
+             "WHERE EXISTS (SELECT 1 FROM T_Calendar WHERE mcalendarId = 910001)",
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
         exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
@@ -112,11 +115,11 @@ Public Class BrJobsTests
     End Sub
 
     ''' <summary>A new party with its name and address, saved.</summary>
-    Private Function newParty(ByVal sName As String) As Party
+    Private Function newParty(ByVal sName As String, Optional ByVal iNSFValue As Integer = 0) As Party
         Dim oParty As New Party
         Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
         Assert.True(oParty.storeInfo(sName, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
-                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+                                     "", "", sName, 0, 0, "", 0, "", oParty.partyId, iNSFValue, 0, lErrNo, sErrDescr), sErrDescr)
         Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Return oParty
     End Function
@@ -171,12 +174,14 @@ Public Class BrJobsTests
         Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
 
         Dim oFrom As New TransferFrom
+        oFrom.transferFromId = oRandom.Next()
         oFrom.transferHistoryId = oTransfer.transferHistoryId
         oFrom.propertyId = oProp.propertyId
         oFrom.propertyNumber = oProp.propertyNumber
         oFrom.deededOwner = "SELLER SAM"
         Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Dim oTo As New TransferTo
+        oTo.transferToId = oRandom.Next()
         oTo.transferHistoryId = oTransfer.transferHistoryId
         oTo.propertyNumber = oProp.propertyNumber
         oTo.name = "BUYER BETTY"
@@ -213,5 +218,104 @@ Public Class BrJobsTests
         Assert.Equal(3, colResults.Count)
         Assert.False(bMore)
         Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+    End Sub
+
+    <Fact>
+    Public Sub BR1_ChangedPropertySaved_ClosesTheOldRowAndReadsTheNewOne()
+        Dim oProp As RealProperty = newProperty("JONES ANN")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        System.Threading.Thread.Sleep(1100) ' a later save: rows are dated to the second
+
+        Dim oEdit As New RealProperty
+        oEdit.propertyNumber = oProp.propertyNumber
+        Assert.True(oEdit.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        oEdit.mapNumber = "M2"
+        Assert.True(oEdit.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal("M2", oRead.mapNumber)
+        Assert.Equal(TAXYEAR * 100000 + 1, oRead.begTaxYear)
+        Dim dt As DataTable = oTranConnect.tran.getDataTable("Property", "SELECT mendTaxYear, mmapNumber FROM T_Property WHERE mpropertyId = " & oProp.propertyId & " ORDER BY mbegEffDate")
+        Assert.Equal(2, dt.Rows.Count)
+        Assert.Equal(TAXYEAR * 100000, CInt(dt.Rows(0)("mendTaxYear")))
+        Assert.Equal("M1", CStr(dt.Rows(0)("mmapNumber")))
+    End Sub
+
+    <Fact>
+    Public Sub BR1_PropertyQueuedForDeleteAndItsEvent_AreFoundAgain()
+        Dim oProp As RealProperty = newProperty("BROWN BOB")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.False(oProp.checkPendingDeleteTable(TAXYEAR))
+        Assert.True(oProp.updatePendingDelteTable(oTranConnect, oProp.propertyId, TAXYEAR, "tester"))
+        Assert.True(oProp.checkPendingDeleteTable(TAXYEAR))
+
+        Dim oEvent As New PropertyEvent
+        Assert.True(oEvent.addEvent(oProp.propertyId, Now, 7, TAXYEAR, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oRead As New PropertyEvent
+        oRead.eventID = oEvent.eventID
+        oRead.propertyId = oProp.propertyId
+        oRead.taxYear = TAXYEAR
+        Assert.True(oRead.getInfo(lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(7, oRead.eventType)
+    End Sub
+
+    <Fact>
+    Public Sub BR2_PartyHoldingAnOffice_IsCountedInUse()
+        Dim oParty As Party = newParty("TREASURER" & oRandom.Next(100000, 999999))
+        Dim lCount As Integer = -1
+        Assert.True(oParty.searchAttachedOfficeHolders(oParty.partyId, lCount, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(0, lCount)
+
+        Dim oHolder As New OfficeHolder
+        oHolder.theParty = oParty
+        oHolder.theCountyParameter = New CountyParameter
+        oHolder.officePartyType = 1
+        Assert.True(oHolder.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.searchAttachedOfficeHolders(oParty.partyId, lCount, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, lCount)
+    End Sub
+
+    <Fact>
+    Public Sub BR3_ConveyanceFee_TakesTheBandTheAmountFallsIn()
+        Dim oParameter As New TransferParameter
+        Assert.True(oParameter.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim vFee As Object = Nothing
+        Assert.True(oParameter.determineConveyanceFee(100000D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(500D, CDec(vFee))
+        Assert.True(oParameter.determineConveyanceFee(100000.01D, vFee, 0D, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1100D, CDec(vFee))
+    End Sub
+
+    <Fact>
+    Public Sub BR2_MultipleOwnerSavedWithTheProperty_IsReadBackAsXml()
+        Dim oParty As Party = newParty("CO OWNER" & oRandom.Next(100000, 999999))
+        Dim oProp As RealProperty = newProperty("CO OWNERS")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oOwner As New MultipleOwner
+        Assert.True(oOwner.createNew("mentryMethod = 1|mpercentOfOwnership = 50|mnumerator = 1|mdenominator = 2|mprimaryOwner = 1|mdisplayOrder = 1|mpropertyId = " &
+                                     oProp.propertyId & "|mpartyId = " & oParty.partyId & "|mdeededOwnerId = " & oProp.theDeededOwner.deededOwnerId, lErrNo, sErrDescr), sErrDescr)
+        oProp.colMultipleOwner.Add(oOwner)
+        System.Threading.Thread.Sleep(1100)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim colOwners As New Collection
+        Assert.True((New MultipleOwner).getAllMultipleOwnerByProperty(oProp, colOwners, TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(1, colOwners.Count)
+        Dim sXml As String = ""
+        Assert.True(CType(colOwners(1), MultipleOwner).getMultipleOwnerAsXML(sXml, lErrNo, sErrDescr), sErrDescr)
+        Assert.Contains("<mpartyId>" & oParty.partyId & "</mpartyId>", sXml)
+        Assert.Contains("<mpercentOfOwnership>50</mpercentOfOwnership>", sXml)
+    End Sub
+
+    <Fact>
+    Public Sub BR2_PartyWithABadCheck_KeepsItsNSFFlag()
+        Dim oParty As Party = newParty("NSF" & oRandom.Next(100000, 999999), 1)
+
+        Dim oRead As New Party
+        oRead.partyId = oParty.partyId
+        Assert.True(oRead.getInfo(Now, 4, lErrNo, sErrDescr), sErrDescr) ' flags of the billing year
+        Assert.True(oRead.flagExists(10012)) ' giNSFFLAG
     End Sub
 End Class
