@@ -60,11 +60,12 @@ Partial Public Class Tran
             Next ol
         End If
 
-        odtMainTable = New DataTable
+        If odtMainTable Is Nothing Then odtMainTable = New DataTable
 
         '2. Get the billing year, for loop to populate the table
 
         sSql = " Select  TAXBILLINGYEAR From T_CONTROLTABLE"
+        odtTable = Nothing
         moPersist.execFillDataTable(sTblName, odtTable, sSql, Nothing)
 
         If Not IsNothing(odtTable) Then
@@ -77,9 +78,8 @@ Partial Public Class Tran
             ' This makes eleven passes, from ten years before the billing year up to the billing
             ' year itself. For example, a billing year of 2024 gives 2014 through 2024.
             For lTempTaxYear = (lTaxYear - 10) To lTaxYear
-                ' The TaxYear column holds the billing year read from the control table, not the
-                ' lEffTaxYear used in the filters.
-                sSql = "SELECT " & lTaxYear & " AS TaxYear," _
+                ' The TaxYear column holds the pass's year, not the lEffTaxYear used in the filters.
+                sSql = "SELECT " & lTempTaxYear & " AS TaxYear," _
                        & "t_a.mbilltype,t_a.mpaymenttype, t_a.mprioryearsind," _
                        & "t_a.mallocationorder,  t_a.mfundprofileid,t_a.mint_indicator, " _
                        & " t_s.mdescr,t_a.mbegtaxyear, t_a.mendtaxyear,t_s.mbegtaxyear, t_s.mendtaxyear" _
@@ -93,6 +93,7 @@ Partial Public Class Tran
                        & "  Order By " _
                        & " mbilltype, mpaymenttype, mallocationorder  "
 
+                odtTable = Nothing
                 moPersist.execFillDataTable(sTblName, odtTable, sSql, Nothing)
                 For Each odr In odtTable.Rows
                     odrNewRow = odtMainTable.NewRow()
