@@ -8,10 +8,6 @@ ALTER TABLE T_HOMESTEAD ALTER COLUMN myearEnrolled TYPE numeric USING extract(ye
 ALTER TABLE T_CITYABATEMENT ALTER COLUMN myearenrolled TYPE numeric USING extract(year FROM myearenrolled);
 ALTER TABLE T_CITYABATEMENT ALTER COLUMN myearfulltaxable TYPE numeric USING extract(year FROM myearfulltaxable);
 
--- The fund type is a code number: the credit, special assessment and tax set queries compare
--- it with 100, 200 and 400.
-ALTER TABLE T_FundProfile ALTER COLUMN mFundType TYPE integer USING NULLIF(trim(mFundType), '')::integer;
-
 -- The SDAT value columns SDat_Real_TaxValues keeps besides the others (SDat_Real_ARValues':
 -- 42_br_sdat_ar.sql, after 40_balancedue.sql makes its table).
 ALTER TABLE T_SDAT_REAL_TAXVALUES
