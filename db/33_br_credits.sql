@@ -75,11 +75,12 @@ CREATE TABLE T_RPMHISTORY (
 -- Package PK_RPMHISTORY (a schema per package, as the OracleClient stand-in calls PACKAGE.PROC).
 CREATE SCHEMA pk_rpmhistory;
 
--- The billing party of a property: its first owner (lowest party type) linked now.
+-- The billing party of a property: its first owner (lowest party type) linked now, with its
+-- street address and city as the two address lines.
 CREATE FUNCTION pk_rpmhistory.GetPropertyBillingPartyInfo(p_mPropertyId numeric, p_mTaxYear numeric,
     OUT p_mPartyName varchar, OUT p_mPartyAddress1 varchar, OUT p_mPartyAddress2 varchar, OUT p_mPartyZipCode varchar)
 LANGUAGE sql STABLE AS $$
-  SELECT p.mname, p.mmailaddress1, p.mmailaddress2, p.mzipcode
+  SELECT p.mname, trim(concat_ws(' ', trim(p.mstreetnumber), trim(p.mstreetname))), trim(p.mcity), trim(p.mzipcode)
     FROM T_PartyProperty pp JOIN T_Party p ON p.mpartyId = pp.mpartyId
    WHERE pp.mpropertyId = p_mPropertyId AND pp.meffStatus = 'A' AND p.meffStatus = 'A'
      AND localtimestamp BETWEEN pp.mbegEffDate AND pp.mendEffDate
