@@ -16,7 +16,9 @@
 //   - a subquery in FROM or JOIN with no alias (004 Tran.vb GetGLPaymentDetail/GetGLOverPayment,
 //     GeneralLedger.ProcessingNominalOver) gets one, which PostgreSQL requires;
 //   - a table name in parentheses after FROM (012 MVPparamTaxSaleByLenderLtr "from(t_lender)")
-//     loses them, which PostgreSQL requires.
+//     loses them, which PostgreSQL requires;
+//   - a statement opening "SELECT TOP n" (006 Tran.13.vb getNext/getPrevRealPropertyNumber) loses
+//     "TOP n" and ends in LIMIT n.
 using System.Collections.Generic;
 using System.Text;
 
@@ -39,6 +41,7 @@ namespace System.Data.OracleClient
         public static string Translate(string sql)
         {
             if (string.IsNullOrEmpty(sql)) return sql;
+            sql = Top(sql);
             string s = Text.RegularExpressions.Regex.Replace(sql, @"\{\s*fn\s+([^{}]*?)\s*\}", "$1",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
             s = Text.RegularExpressions.Regex.Replace(s, @"\bFROM\s*\(\s*([A-Za-z_][\w$#.]*)\s*\)", "FROM $1 ",
@@ -375,6 +378,18 @@ namespace System.Data.OracleClient
                 pending.Remove(pick);
             }
             return Rebuild(toks, q, from.ToString(), rest);
+        }
+
+        /// <summary>Turns a statement opening "SELECT TOP n" into one ending in LIMIT n.</summary>
+        private static string Top(string sql)
+        {
+            List<Tok> toks = Tokenize(sql);
+            int sel = NextSig(toks, -1);
+            int top = NextSig(toks, sel);
+            int num = NextSig(toks, top);
+            if (num >= toks.Count || !toks[sel].Is("SELECT") || !toks[top].Is("TOP") || toks[num].Kind != Kind.Number)
+                return sql;
+            return Join(toks, 0, top) + Join(toks, num + 1, toks.Count) + " LIMIT " + toks[num].Text;
         }
 
         /// <summary>Rewrites the first "ROWNUM = n / <= n / < n" condition as a LIMIT; null when there is none.</summary>

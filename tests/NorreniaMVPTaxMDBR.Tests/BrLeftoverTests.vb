@@ -1,0 +1,69 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' BR1's next/previous property and BR4's property search, through BR's own classes.
+''' </summary>
+Public Class BrLeftoverTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oRandom As New Random
+
+    Public Sub New()
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call (New MVPCalendar).EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>
+    ''' A saved real property with its deeded owner, description, an owner party and a tax detail row:
+    ''' fully active. Its ground rent and delete flags are left unset (Chr(0)).
+    ''' </summary>
+    Private Function newActiveProperty(ByVal sNumber As String, ByVal sOwner As String) As RealProperty
+        Dim oProp As New RealProperty
+        oProp.propertyType = 800
+        oProp.propertyNumber = sNumber
+        oProp.mapNumber = "M1"
+        oProp.propertyClass = 1
+        Assert.True(oProp.storeDeededOwner(Now, 0, sOwner, New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        oProp.myDescription.legalDescription = "LOT 1"
+        Dim oParty As New Party
+        Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.storeInfo(sOwner, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
+                                     "", "", sOwner, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oLink As New PartyProperty
+        oLink.theParty = oParty
+        oLink.partyType = 680
+        oProp.colPartyProperty.Add(oLink)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        BrJobsFixture.exec(oConnection, "INSERT INTO T_TaxDetail (mtaxDetailId, mpropertyId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, meffStatus) " &
+                           "VALUES (:id, :prop, 200000000, 999999999, :beg, :end, 'A')", "id", oRandom.Next(), "prop", oProp.propertyId, "beg", #1/1/2000#, "end", #12/31/9999#)
+        oConnection.Close()
+        Return oProp
+    End Function
+
+    <Fact>
+    Public Sub BR1_NextAndPreviousProperty_AreTheNearestActiveNumbers()
+        Dim sBase As String = "N" & oRandom.Next(100000000, 999999999)
+        For i As Integer = 1 To 3
+            newActiveProperty(sBase & i, "STEP OWNER")
+        Next
+
+        Dim oProp As New RealProperty
+        Dim sNumber As String = ""
+        Assert.True(oProp.getNextPropertyNumber(sNumber, sBase & "2", TAXYEAR, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sBase & "3", sNumber)
+        Assert.True(oProp.getPrevPropertyNumber(sNumber, sBase & "2", TAXYEAR, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sBase & "1", sNumber)
+    End Sub
+End Class
