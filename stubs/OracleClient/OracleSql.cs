@@ -18,7 +18,9 @@
 //   - a table name in parentheses after FROM (012 MVPparamTaxSaleByLenderLtr "from(t_lender)")
 //     loses them, which PostgreSQL requires;
 //   - a statement opening "SELECT TOP n" (006 Tran.13.vb getNext/getPrevRealPropertyNumber) loses
-//     "TOP n" and ends in LIMIT n.
+//     "TOP n" and ends in LIMIT n;
+//   - a NUL character (a VB Char left unset, pasted into the text) is dropped: Oracle takes it,
+//     PostgreSQL refuses a statement holding one.
 using System.Collections.Generic;
 using System.Text;
 
@@ -41,7 +43,7 @@ namespace System.Data.OracleClient
         public static string Translate(string sql)
         {
             if (string.IsNullOrEmpty(sql)) return sql;
-            sql = Top(sql);
+            sql = Top(sql.Replace("\0", ""));
             string s = Text.RegularExpressions.Regex.Replace(sql, @"\{\s*fn\s+([^{}]*?)\s*\}", "$1",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
             s = Text.RegularExpressions.Regex.Replace(s, @"\bFROM\s*\(\s*([A-Za-z_][\w$#.]*)\s*\)", "FROM $1 ",
