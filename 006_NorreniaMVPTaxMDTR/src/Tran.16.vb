@@ -126,9 +126,8 @@ L0:
         sSql = sSql & "mrecordedPage = '" & Replace(sRecordedPage, "'", "''") & "', "
         sSql = sSql & "muserId = '" & Replace(sUserId, "'", "''") & "', "
         sSql = sSql & "mchangeTimeStamp = "
-        ' mchangeTimeStamp takes the clock time at the moment this statement is built, so every
-        ' save restamps the row.
-        sSql = sSql & Parser.parseTimeStamp(System.DateTime.Now) & ", "
+        ' mchangeTimeStamp takes the save's timestamp.
+        sSql = sSql & Parser.parseTimeStamp(dtChangeTimeStamp) & ", "
         sSql = sSql & "msalesAmount = "
         ' The decimal amounts here depend on the same culture format as any number placed straight
         ' into the SQL text.

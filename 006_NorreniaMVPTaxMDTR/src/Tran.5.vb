@@ -426,7 +426,7 @@ Partial Public Class Tran
 		Dim sSql As String
 		
 		sSql = " Select "
-		sSql = sSql & "mtransferToLotId, mlot, msubLot, muserId, mchangeTimeStamp, mtransferToId"
+		sSql = sSql & "mtransferToLotId, mlot, msubLot, muserId, mchangeTimeStamp, mtransferToId, mdescrLotId"
 		sSql = sSql & " From "
 		sSql = sSql & "T_TransferToLot"
 		sSql = sSql & " Where "
