@@ -4,11 +4,14 @@
 // (in the schema PACKAGE, a schema per package), called with its parameters by name; OUT
 // parameters are written back, and a Cursor (refcursor) output is fetched in full and is what
 // ExecuteReader and an adapter's Fill read.
+// Text in SQL Server's "Execute NAME @Arg = value, ..." form (006 Tran.4.vb searchRealPropertySP,
+// Tran.13.vb reactivatePropertySP) runs as the StoredProcedure NAME with those arguments.
 // Oracle undoes only the failing statement inside a transaction; PostgreSQL would abort the
 // whole transaction, so each statement in a transaction runs under a savepoint.
 using System.Collections.Generic;
 using System.Data.Common;
 using System.Text;
+using System.Text.RegularExpressions;
 using Npgsql;
 using NpgsqlTypes;
 
@@ -119,6 +122,8 @@ namespace System.Data.OracleClient
         {
             if (mConnection == null)
                 throw new InvalidOperationException("Connection property has not been initialized.");
+            OracleCommand execute = SqlServerExecute();
+            if (execute != null) return execute.Run(behavior, out affected);
             NpgsqlConnection pg = mConnection.Inner;
             bool inTransaction = mConnection.CurrentTransaction != null;
             if (inTransaction) Plain(pg, "SAVEPOINT oracle_standin_stmt");
@@ -135,6 +140,23 @@ namespace System.Data.OracleClient
                 if (inTransaction) Plain(pg, "ROLLBACK TO SAVEPOINT oracle_standin_stmt");
                 throw;
             }
+        }
+
+        /// <summary>The routine call a text "Execute NAME @Arg = value, ..." stands for; null for other text.</summary>
+        private OracleCommand SqlServerExecute()
+        {
+            if (CommandType != CommandType.Text) return null;
+            const string arg = @"@(\w+)\s*=\s*(?:'((?:[^']|'')*)'|([^\s,']+))";
+            Match m = Regex.Match(mText, @"^\s*EXEC(?:UTE)?\s+([\w.]+)((?:\s*,?\s*" + arg + @")*)\s*$", RegexOptions.IgnoreCase);
+            if (!m.Success) return null;
+            var call = new OracleCommand(m.Groups[1].Value, mConnection)
+            {
+                CommandType = CommandType.StoredProcedure, Transaction = mTransaction, CommandTimeout = CommandTimeout
+            };
+            foreach (Match a in Regex.Matches(m.Groups[2].Value, arg))
+                call.Parameters.Add(new OracleParameter(a.Groups[1].Value,
+                    a.Groups[2].Success ? a.Groups[2].Value.Replace("''", "'") : a.Groups[3].Value));
+            return call;
         }
 
         private static void Plain(NpgsqlConnection pg, string sql)

@@ -22,7 +22,8 @@ Public Class BrLeftoverTests
     End Sub
 
     ''' <summary>
-    ''' A saved real property with its deeded owner, description, an owner party and a tax detail row:
+    ''' A saved real property with its deeded owner, description, an owner party and a tax detail row
+    ''' (tax set 910001):
     ''' fully active. Its ground rent and delete flags are left unset (Chr(0)).
     ''' </summary>
     Private Function newActiveProperty(ByVal sNumber As String, ByVal sOwner As String) As RealProperty
@@ -46,8 +47,8 @@ Public Class BrLeftoverTests
         Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
         oConnection.Open()
-        BrJobsFixture.exec(oConnection, "INSERT INTO T_TaxDetail (mtaxDetailId, mpropertyId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, meffStatus) " &
-                           "VALUES (:id, :prop, 200000000, 999999999, :beg, :end, 'A')", "id", oRandom.Next(), "prop", oProp.propertyId, "beg", #1/1/2000#, "end", #12/31/9999#)
+        BrJobsFixture.exec(oConnection, "INSERT INTO T_TaxDetail (mtaxDetailId, mpropertyId, mtaxSetId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, meffStatus) " &
+                           "VALUES (:id, :prop, 910001, 200000000, 999999999, :beg, :end, 'A')", "id", oRandom.Next(), "prop", oProp.propertyId, "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
         Return oProp
     End Function
@@ -65,5 +66,33 @@ Public Class BrLeftoverTests
         Assert.Equal(sBase & "3", sNumber)
         Assert.True(oProp.getPrevPropertyNumber(sNumber, sBase & "2", TAXYEAR, Now, lErrNo, sErrDescr), sErrDescr)
         Assert.Equal(sBase & "1", sNumber)
+    End Sub
+
+    ''' <summary>SearchProperty's fast find by deeded owner and tax set, in TR's "Execute" form.</summary>
+    <Fact>
+    Public Sub BR4_FastFindByDeededOwnerAndTaxSet_FindsTheProperty()
+        Dim sOwner As String = "FAST" & oRandom.Next(100000, 999999)
+        Dim oProp As RealProperty = newActiveProperty("F" & oRandom.Next(100000000, 999999999), sOwner & " FRED")
+        Dim sData(,) As String = Nothing
+        Dim bMore As Boolean
+        Assert.True(oTranConnect.setContext(False, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oTranConnect.tran.searchRealPropertySP(0, sOwner, 910001, TAXYEAR * 100000 + 1, Now, sData, 10, bMore, "", 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(0, UBound(sData, 2))
+        Assert.Equal(oProp.propertyNumber, sData(2, 0))
+        Assert.Equal(sOwner & " FRED", sData(22, 0))
+    End Sub
+
+    <Fact>
+    Public Sub BR4_ReactivateProperty_MakesAnInactivePropertyActiveAgain()
+        Dim oProp As RealProperty = newActiveProperty("R" & oRandom.Next(100000000, 999999999), "GONE GARY")
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        BrJobsFixture.exec(oConnection, "UPDATE T_Property SET meffStatus = 'I', mdelFlag = 'D' WHERE mpropertyId = :id", "id", oProp.propertyId)
+        oConnection.Close()
+
+        Assert.True((New SearchProperty).reactivateProperty(oProp.propertyNumber, TAXYEAR))
+        Dim dt As DataTable = oTranConnect.tran.getDataTable("Property", "SELECT meffStatus, mdelFlag FROM T_Property WHERE mpropertyId = " & oProp.propertyId)
+        Assert.Equal("A", CStr(dt.Rows(0)("meffStatus")))
+        Assert.Equal("N", CStr(dt.Rows(0)("mdelFlag")))
     End Sub
 End Class
