@@ -132,6 +132,7 @@ int RegOpenKeyExA(int hKey, const char *lpSubKey, int ulOptions, int samDesired,
 int RegQueryValueExA(int hKey, const char *lpValueName, int lpReserved, int *lpType, char *lpData, int *lpcbData)
 {
     char value[8192];
+    const char *p;
     int need;
     if (hKey <= 0 || hKey > MAXH || !reg_keys[hKey - 1]) return ERROR_INVALID_HANDLE;
     if (!find_in_registry(reg_keys[hKey - 1], lpValueName ? lpValueName : "", value, sizeof value))
@@ -147,6 +148,8 @@ int RegQueryValueExA(int hKey, const char *lpValueName, int lpReserved, int *lpT
         return ERROR_MORE_DATA;
     }
     memcpy(lpData, value, need);
+    /* The length in characters, as the caller trims by it (Mono reads the UTF-8 back as text). */
+    for (need = 1, p = value; *p; p++) need += (*p & 0xC0) != 0x80;
     *lpcbData = need;
     return 0;
 }
