@@ -9,6 +9,8 @@
 //   - "(+)" outer joins (004 Tran.vb:100; 006 Tran.4.vb:102-129, Tran.14.vb:482-483,
 //     Tran.28.vb:243) become LEFT JOINs;
 //   - MINUS becomes EXCEPT (report SQL);
+//   - DECODE(e, s1, r1, ..., [d]) becomes a CASE (006 Tran.27/28, TranAgricuturalValue: numeric
+//     columns against whole numbers, more search pairs than orafce's decode takes);
 //   - a number run into a keyword ("2005And", TR's concatenated SQL) gets a space, which
 //     PostgreSQL 15 requires;
 //   - an ODBC escape "{ fn X(...) }" (006 Tran.3.vb:42 through TransactionLog's gsUCASE) loses its
@@ -43,10 +45,11 @@ namespace System.Data.OracleClient
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
             s = Text.RegularExpressions.Regex.Replace(s, @"\bFROM\s*\(\s*([A-Za-z_][\w$#.]*)\s*\)", "FROM $1 ",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
-            for (int guard = 0; guard < 50; guard++)
+            for (int guard = 0; guard < 200; guard++)
             {
                 string next = OuterJoin(s);
                 if (next == null) next = RowNum(s);
+                if (next == null) next = Decode(s);
                 if (next == null) break;
                 s = next;
             }
@@ -218,6 +221,36 @@ namespace System.Data.OracleClient
                     q.WhereEnd = i;
             }
             return q;
+        }
+
+        /// <summary>The first DECODE(...) as CASE expr WHEN s THEN r ... [ELSE d] END, or null when there is none.</summary>
+        private static string Decode(string s)
+        {
+            List<Tok> toks = Tokenize(s);
+            for (int i = 0; i < toks.Count; i++)
+            {
+                int open = NextSig(toks, i);
+                if (!toks[i].Is("DECODE") || open >= toks.Count || !toks[open].IsP('(')) continue;
+                int d = toks[open].Depth, start = open + 1, close = -1;
+                var args = new List<string>();
+                for (int k = start; k < toks.Count && close < 0; k++)
+                {
+                    bool end = toks[k].Depth == d && toks[k].IsP(')');
+                    if (end || (toks[k].Depth == d + 1 && toks[k].IsP(',')))
+                    {
+                        args.Add(Join(toks, start, k));
+                        start = k + 1;
+                        if (end) close = k;
+                    }
+                }
+                if (close < 0 || args.Count < 3) continue;
+                var sb = new StringBuilder("CASE ").Append(args[0]);
+                int n = 1;
+                for (; n + 1 < args.Count; n += 2) sb.Append(" WHEN ").Append(args[n]).Append(" THEN ").Append(args[n + 1]);
+                if (n < args.Count) sb.Append(" ELSE ").Append(args[n]);
+                return Join(toks, 0, i) + sb.Append(" END") + Join(toks, close + 1, toks.Count);
+            }
+            return null;
         }
 
         private static bool IsClause(Tok t)
