@@ -9,6 +9,8 @@
 //   - "(+)" outer joins (004 Tran.vb:100; 006 Tran.4.vb:102-129, Tran.14.vb:482-483,
 //     Tran.28.vb:243) become LEFT JOINs;
 //   - MINUS becomes EXCEPT (report SQL);
+//   - DECODE(e, s1, r1, ..., [d]) becomes a CASE (006 Tran.27/28, TranAgricuturalValue: numeric
+//     columns against whole numbers, more search pairs than orafce's decode takes);
 //   - a number run into a keyword ("2005And", TR's concatenated SQL) gets a space, which
 //     PostgreSQL 15 requires;
 //   - an ODBC escape "{ fn X(...) }" (006 Tran.3.vb:42 through TransactionLog's gsUCASE) loses its
@@ -16,7 +18,11 @@
 //   - a subquery in FROM or JOIN with no alias (004 Tran.vb GetGLPaymentDetail/GetGLOverPayment,
 //     GeneralLedger.ProcessingNominalOver) gets one, which PostgreSQL requires;
 //   - a table name in parentheses after FROM (012 MVPparamTaxSaleByLenderLtr "from(t_lender)")
-//     loses them, which PostgreSQL requires.
+//     loses them, which PostgreSQL requires;
+//   - a statement opening "SELECT TOP n" (006 Tran.13.vb getNext/getPrevRealPropertyNumber) loses
+//     "TOP n" and ends in LIMIT n;
+//   - a NUL character (a VB Char left unset, pasted into the text) is dropped: Oracle takes it,
+//     PostgreSQL refuses a statement holding one.
 using System.Collections.Generic;
 using System.Text;
 
@@ -39,14 +45,16 @@ namespace System.Data.OracleClient
         public static string Translate(string sql)
         {
             if (string.IsNullOrEmpty(sql)) return sql;
+            sql = Top(sql.Replace("\0", ""));
             string s = Text.RegularExpressions.Regex.Replace(sql, @"\{\s*fn\s+([^{}]*?)\s*\}", "$1",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
             s = Text.RegularExpressions.Regex.Replace(s, @"\bFROM\s*\(\s*([A-Za-z_][\w$#.]*)\s*\)", "FROM $1 ",
                 Text.RegularExpressions.RegexOptions.IgnoreCase);
-            for (int guard = 0; guard < 50; guard++)
+            for (int guard = 0; guard < 200; guard++)
             {
                 string next = OuterJoin(s);
                 if (next == null) next = RowNum(s);
+                if (next == null) next = Decode(s);
                 if (next == null) break;
                 s = next;
             }
@@ -220,6 +228,36 @@ namespace System.Data.OracleClient
             return q;
         }
 
+        /// <summary>The first DECODE(...) as CASE expr WHEN s THEN r ... [ELSE d] END, or null when there is none.</summary>
+        private static string Decode(string s)
+        {
+            List<Tok> toks = Tokenize(s);
+            for (int i = 0; i < toks.Count; i++)
+            {
+                int open = NextSig(toks, i);
+                if (!toks[i].Is("DECODE") || open >= toks.Count || !toks[open].IsP('(')) continue;
+                int d = toks[open].Depth, start = open + 1, close = -1;
+                var args = new List<string>();
+                for (int k = start; k < toks.Count && close < 0; k++)
+                {
+                    bool end = toks[k].Depth == d && toks[k].IsP(')');
+                    if (end || (toks[k].Depth == d + 1 && toks[k].IsP(',')))
+                    {
+                        args.Add(Join(toks, start, k));
+                        start = k + 1;
+                        if (end) close = k;
+                    }
+                }
+                if (close < 0 || args.Count < 3) continue;
+                var sb = new StringBuilder("CASE ").Append(args[0]);
+                int n = 1;
+                for (; n + 1 < args.Count; n += 2) sb.Append(" WHEN ").Append(args[n]).Append(" THEN ").Append(args[n + 1]);
+                if (n < args.Count) sb.Append(" ELSE ").Append(args[n]);
+                return Join(toks, 0, i) + sb.Append(" END") + Join(toks, close + 1, toks.Count);
+            }
+            return null;
+        }
+
         private static bool IsClause(Tok t)
         {
             foreach (string w in new[] { "WHERE", "GROUP", "ORDER", "HAVING", "UNION", "MINUS", "EXCEPT", "INTERSECT",
@@ -375,6 +413,18 @@ namespace System.Data.OracleClient
                 pending.Remove(pick);
             }
             return Rebuild(toks, q, from.ToString(), rest);
+        }
+
+        /// <summary>Turns a statement opening "SELECT TOP n" into one ending in LIMIT n.</summary>
+        private static string Top(string sql)
+        {
+            List<Tok> toks = Tokenize(sql);
+            int sel = NextSig(toks, -1);
+            int top = NextSig(toks, sel);
+            int num = NextSig(toks, top);
+            if (num >= toks.Count || !toks[sel].Is("SELECT") || !toks[top].Is("TOP") || toks[num].Kind != Kind.Number)
+                return sql;
+            return Join(toks, 0, top) + Join(toks, num + 1, toks.Count) + " LIMIT " + toks[num].Text;
         }
 
         /// <summary>Rewrites the first "ROWNUM = n / <= n / < n" condition as a LIMIT; null when there is none.</summary>

@@ -1,0 +1,98 @@
+Imports System.Configuration
+Imports System.Data.OracleClient
+Imports Norrenia.MVPTax.MD.BR
+Imports Norrenia.MVPTax.MD.CS
+Imports Xunit
+
+''' <summary>
+''' BR1's next/previous property and BR4's property search, through BR's own classes.
+''' </summary>
+Public Class BrLeftoverTests
+    Implements IClassFixture(Of BrJobsFixture)
+
+    Private ReadOnly TAXYEAR As Integer = Today.Year
+    Private lErrNo As Integer
+    Private sErrDescr As String = ""
+    Private ReadOnly oTranConnect As New TranConnect
+    Private ReadOnly oRandom As New Random
+
+    Public Sub New()
+        Call (New SysType).EquateTranConnect(oTranConnect)
+        Call (New MVPCalendar).EquateTranConnect(oTranConnect)
+    End Sub
+
+    ''' <summary>
+    ''' A saved real property with its deeded owner, description, an owner party and a tax detail row
+    ''' (tax set 910001):
+    ''' fully active. Its ground rent and delete flags are left unset (Chr(0)).
+    ''' </summary>
+    Private Function newActiveProperty(ByVal sNumber As String, ByVal sOwner As String) As RealProperty
+        Dim oProp As New RealProperty
+        oProp.propertyType = 800
+        oProp.propertyNumber = sNumber
+        oProp.mapNumber = "M1"
+        oProp.propertyClass = 1
+        Assert.True(oProp.storeDeededOwner(Now, 0, sOwner, New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        oProp.myDescription.legalDescription = "LOT 1"
+        Dim oParty As New Party
+        Assert.True(oParty.createNew(lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.storeInfo(sOwner, "0", "", "12", "0", "MAIN", "0", "21201", "BALTIMORE", "0", "0", 0, 0, "", "", "", 0, "",
+                                     "", "", sOwner, 0, 0, "", 0, "", oParty.partyId, 0, 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oParty.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oLink As New PartyProperty
+        oLink.theParty = oParty
+        oLink.partyType = 680
+        oProp.colPartyProperty.Add(oLink)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        BrJobsFixture.exec(oConnection, "INSERT INTO T_TaxDetail (mtaxDetailId, mpropertyId, mtaxSetId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, meffStatus) " &
+                           "VALUES (:id, :prop, 910001, 200000000, 999999999, :beg, :end, 'A')", "id", oRandom.Next(), "prop", oProp.propertyId, "beg", #1/1/2000#, "end", #12/31/9999#)
+        oConnection.Close()
+        Return oProp
+    End Function
+
+    <Fact>
+    Public Sub BR1_NextAndPreviousProperty_AreTheNearestActiveNumbers()
+        Dim sBase As String = "N" & oRandom.Next(100000000, 999999999)
+        For i As Integer = 1 To 3
+            newActiveProperty(sBase & i, "STEP OWNER")
+        Next
+
+        Dim oProp As New RealProperty
+        Dim sNumber As String = ""
+        Assert.True(oProp.getNextPropertyNumber(sNumber, sBase & "2", TAXYEAR, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sBase & "3", sNumber)
+        Assert.True(oProp.getPrevPropertyNumber(sNumber, sBase & "2", TAXYEAR, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sBase & "1", sNumber)
+    End Sub
+
+    ''' <summary>SearchProperty's fast find by deeded owner and tax set, in TR's "Execute" form.</summary>
+    <Fact>
+    Public Sub BR4_FastFindByDeededOwnerAndTaxSet_FindsTheProperty()
+        Dim sOwner As String = "FAST" & oRandom.Next(100000, 999999)
+        Dim oProp As RealProperty = newActiveProperty("F" & oRandom.Next(100000000, 999999999), sOwner & " FRED")
+        Dim sData(,) As String = Nothing
+        Dim bMore As Boolean
+        Assert.True(oTranConnect.setContext(False, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oTranConnect.tran.searchRealPropertySP(0, sOwner, 910001, TAXYEAR * 100000 + 1, Now, sData, 10, bMore, "", 0, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(0, UBound(sData, 2))
+        Assert.Equal(oProp.propertyNumber, sData(2, 0))
+        Assert.Equal(sOwner & " FRED", sData(22, 0))
+    End Sub
+
+    <Fact>
+    Public Sub BR4_ReactivateProperty_MakesAnInactivePropertyActiveAgain()
+        Dim oProp As RealProperty = newActiveProperty("R" & oRandom.Next(100000000, 999999999), "GONE GARY")
+        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
+        oConnection.Open()
+        BrJobsFixture.exec(oConnection, "UPDATE T_Property SET meffStatus = 'I', mdelFlag = 'D' WHERE mpropertyId = :id", "id", oProp.propertyId)
+        oConnection.Close()
+
+        Assert.True((New SearchProperty).reactivateProperty(oProp.propertyNumber, TAXYEAR))
+        Dim dt As DataTable = oTranConnect.tran.getDataTable("Property", "SELECT meffStatus, mdelFlag FROM T_Property WHERE mpropertyId = " & oProp.propertyId)
+        Assert.Equal("A", CStr(dt.Rows(0)("meffStatus")))
+        Assert.Equal("N", CStr(dt.Rows(0)("mdelFlag")))
+    End Sub
+End Class
