@@ -259,7 +259,7 @@ Partial Public Class Tran
         Dim sSQL As String
 
         getNextRealPropertyNumber = False
-        sSQL = " Select "
+        sSQL = " Select TOP 1 "
         sSQL = sSQL & "T_Property.mpropertynumber " 'Property number
         sSQL = sSQL & " From "
         ' Inner joins: a property lacking a matching active row in any of the six tables is
@@ -307,13 +307,13 @@ Partial Public Class Tran
 
         sSQL = sSQL & ")"
 
-        ' Ascending order with one row read picks the closest higher number; the join can yield
-        ' several rows per property, and only the first is read.
+        ' Ascending order with TOP 1 picks the closest higher number; the join can yield several
+        ' rows per property, and TOP 1 takes just one.
         sSQL = sSQL & " Order By T_Property.mpropertyNumber ASC "
 
         logSQLStatement("test", Now, "getNextRealPropertyNumber", sSQL)
 
-        If moPersist.execFillArray(sSQL, sData, 1, , , lErrNo, sErrDescr) Then
+        If moPersist.execFillArray(sSQL, sData, Integer.MaxValue, , , lErrNo, sErrDescr) Then
             getNextRealPropertyNumber = True
         End If
     End Function
@@ -327,7 +327,7 @@ Partial Public Class Tran
         Dim sSQL As String
 
         getPrevRealPropertyNumber = False
-        sSQL = " Select "
+        sSQL = " Select TOP 1 "
         sSQL = sSQL & "T_Property.mpropertynumber " 'Property number
         sSQL = sSQL & " From "
         sSQL = sSQL & "((((((T_Property JOIN T_Description ON T_Property.mpropertyId = T_Description.mpropertyId)"
@@ -368,12 +368,12 @@ Partial Public Class Tran
 
         sSQL = sSQL & ")"
 
-        ' Descending order with one row read picks the closest lower number.
+        ' Descending order with TOP 1 picks the closest lower number.
         sSQL = sSQL & " Order By T_Property.mpropertyNumber DESC "
 
         logSQLStatement("test", Now, "getPrevRealPropertyNumber", sSQL)
 
-        If moPersist.execFillArray(sSQL, sData, 1, , , lErrNo, sErrDescr) Then
+        If moPersist.execFillArray(sSQL, sData, Integer.MaxValue, , , lErrNo, sErrDescr) Then
             getPrevRealPropertyNumber = True
         End If
     End Function
