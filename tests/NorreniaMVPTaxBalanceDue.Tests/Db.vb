@@ -5,15 +5,7 @@ Imports Xunit
 ''' <summary>Starts the database once (db/start.sh) for every test of this assembly.</summary>
 Public Class DatabaseFixture
     Public Sub New()
-        Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "db", "start.sh"))
-            dir = dir.Parent
-        Loop
-        Dim psi As New ProcessStartInfo("bash", "db/start.sh") With {.WorkingDirectory = dir.FullName, .UseShellExecute = False}
-        Using p As Process = Process.Start(psi)
-            p.WaitForExit()
-            If p.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
-        End Using
+        StartDatabase()
     End Sub
 End Class
 
@@ -103,21 +95,4 @@ Public Module Db
         Return rows.ToArray()
     End Function
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
-    ''' holding it.</summary>
-    Public Sub RunWithin(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 End Module

@@ -8,13 +8,7 @@ Imports Xunit
 ''' </summary>
 Public Class DbFixture
     Public Sub New()
-        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
-            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
-        Loop
-        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(sDir, "db", "start.sh") & """") With {.UseShellExecute = False})
-        oStart.WaitForExit()
-        If oStart.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
+        StartDatabase()
     End Sub
 End Class
 

@@ -40,22 +40,6 @@ Public Class BrPaymentsTests
         End Using
     End Sub
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead
-    ''' of holding it.</summary>
-    Private Shared Sub within(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.Start()
-        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 
     ''' <summary>A real property with a bill (tax detail) of one line for the year; returns its id,
     ''' which is also the id of the bill, its line and the line's tax set detail.</summary>
@@ -92,7 +76,7 @@ Public Class BrPaymentsTests
         exec("INSERT INTO T_PAYMENTFREEZE (MPAYMENTFREEZEID, MTAXYEAR, MPROPERTYID, MTAXDETAILID, MFREEZEFROMDATE, MFREEZETODATE, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) " &
              "VALUES (:p, :y, :p, :p, :b, :e, :b, :e, 'A')", "p", lProp, "y", TAXYEAR)
 
-        within(Sub()
+        RunWithin(Sub()
                    Dim oPayment As New Payment
                    Dim dt As DataTable = Nothing
                    oPayment.PropertyId = lProp
@@ -157,7 +141,7 @@ Public Class BrPaymentsTests
     <Fact>
     Public Sub BR6_SaveDTCrows_WritesTheDelinquencyWithItsTransactionAndDetails_AndIssuesReceiptNumbers()
         Dim sNumber As String = "D" & oRandom.Next(1000000, 9999999)
-        within(Sub()
+        RunWithin(Sub()
                    Dim ds As DataSet = dtcTables(sNumber, 9101, 9102)
                    Dim oMain As New DTCMain
                    Assert.True(oMain.saveDTCrows(oTranConnect, ds.Tables("DTCMain"), ds.Tables("DTCTran"), ds.Tables("DTCTranDetail"), "tester", True))
@@ -182,7 +166,7 @@ Public Class BrPaymentsTests
     <Fact>
     Public Sub DTCrows_WhenADetailCannotBeSaved_NoneOfTheRowsAreSaved()
         Dim sNumber As String = "D" & oRandom.Next(1000000, 9999999)
-        within(Sub()
+        RunWithin(Sub()
                    Dim ds As DataSet = dtcTables(sNumber)
                    ' The caller's detail table holds a good amount and one that is no number.
                    Dim dtDetail As DataTable = ds.Tables("DTCTranDetail")
@@ -216,7 +200,7 @@ Public Class BrPaymentsTests
                  "VALUES (:f, 200000000, 999999999, :b, :e, 'T', 'Type', 'A', :c)", "f", iFund + iCategory - 9929, "c", iCategory)
         Next
 
-        within(Sub()
+        RunWithin(Sub()
                    Dim dt As DataTable = Nothing
                    Assert.True((New TaxDetail).getBillInfo(lProp, 15600, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
                    Assert.Equal(lProp, CInt(Assert.Single(dt.Rows)("MTAXDETAILID")))
@@ -266,7 +250,7 @@ Public Class BrPaymentsTests
         Dim lProp As Integer = newBilledProperty("0042Z-001C")
         oPrint.PropertyNumber = "0042Z-001C"
         oPrint.taxYear = TAXYEAR
-        within(Sub() Assert.Equal(oPrint.getIVRReference(), (New TaxSet).getIVRReference(lProp, TAXYEAR)))
+        RunWithin(Sub() Assert.Equal(oPrint.getIVRReference(), (New TaxSet).getIVRReference(lProp, TAXYEAR)))
     End Sub
 
     <Fact>
@@ -277,7 +261,7 @@ Public Class BrPaymentsTests
              "VALUES (:p, 200000000, 999999999, 'City Tax', '4100', 15600, 800, :b, :e, 'A')", "p", lProp)
         pay(lProp, lProp, 100, 0)
         pay(lProp, lProp + 1, 40, 0)
-        within(Sub()
+        RunWithin(Sub()
                    Dim dt As DataTable = Nothing
                    Assert.True(Miscellaneous.getDistribution(dt, Today.AddDays(-7), Today, False, TAXYEAR * 100000, 0, 0, 0, 0, 0, 1, sNumber))
                    Dim oRow As DataRow = Assert.Single(dt.Rows)

@@ -25,23 +25,6 @@ Public Class BrRefTests
         Call oCalendar.EquateTranConnect(oTranConnect)
     End Sub
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
-    ''' holding it.</summary>
-    Private Sub RunWithin(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 
     Private Function effTaxYear() As Integer
         Dim iEffTaxYear As Integer

@@ -53,7 +53,7 @@ Public Class CsJobsTests
         Dim oCalendar As New MVPCalendar
         Dim d1 As Date, d2 As Date, lCode As Integer, sYears(,) As String = Nothing
 
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oCalendar.obtainDueDates(YEAR, d1, d2, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oCalendar.getAllMyOpenInfoInArray(sYears, lErrno, sErrDescr), sErrDescr)
                      End Sub)
@@ -70,14 +70,14 @@ Public Class CsJobsTests
         ' The tax year of a date comes from the calendars of the calendar's property type.
         Dim iYear As Integer
         Dim oOtherType As New MVPCalendar With {.propertyType = 801}
-        Db.RunWithin(Sub() Assert.True(oOtherType.getTaxYearByComponentTypeId(New Date(YEAR + 1, 5, 5), 4, iYear, lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oOtherType.getTaxYearByComponentTypeId(New Date(YEAR + 1, 5, 5), 4, iYear, lErrno, sErrDescr), sErrDescr))
         Assert.Equal(YEAR + 1, iYear)
     End Sub
 
     <Fact>
     Public Sub Calendar_PersistSavesTheChangedCalendarWithItsComponentsAndFlags()
         Dim oYear As New MVPCalendar
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oYear.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
                          oYear.descr = "Tax year 2091 (revised)"
                          CType(oYear.myCalendarComponents("900092"), CalendarComponent).begDate = New Date(YEAR, 7, 2)
@@ -100,18 +100,18 @@ Public Class CsJobsTests
     Public Sub Flag_StoredThenRemoved()
         Db.exec("DELETE FROM T_Flag WHERE mobjectId = 900500")
         Dim oFlag As New Flag With {.objectId = 900500, .objectType = "Property"}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oFlag.storeFlag(Today.Year, 9, "hold", , , 1, , lErrno, sErrDescr), sErrDescr)
                          Assert.True(save(Today.Year, oFlag), sErrDescr)
                      End Sub)
 
         Dim oFlags As New Flag With {.objectId = 900500}
-        Db.RunWithin(Sub() Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr))
         Assert.Equal("hold", CType(oFlags.colFlag("9"), Flag).Note)
 
         ' Another user's change in between makes the removal a dirty read, which is refused.
         Dim oOther As New Flag With {.objectId = 900500}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oOther.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
                          Thread.Sleep(1100)
                          Assert.True(CType(oOther.colFlag("9"), Flag).storeFlag(Today.Year, 9, "hold on", , , 1, , lErrno, sErrDescr), sErrDescr)
@@ -122,7 +122,7 @@ Public Class CsJobsTests
         Assert.Equal(-100000, lErrno)
 
         lErrno = 0
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oFlags.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oFlags.removeFlag(9, lErrno, sErrDescr), sErrDescr)
                          Assert.True(save(Today.Year, oFlags.colFlag("9")), sErrDescr)
@@ -138,17 +138,17 @@ Public Class CsJobsTests
         Dim oMine As New Concurrent, oTheirs As New Concurrent
         Dim iType As Integer, sHolders(,) As String = Nothing
 
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oMine.getLock("PC-1", "ANNA", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr), sErrDescr)
                          Assert.False(oTheirs.getLock("PC-2", "BERT", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr))
                      End Sub)
         Assert.Equal("ANNA", sHolders(0, 0))
         Assert.Equal("PC-1", sHolders(1, 0))
         Dim oAll As New Concurrent
-        Db.RunWithin(Sub() Assert.True(oAll.getAllInfo(, lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oAll.getAllInfo(, lErrno, sErrDescr), sErrDescr))
         Assert.Contains(oAll.colConcurrent.Cast(Of Concurrent)(), Function(o) o.objectId = 900600 AndAlso o.userId = "ANNA")
 
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oMine.releaseLock(lErrno, sErrDescr), sErrDescr)
                          Assert.True(oTheirs.getLock("PC-2", "BERT", "Property", 900600, 0, Today.Year, 3002, "edit", iType, sHolders, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oTheirs.cancelLock(lErrno, sErrDescr), sErrDescr)
@@ -161,13 +161,13 @@ Public Class CsJobsTests
         Db.exec("DELETE FROM T_Preference WHERE muserProfileId IN (1011, 900700)")
         Db.exec("INSERT INTO T_Preference VALUES (900701, '', 'frmDefault', 1, 0, 'setup', :ts, 0, 1011, 0, 0, 250)", "ts", #1/1/2000#)
         Dim oDefault As New Preference
-        Db.RunWithin(Sub() Assert.True(oDefault.getDefaultInfo(lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oDefault.getDefaultInfo(lErrno, sErrDescr), sErrDescr))
         Assert.Equal("frmDefault", oDefault.startUpFunction)
         Assert.Equal(250, oDefault.findResultLimit)
 
         Dim oMine As New Preference
         oMine.theUserProfile.UserProfileId = 900700
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oMine.storePreference(YEAR, 1, 1, "frmSearch", True, 0, 100, lErrno, sErrDescr), sErrDescr)
                          Assert.True(save(YEAR, oMine), sErrDescr)
                          Assert.True(oMine.storePreference(YEAR, 0, 1, "frmBilling", True, 0, 100, lErrno, sErrDescr), sErrDescr)
@@ -175,7 +175,7 @@ Public Class CsJobsTests
                      End Sub)
         Dim oAgain As New Preference
         oAgain.theUserProfile.UserProfileId = 900700
-        Db.RunWithin(Sub() Assert.True(oAgain.getInfoByUserProfileId(lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oAgain.getInfoByUserProfileId(lErrno, sErrDescr), sErrDescr))
         Assert.Equal("frmBilling", oAgain.startUpFunction)
         Assert.Equal(YEAR, oAgain.myWorkingYear.taxYear)
     End Sub
@@ -185,7 +185,7 @@ Public Class CsJobsTests
         Dim oLog As New AppLog With {.errorNumber = 1614, .descr = "CS8 log entry", .userId = "tester", .machineId = "PC-8",
                                      .object_Renamed = "Test", .Operation = "run", .action = "911", .timeStamp = Now, .IsNew = True}
         Dim sData(,) As String = Nothing
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oLog.persist())
                          Assert.True(oLog.getAllInfo(sData, lErrno, sErrDescr), sErrDescr)
                      End Sub)
@@ -211,13 +211,13 @@ Public Class CsJobsTests
         Db.exec("INSERT INTO T_CustomerInfo VALUES (900900, 200000000, 999999999, :beg, :end, 24, 'Norrenia County', 'setup', 'A', :beg)",
                 "beg", #1/1/2000#, "end", #12/31/9999#)
         Dim oCustomer As New CustomerInfo
-        Db.RunWithin(Sub() Assert.True(oCustomer.getInfo(YEAR, lErrno, sErrDescr), sErrDescr))
+        RunWithin(Sub() Assert.True(oCustomer.getInfo(YEAR, lErrno, sErrDescr), sErrDescr))
         Assert.Equal("Norrenia County", oCustomer.customerDescr)
         Assert.Equal(24, oCustomer.customerNumber)
 
         ' A save of a changed record closes the previous dated row one second before the new one.
         Dim oImport As New InterfaceControl With {.interfaceType = "SDAT", .fileName = "sdat.txt", .ioStep = "load", .ioStatus = "S"}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(save(0, oImport), sErrDescr)
                          Thread.Sleep(1100)
                          oImport.ioStatus = "C"
@@ -245,7 +245,7 @@ Public Class CsJobsTests
     Public Sub SecurityRecords_GroupAndRole_CreateSaveAsANewDatedRowAndRetire()
         Dim oGroup As New SecurityGroup With {.GroupName = "Audit", .Description = "Audit office"}
         Dim oRole As New Role With {.RoleName = "Auditor", .DefaultForm = "frmAudit", .RoleDescription = "Auditor"}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(save(0, oGroup), sErrDescr)
                          oRole.GroupId = oGroup.GroupId
                          Assert.True(save(0, oRole), sErrDescr)
@@ -258,7 +258,7 @@ Public Class CsJobsTests
 
         Dim oLoaded As New SecurityGroup With {.GroupId = oGroup.GroupId}
         Dim oAnyPanel As New Panel
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAnyPanel.getRelatedRoles(Now, oLoaded, lErrno, sErrDescr), sErrDescr)
                          Thread.Sleep(1100)
@@ -277,7 +277,7 @@ Public Class CsJobsTests
         Dim oAccess As New RoleAttribute With {.theRole = New Role With {.RoleId = CsFixture.ROLE}, .theSecAttribute = oAttribute, .accessLevel = 2, .IsNew = True}
         ' These two save with their own persist forms, in a transaction of the caller's.
         Dim oTran As New TranConnect
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oApp.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAttribute.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
@@ -288,7 +288,7 @@ Public Class CsJobsTests
         Dim oLoaded As New SecApplication With {.secApplicationId = oApp.secApplicationId}
         Dim oAttributeLoaded As New SecAttribute With {.secAttributeId = oAttribute.secAttributeId}
         Dim oAccessLoaded As New RoleAttribute With {.roleAttributeId = oAccess.roleAttributeId, .theSecAttribute = oAttribute}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAttributeLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oAccessLoaded.getInfo(Now, lErrno, sErrDescr), sErrDescr)
@@ -314,14 +314,14 @@ Public Class CsJobsTests
     Public Sub SecurityRecords_PanelsAndTheirItems()
         Dim oPanel As New Panel With {.PanelName = "Billing", .PanelLevel = 1}
         Dim oItem As New PanelItem With {.PanelItemName = "BillRun", .FormName = "frmBillRun"}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(save(0, oPanel), sErrDescr)
                          oItem.PanelId = oPanel.PanelId
                          Assert.True(save(0, oItem), sErrDescr)
                      End Sub)
         Dim colPanels As New Collection, colItems As New Collection, dtControls As DataTable = Nothing
         Dim oByName As New PanelItem With {.PanelItemName = "BillRun"}, oFormItem As New PanelItem With {.PanelItemId = 900001}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(oPanel.getAllInfo(Now, colPanels, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oByName.getInfoByPanelItemName(Now, colItems, lErrno, sErrDescr), sErrDescr)
                          Assert.True(oByName.getRelatedPanelItemControls(Now, oFormItem, dtControls, lErrno, sErrDescr), sErrDescr)
@@ -337,7 +337,7 @@ Public Class CsJobsTests
         Dim oRole As New Role With {.RoleName = "Temp", .GroupId = 900001}
         Dim oFunction As New RoleFunction With {.PanelItemId = 900001, .DefaultForm = "frmCS2", .CanView = 1}
         Dim oControl As New RoleControl With {.PanelItemControlId = 900003, .CanEdit = 1}
-        Db.RunWithin(Sub()
+        RunWithin(Sub()
                          Assert.True(save(0, oRole), sErrDescr)
                          oFunction.Roleid = oRole.RoleId
                          Assert.True(save(0, oFunction), sErrDescr)
@@ -392,21 +392,4 @@ Public Module Db
         Return table(sSql, aParams).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
     End Function
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
-    ''' holding it.</summary>
-    Public Sub RunWithin(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(30000), "no return within 30 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 End Module

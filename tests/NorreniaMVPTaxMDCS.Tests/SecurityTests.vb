@@ -21,13 +21,7 @@ Public Class CsFixture
     Private moConnection As OracleConnection
 
     Public Sub New()
-        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
-            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
-        Loop
-        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(sDir, "db", "start.sh") & """") With {.UseShellExecute = False})
-        oStart.WaitForExit()
-        If oStart.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
+        StartDatabase()
 
         File.WriteAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.txt"),
             "[HKEY_LOCAL_MACHINE\Software\Norrenia\MVPTax\Security]" & vbLf &

@@ -23,27 +23,11 @@ Public Class ReportJobsTests
         moDb = oDb
     End Sub
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of holding it.</summary>
-    Private Shared Sub Within(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Thread(Sub()
-                                Try
-                                    body()
-                                Catch ex As Exception
-                                    err = ex
-                                End Try
-                            End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(60000), "no return within 60 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 
     ''' <summary>Makes a report, closing the modal viewer it opens; returns what the viewer showed.</summary>
     Private Shared Function Viewed(ByVal make As Action) As String
         Dim sText As String = Nothing
-        Within(Sub()
+        RunWithin(Sub()
                    Using oTimer As New Windows.Forms.Timer With {.Interval = 100}
                        AddHandler oTimer.Tick, Sub()
                                                    For Each frm As frmReportViewer In Application.OpenForms.OfType(Of frmReportViewer)().ToList()
@@ -124,7 +108,7 @@ Public Class ReportJobsTests
         oStatus.TaxYear = 2091
         Dim rp As New ReportParameters
 
-        Within(Sub() oStatus.SelectReportUpdate("PK_ReportDelinquent.SelectDelinquent", "Delinquent Tax Listing", rp))
+        RunWithin(Sub() oStatus.SelectReportUpdate("PK_ReportDelinquent.SelectDelinquent", "Delinquent Tax Listing", rp))
 
         Assert.Equal("1", rp("pCount"))
         Dim sPrinted As String = File.ReadAllText(Directory.GetFiles(sPrint, "*DelinquentTaxListing*").Single())

@@ -18,13 +18,7 @@ Public Class DbFixture
     Public ReadOnly ReportDir As String = Path.Combine(Path.GetTempPath(), "mvptax-reports-" & Guid.NewGuid.ToString("N"))
 
     Public Sub New()
-        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
-            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
-        Loop
-        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(sDir, "db", "start.sh") & """") With {.UseShellExecute = False})
-        oStart.WaitForExit()
-        If oStart.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
+        StartDatabase()
         Directory.CreateDirectory(ReportDir)
     End Sub
 

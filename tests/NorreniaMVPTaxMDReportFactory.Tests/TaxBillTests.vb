@@ -84,23 +84,6 @@ Public Class TaxBillTests
         File.Delete(exported(0))
     End Sub
 
-    ''' <summary>Runs a step on its own thread, so a message box of the code fails the test instead of
-    ''' holding it.</summary>
-    Private Sub RunWithin(ByVal body As Action)
-        Dim err As Exception = Nothing
-        Dim t As New Threading.Thread(Sub()
-                                          Try
-                                              body()
-                                          Catch ex As Exception
-                                              err = ex
-                                          End Try
-                                      End Sub)
-        t.IsBackground = True
-        t.SetApartmentState(Threading.ApartmentState.STA)
-        t.Start()
-        Assert.True(t.Join(60000), "no return within 60 seconds (a message box is open)")
-        If err IsNot Nothing Then Throw New Exception(err.Message, err)
-    End Sub
 
     ' RP8: the batch rows go to numbered .dat files (one bill each here) with a header and the
     ' wording of master bill type 15600; GetParameters reads the same wording on demand.
