@@ -18,8 +18,6 @@ Public Class CsFixture
     Public Const CS1PWD As Integer = 900003
     Public Const ROLE As Integer = 900001
 
-    Private moConnection As OracleConnection
-
     Public Sub New()
         StartDatabase()
 
@@ -28,8 +26,6 @@ Public Class CsFixture
             "SecurityPassWord=" & encrypt("mvptax") & vbLf & "DataSource=TAXDEV01" & vbLf &
             "Provider=OraOLEDB.Oracle" & vbLf & "TimeOut=30" & vbLf & "InitialCatalog=MVPTAX" & vbLf)
 
-        moConnection = New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
-        moConnection.Open()
         Dim dtBeg As Date = #1/1/2000#, dtEnd As Date = #12/31/9999#
         For Each sTable As String In New String() {"T_Policy:mpolicyId", "T_SecApplication:msecApplicationId", "T_Group:mgroupId",
                 "T_Role:mroleId", "T_Calendar:mcalendarId", "T_CalendarComponent:mcalendarComponentId",
@@ -76,7 +72,6 @@ Public Class CsFixture
         Next
         exec("INSERT INTO T_RoleControl VALUES (900001, 900001, 900001, 0, 0, 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_RoleControl VALUES (900002, 900001, 900002, 1, 0, 0, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
-        moConnection.Close()
     End Sub
 
     Public Shared Function encrypt(ByVal sText As String) As String
@@ -90,14 +85,6 @@ Public Class CsFixture
              "id", lId, "beg", #1/1/2000#, "end", #12/31/9999#, "name", sExternalId, "pwd", encrypt(sPassword))
         exec("INSERT INTO T_PriorPassword VALUES (:id, :pwd, :beg, :end, 'setup', 'A', :beg, :id)",
              "id", lId, "pwd", encrypt("OLDPASS#1"), "beg", #1/1/1999#, "end", #12/31/9999#)
-    End Sub
-
-    Private Sub exec(ByVal sSql As String, ParamArray aParams() As Object)
-        Dim oCommand As New OracleCommand(sSql, moConnection)
-        For i As Integer = 0 To UBound(aParams) Step 2
-            oCommand.Parameters.AddWithValue(CStr(aParams(i)), aParams(i + 1))
-        Next
-        oCommand.ExecuteNonQuery()
     End Sub
 End Class
 

@@ -31,11 +31,7 @@ Public Class UiSession
     End Sub
 
     Public Shared Function ReportsDir() As String
-        Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
-        Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
-            sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
-        Loop
-        Return Path.Combine(sDir, "reports")
+        Return Path.Combine(RepoRoot(), "reports")
     End Function
 
     Public Function ParameterForm() As frmReportParameters

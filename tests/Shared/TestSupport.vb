@@ -7,13 +7,18 @@ Imports Xunit
 ''' What the VB test projects share: starting the database stand-in, and a guard against message boxes.
 ''' </summary>
 Public Module TestSupport
-    ''' <summary>Starts the database stand-in (db/start.sh at the repository's root), as the programs do.</summary>
-    Public Sub StartDatabase()
+    ''' <summary>The repository's root folder, above the test assembly.</summary>
+    Public Function RepoRoot() As String
         Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(sDir, "Directory.Build.props"))
             sDir = Path.GetDirectoryName(sDir.TrimEnd("/"c, "\"c))
         Loop
-        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(sDir, "db", "start.sh") & """") With {.UseShellExecute = False})
+        Return sDir
+    End Function
+
+    ''' <summary>Starts the database stand-in (db/start.sh at the repository's root), as the programs do.</summary>
+    Public Sub StartDatabase()
+        Dim oStart As Process = Process.Start(New ProcessStartInfo("bash", """" & Path.Combine(RepoRoot(), "db", "start.sh") & """") With {.UseShellExecute = False})
         oStart.WaitForExit()
         If oStart.ExitCode <> 0 Then Throw New InvalidOperationException("db/start.sh failed")
     End Sub
