@@ -123,8 +123,7 @@ Module General
             ' The command builder generates update commands from this query's key schema. Only
             ' rows whose state has changed are written.
             mDataAdapter.FillSchema(oNewTbl, SchemaType.Source)
-            oNewTbl = oDTable.Copy
-            mDataAdapter.Update(oNewTbl)
+            mDataAdapter.Update(oDTable)
             sSql = ""
         Catch
             Throw
