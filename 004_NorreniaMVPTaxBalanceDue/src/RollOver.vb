@@ -139,7 +139,7 @@ Public Class RollOver
                 Dim sql As String = "Select max(MSPECIALASSESSMENTID) from T_specialAssessment"
                 modtSplData = getDataTable("Spl", sql)
                 If modtSplData.Rows.Count > 0 Then
-                    miSpecialAssessmentId = modtSplData.Rows(0).Item(0) + 1
+                    miSpecialAssessmentId = IIf(IsDBNull(modtSplData.Rows(0).Item(0)) = True, 0, modtSplData.Rows(0).Item(0)) + 1
                 Else : miSpecialAssessmentId = 1
                 End If
                 ' The 1=2 filter returns no rows, only the columns. New rows then get the table's
@@ -216,7 +216,7 @@ Public Class RollOver
         Dim dtArValues As DataTable
         dtArValues = getDataTable("ArValues", "select max(MSDATREALARVALUESID) from T_Sdat_Real_arvalues")
         ' New valuation ids continue from the current highest id.
-        miSDatARValuesId = dtArValues.Rows(0).Item(0)
+        miSDatARValuesId = IIf(IsDBNull(dtArValues.Rows(0).Item(0)) = True, 0, dtArValues.Rows(0).Item(0))
         dtArValues = getDataTable("ArValues", "select * from T_Sdat_Real_arvalues where 1 =2")
         ' Rates must be loaded before the loop, because moveValues uses them for every credit.
         getRates(iTaxYear)
