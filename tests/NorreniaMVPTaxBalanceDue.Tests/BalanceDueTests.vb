@@ -1,3 +1,4 @@
+Imports System.Data.OracleClient
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Norrenia.MVPTax.BalanceDue
@@ -74,32 +75,34 @@ Public Class BalanceDueTests
     End Sub
 
     <Fact>
-    Public Sub BD3_TaxRollOver_writes_valuations_and_the_state_credit()
+    Public Sub BD3_TaxRollOver_writes_valuations_and_both_credits_on_a_new_database_and_a_second_year()
         Seed()
-        Exec("INSERT INTO T_SDAT_REAL_ARVALUES (MSDATREALARVALUESID, MPROPERTYID, MTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9000, 9000, 2005, :p0, :p1, 'A')", LONGAGO, OPEN)
-        Exec("INSERT INTO T_SPECIALASSESSMENT (MSPECIALASSESSMENTID, MPROPERTYID, MTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9000, 9000, 2005, :p0, :p1, 'A')", LONGAGO, OPEN)
-        For Each rate As Object() In New Object()() {New Object() {9010, 10000, 0.112D}, New Object() {9011, 10100, 2.28D}}
-            Exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MFUNDPROFILEID, MTAXRATE, MBILLTYPE, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (:p0, :p1, :p2, 15600, 200099999, 999999999, :p3, :p4, 'A')", rate(0), rate(1), rate(2), LONGAGO, OPEN)
+        ' a new installation: no valuation and no special assessment yet
+        Exec("DELETE FROM T_SDAT_REAL_ARVALUES")
+        Exec("DELETE FROM T_SPECIALASSESSMENT")
+        ' state (10000) and county (10100) rates of 2006, and new ones from 2007 on
+        For Each rate As Object() In New Object()() {New Object() {9010, 10000, 0.112D, 200099999, 200699999}, New Object() {9011, 10100, 2.28D, 200099999, 200699999},
+                                                     New Object() {9012, 10000, 0.1D, 200799999, 999999999}, New Object() {9013, 10100, 2.5D, 200799999, 999999999}}
+            Exec("INSERT INTO T_TAXSETDETAILS (MTAXSETDETAILSID, MFUNDPROFILEID, MTAXRATE, MBILLTYPE, MBEGTAXYEAR, MENDTAXYEAR, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (:p0, :p1, :p2, 15600, :p3, :p4, :p5, :p6, 'A')", rate(0), rate(1), rate(2), rate(3), rate(4), LONGAGO, OPEN)
         Next
-        Exec("INSERT INTO T_SDAT_REAL_TAXVALUES (MSDATREALTAXVALUESID, MPROPERTYID, MTAXYEAR, MCFCV_LAND, MCFCV_IMPR, MCURRENTSTATEASSMTCR_1341, MCURRENTCNTYASSMTCR_1359, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (9001, 9001, 2006, 1000, 2000, 2000, 0, :p0, :p1, 'A')", LONGAGO, OPEN)
-        Connect()
-        GeneralLedger.Connection.Open()
+        ' each year: property 9001 with a state credit of 1500 and a county credit of 800, property 9002 with none
+        For Each v As Object() In New Object()() {New Object() {9061, 9001, 2006, 1500, 800}, New Object() {9062, 9002, 2006, 0, 0}, New Object() {9071, 9001, 2007, 1500, 800}, New Object() {9072, 9002, 2007, 0, 0}}
+            Exec("INSERT INTO T_SDAT_REAL_TAXVALUES (MSDATREALTAXVALUESID, MPROPERTYID, MTAXYEAR, MCFCV_LAND, MCFCV_IMPR, MCURRENTSTATEASSMTCR_1341, MCURRENTCNTYASSMTCR_1359, MBEGEFFDATE, MENDEFFDATE, MEFFSTATUS) VALUES (:p0, :p1, :p2, 10000, 25000, :p3, :p4, :p5, :p6, 'A')", v(0), v(1), v(2), v(3), v(4), LONGAGO, OPEN)
+        Next
+        RollOver.Connection = New OracleConnection(ConnString)
+        RollOver.Connection.Open()
         RollOver.UserId = "9001"
 
-        Dim done As Boolean
-        RunWithin(Sub() done = New RollOver().TaxRollOver(2006, New Label, New ProgressBar, 1))
-
-        Assert.True(done)
-        Dim ar As DataTable = Query("SELECT * FROM T_SDAT_REAL_ARVALUES WHERE MPROPERTYID = 9001 AND MTAXYEAR = 2006")
-        Assert.Equal(1, ar.Rows.Count)
-        Assert.Equal(1000D, CDec(ar.Rows(0)("MAR_LAND")))
-        Assert.Equal(2000D, CDec(ar.Rows(0)("MAR_IMPR")))
-        Dim sa As DataTable = Query("SELECT * FROM T_SPECIALASSESSMENT WHERE MPROPERTYID = 9001")
-        Assert.Equal(1, sa.Rows.Count)
-        Assert.Equal(109000D, CDec(sa.Rows(0)("MTAXSETDETAILSID")))
-        Assert.Equal(2.24D, CDec(sa.Rows(0)("MMULTIPLIER")))
-        Assert.Equal(200699999D, CDec(sa.Rows(0)("MBEGTAXYEAR")))
-        Assert.Equal(999999999D, CDec(sa.Rows(0)("MENDTAXYEAR")))
+        ' ids start at 1 on the empty tables and go on in the second year; the credits at that year's rates
+        For Each run As String() In New String()() {
+                New String() {"2006", "1 9001 10000 25000, 2 9002 10000 25000", "1 9001 109000 1.68 200699999-999999999, 2 9001 108000 18.24 200699999-999999999"},
+                New String() {"2007", "3 9001 10000 25000, 4 9002 10000 25000", "3 9001 109000 1.50 200799999-999999999, 4 9001 108000 20.00 200799999-999999999"}}
+            Dim year As Integer = CInt(run(0)), done As Boolean
+            RunWithin(Sub() done = New RollOver().TaxRollOver(year, New Label, New ProgressBar, 2))
+            Assert.True(done)
+            Assert.Equal(run(1), CStr(Query("SELECT string_agg(MSDATREALARVALUESID || ' ' || MPROPERTYID || ' ' || MAR_LAND || ' ' || MAR_IMPR, ', ' ORDER BY MSDATREALARVALUESID) FROM T_SDAT_REAL_ARVALUES WHERE MTAXYEAR = :p0", year).Rows(0)(0)))
+            Assert.Equal(run(2), CStr(Query("SELECT string_agg(MSPECIALASSESSMENTID || ' ' || MPROPERTYID || ' ' || MTAXSETDETAILSID || ' ' || round(MMULTIPLIER, 2) || ' ' || MBEGTAXYEAR || '-' || MENDTAXYEAR, ', ' ORDER BY MSPECIALASSESSMENTID) FROM T_SPECIALASSESSMENT WHERE MTAXYEAR = :p0", year).Rows(0)(0)))
+        Next
     End Sub
 
     <Fact>
