@@ -254,10 +254,9 @@ Public Class SecuritySystem
                 lErrno = 1616
                 Return mbOK
             End If
-            If getAllInfo(goOSInfo.dtCurrTimeStamp, sUserId, lErrno, sErrDescr) = False Then
-                lErrno = 1601
-                Return mbOK
-            End If
+        End If
+        If getAllInfo(goOSInfo.dtCurrTimeStamp, sUserId, lErrno, sErrDescr) = False Then
+            Return mbOK
         End If
 
 
@@ -377,8 +376,11 @@ bye:
         Dim ouserProfile As UserProfile
         Dim bDBOK As Boolean = False
         Dim sEncryptedPassword As String
+        Dim sOldPassword As String
+        Dim sStoredValue As String
 
         If thePolicy.caseSensitive = False Then
+            sPassword = UCase(sPassword)
             sNewPassword = UCase(sNewPassword)
             sVerifyPassword = UCase(sVerifyPassword)
         End If
@@ -415,14 +417,18 @@ bye:
 
         oEncDec = New Encdec
 
-        If oEncDec.encryptPassword(sPassword, String.Empty, sEncryptedPassword, lErrno, sErrDescr) = False Then
+        If oEncDec.encryptPassword(sPassword, String.Empty, sOldPassword, lErrno, sErrDescr) = False Then
             GoTo bye_now
         End If
 
-        If sEncryptedPassword = String.Empty Then
+        If sOldPassword = String.Empty Then
             GoTo bye_now
         End If
-        If ouserProfile.UserPassword <> sEncryptedPassword Then
+        If decryptValue((ouserProfile.UserPassword), sStoredValue, lErrno, sErrDescr) = False Then
+            GoTo bye_now
+        End If
+        If thePolicy.caseSensitive = False Then sStoredValue = UCase(sStoredValue)
+        If sStoredValue <> sPassword Then
             lErrno = 1614
             GoTo bye_now
         End If
@@ -455,11 +461,9 @@ bye:
         End If
 
         'create a prior Password
-        If ouserProfile.createNewPriorPassword(ouserProfile.UserPassword, lErrno, sErrDescr) = False Then
+        If ouserProfile.createNewPriorPassword(sOldPassword, lErrno, sErrDescr) = False Then
             GoTo bye_now
         End If
-
-        sEncryptedPassword = parseQuote(sEncryptedPassword, 1)
 
         'update userProfile information
         oTran = New TranConnect

@@ -41,7 +41,7 @@ Public Class CsFixture
              "dbUser", encrypt("CSAPPUSER"), "beg", dtBeg, "end", dtEnd)
         addUser(APPUSER, "CSAPPUSER", "mvptax")
         addUser(CS1USER, "CS1USER", "SECRET#1")
-        addUser(CS1PWD, "CS1PWD", "SECRET#1")
+        addUser(CS1PWD, "CS1PWD", "Secret#1")
         exec("INSERT INTO T_Group VALUES (900001, 'Assessment', 'Assessment office', :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_Role VALUES (:role, 'Clerk', 'frmCS2', 900001, 'Assessment clerk', :beg, :end, 'setup', 'A', :beg)",
              "role", ROLE, "beg", dtBeg, "end", dtEnd)
@@ -144,19 +144,32 @@ Public Class SecurityTests
         Assert.False(oSecurity.changePassword("CS1PWD", "SECRET#1", "OLDPASS#1", "OLDPASS#1", 9, lErrno, sErrDescr))
         Assert.Equal(1609, lErrno)
 
+        ' Two changes in a row typed in mixed case (the policy ignores case), the second to PW#1003,
+        ' whose encrypted form holds a quote.
         lErrno = 0
-        Assert.True(oSecurity.changePassword("CS1PWD", "SECRET#1", "NEWPASS#2", "NEWPASS#2", 9, lErrno, sErrDescr), sErrDescr)
+        Assert.True(oSecurity.changePassword("CS1PWD", "Secret#1", "NewPass#2", "NewPass#2", 9, lErrno, sErrDescr), sErrDescr)
+        Assert.True(oSecurity.changePassword("CS1PWD", "newpass#2", "PW#1003", "PW#1003", 7, lErrno, sErrDescr), sErrDescr)
+        Assert.False(oSecurity.changePassword("CS1PWD", "pw#1003", "Pw#1003", "Pw#1003", 7, lErrno, sErrDescr))
+        Assert.Equal(1608, lErrno)
+        Assert.False(oSecurity.changePassword("CS1PWD", "pw#1003", "newPASS#2", "newPASS#2", 9, lErrno, sErrDescr))
+        Assert.Equal(1609, lErrno)
 
-        ' Read back from the database: the new password logs in, the old one is a prior password.
+        ' Read back from the database, on one SecuritySystem after another user's login: the new
+        ' password logs in, the old one is a prior password; then the user is locked out.
         Dim oAgain As SecuritySystem = startSecurity()
-        Assert.False(oAgain.login("CS1PWD", "SECRET#1", "", "", lErrno, sErrDescr))
-        oAgain = startSecurity()
         lErrno = 0
-        Assert.True(oAgain.login("CS1PWD", "NEWPASS#2", "", "", lErrno, sErrDescr), sErrDescr)
+        Assert.True(oAgain.login("CS1USER", "SECRET#1", "", "", lErrno, sErrDescr), sErrDescr)
+        Assert.False(oAgain.login("CS1PWD", "SECRET#1", "", "", lErrno, sErrDescr))
+        lErrno = 0
+        Assert.True(oAgain.login("CS1PWD", "pw#1003", "", "", lErrno, sErrDescr), sErrDescr)
         Assert.Contains(oAgain.activeUserProfile.myPriorPasswords.Cast(Of PriorPassword)(),
                         Function(o) o.priorPassword = CsFixture.encrypt("SECRET#1"))
-        Assert.False(oAgain.changePassword("CS1PWD", "NEWPASS#2", "SECRET#1", "SECRET#1", 8, lErrno, sErrDescr))
+        Assert.False(oAgain.changePassword("CS1PWD", "PW#1003", "Secret#1", "Secret#1", 8, lErrno, sErrDescr))
         Assert.Equal(1609, lErrno)
+        exec("UPDATE T_UserProfile SET mlockedOut = 1 WHERE muserProfileId = :id", "id", CsFixture.CS1PWD)
+        lErrno = 0
+        Assert.False(oAgain.login("CS1PWD", "pw#1003", "", "", lErrno, sErrDescr))
+        Assert.Equal(1604, lErrno)
     End Sub
 
     ''' <summary>
