@@ -161,6 +161,11 @@ ErrorHandler:
         DefaultForm = sData(2, 0)
         GroupId = CInt(sData(8, 0))
         RoleDescription = sData(9, 0)
+        begEffDate = sData(3, 0)
+        endEffDate = sData(4, 0)
+        changeTimeStamp = sData(7, 0)
+        isNew = False
+        hasChanged = False
         ' Then the group and the role functions, from the group id in sData.
         getInfo = getRemainingParts(dtEffDate, Nothing, sData, lErrno, sErrDescr)
 

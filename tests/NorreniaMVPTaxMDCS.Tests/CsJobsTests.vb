@@ -253,6 +253,10 @@ Public Class CsJobsTests
                          oGroup.Description = "Audit and review"
                          oGroup.hasChanged = True
                          Assert.True(save(0, oGroup), sErrDescr)
+                         Dim oSaved As New Role With {.RoleId = oRole.RoleId}
+                         Assert.True(oSaved.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         oSaved.RoleName = "Auditors"
+                         Assert.True(save(0, oSaved), sErrDescr)
                      End Sub)
         Assert.NotEqual(0, oGroup.GroupId)
 
@@ -266,7 +270,8 @@ Public Class CsJobsTests
                          Assert.True(save(0, oLoaded), sErrDescr)
                      End Sub)
         Assert.Equal("Audit and review", oLoaded.Description)
-        Assert.Equal({"Auditor"}, oLoaded.TheRole.Cast(Of Role)().Select(Function(o) o.RoleName))
+        Assert.Equal({"Auditors"}, oLoaded.TheRole.Cast(Of Role)().Select(Function(o) o.RoleName))
+        Assert.Equal({"A -1s", "A open"}, history("T_Role", "mroleId", oRole.RoleId))
         Assert.Equal({"A -1s", "A -1s", "I open"}, history("T_Group", "mgroupId", oGroup.GroupId))
     End Sub
 
