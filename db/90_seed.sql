@@ -19,7 +19,7 @@ INSERT INTO T_UserProfile VALUES
   (2, '2000-01-01', '9999-12-31', 'Administrator', '2000-01-01', '9999-12-31', 'admin',
    E'\u0043\u00f1\u0017\u004b\u0062\u0085\u0025', '9999-12-31', 'administrator', 0, 0, 3, 0, 0, 0, 'setup', 'A', '2000-01-01');
 
-INSERT INTO T_Group VALUES (1, 'Administration', 'System administration', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
+INSERT INTO T_Group VALUES (1, 'Administrator', 'System administration', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 INSERT INTO T_Role VALUES (1, 'Administrator', '', 1, 'System administrator', '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 INSERT INTO T_Responsibility VALUES (1, '', 1, 2, 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 
