@@ -64,8 +64,7 @@ Public Class ReportJobsTests
     Public Sub RP3_ReportData_GoesToXmlAndExcelFiles_AndTheSchemaDatasetAndFormatExports()
         Dim sOut As String = Path.Combine(moDb.ReportDir, "rp3")
         Directory.CreateDirectory(sOut)
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "ReportCatalogListing.rpt"), "<Report><Table Name=""TABLE""/></Report>")
-        Dim oManager As New ReportManager(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+        Dim oManager As New ReportManager(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim rp As New ReportParameters
         rp("XMLExportPath") = sOut
         rp("XLSExportPath") = sOut
@@ -90,15 +89,14 @@ Public Class ReportJobsTests
         dsXml = New DataSet
         dsXml.ReadXml(Path.Combine(sOut, "catalog.XML"))
         Assert.Contains(dsXml.Tables(0).Rows.Cast(Of DataRow), Function(r) r("REPORTNAME").ToString = "Delinquent Tax Listing")
-        Assert.Contains("<Table Name=""TABLE""", File.ReadAllText(Path.Combine(sOut, "catalog.rpt")))
+        Assert.Contains("<Table Name=""Table""", File.ReadAllText(Path.Combine(sOut, "catalog.rpt")))
     End Sub
 
     <Fact>
     Public Sub RP4_SelectReportUpdate_PrintsTheBatch_ThenExecutesIt()
         Dim sPrint As String = Path.Combine(moDb.ReportDir, "printer")
         Environment.SetEnvironmentVariable("MVPTAX_PRINT_DIR", sPrint)
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "DelinquentTaxListing.rpt"), "<Report><Table Name=""TABLE""/></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim oConn As OracleConnection = oFactory.DataConnection
         Execute(oConn, "DELETE FROM T_DELINQUENTDETAIL WHERE MTAXYEAR = 2091")
         Execute(oConn, "DELETE FROM T_TAXDETAIL WHERE MTAXYEAR = 2091")
@@ -122,8 +120,7 @@ Public Class ReportJobsTests
 
     <Fact>
     Public Sub RP5_ImportTracker_ReportsNewAndChangedRows_AndItsRates()
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "ImportResults.rpt"), "<Report><Table Name=""Results""/></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim dt As New DataTable("Import")
         dt.Columns.Add("MROWNUMBER", GetType(Integer))
         dt.Columns.Add("MPROPERTYID", GetType(Long))
