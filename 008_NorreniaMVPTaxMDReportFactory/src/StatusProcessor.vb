@@ -86,7 +86,12 @@ Public Class StatusProcessor
                 If Not ReportName Is Nothing Then       'report can be updated without generating a report
                     ' The report gets the same batch id that Update then executes.
                     Parms("pBatchId") = pBatchId
-                    Factory.Make(ReportName, Parms)
+                    ' A report that fails is only traced: the batch is still executed and deleted.
+                    Try
+                        Factory.Make(ReportName, Parms)
+                    Catch ex As Exception
+                        Trace.WriteLine(ex.ToString)
+                    End Try
                 End If
 
                 ' Update blocks the UI thread, so queued messages are pumped first so that the

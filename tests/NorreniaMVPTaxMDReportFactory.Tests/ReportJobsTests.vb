@@ -93,7 +93,7 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub RP4_SelectReportUpdate_PrintsTheBatch_ThenExecutesIt()
+    Public Sub RP4_SelectReportUpdate_PrintsTheBatch_ThenExecutesIt_AlsoWhenTheReportFails()
         Dim sPrint As String = Path.Combine(moDb.ReportDir, "printer")
         Environment.SetEnvironmentVariable("MVPTAX_PRINT_DIR", sPrint)
         Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
@@ -116,6 +116,13 @@ Public Class ReportJobsTests
         Call New OracleDataAdapter("SELECT d.MPROPERTYID, (SELECT COUNT(*) FROM T_REPORTDELINQUENTBATCH b WHERE b.MBATCHID = d.MBATCHID) AS LEFTOVER FROM T_DELINQUENTDETAIL d WHERE d.MTAXYEAR = 2091", oConn).Fill(dt)
         Assert.Equal(9101, CInt(dt.Rows.Cast(Of DataRow).Single()("MPROPERTYID")))
         Assert.Equal(0, CInt(dt.Rows(0)("LEFTOVER")))
+
+        ' A report that cannot be made (not in the catalog): the next batch is still executed and deleted.
+        Execute(oConn, "INSERT INTO T_TAXDETAIL (MTAXDETAILID, MTAXYEAR, MPROPERTYID, MBALANCE_DUE, MEFFSTATUS, MBEGEFFDATE, MENDEFFDATE) VALUES (:p0, 2091, :p1, :p2, 'A', SYSDATE - 1, SYSDATE + 1)", 9109103, 9103, 7D)
+        RunWithin(Sub() oStatus.SelectReportUpdate("PK_ReportDelinquent.SelectDelinquent", "No Such Report", New ReportParameters))
+        dt = New DataTable
+        Call New OracleDataAdapter("SELECT d.MPROPERTYID, (SELECT COUNT(*) FROM T_REPORTDELINQUENTBATCH b WHERE b.MBATCHID = d.MBATCHID) AS LEFTOVER FROM T_DELINQUENTDETAIL d WHERE d.MTAXYEAR = 2091 AND d.MPROPERTYID = 9103", oConn).Fill(dt)
+        Assert.Equal(0, CInt(dt.Rows.Cast(Of DataRow).Single()("LEFTOVER")))
     End Sub
 
     <Fact>
