@@ -231,8 +231,11 @@ Public Class ImportTracker
         Try
             For Each dr In dt.Rows
 
-                ' Extract Block and Lot from the datarow
-                If bBlockandLot Then
+                ' Extract Block and Lot from the datarow; a deleted row keeps only its original
+                ' values, and its branch below reports nothing.
+                If dr.RowState = DataRowState.Deleted Then
+                    blockandlot = ""
+                ElseIf bBlockandLot Then
                     blockandlot = ColumnValue(dr, "MBLOCKANDLOT")
                 ElseIf bHasBlock Then
                     blockandlot = ColumnValue(dr, "MBLOCK")
@@ -246,7 +249,7 @@ Public Class ImportTracker
                     lot = ""
                 End If
 
-                Trace.WriteLine("Row " & rowStart & " = " & dr("MROWNUMBER"))
+                Trace.WriteLine("Row " & rowStart & " = " & dr("MROWNUMBER", If(dr.RowState = DataRowState.Deleted, DataRowVersion.Original, DataRowVersion.Default)))
                 rowStart = rowStart + 1
 
                 'Capture and test for

@@ -126,7 +126,7 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub RP5_ImportTracker_ReportsNewAndChangedRows_AndItsRates()
+    Public Sub RP5_ImportTracker_ReportsNewChangedAndInvalidRows_PastADeletedOne_AndItsRates()
         Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim dt As New DataTable("Import")
         dt.Columns.Add("MROWNUMBER", GetType(Integer))
@@ -136,10 +136,15 @@ Public Class ReportJobsTests
         dt.Columns.Add("MOWNERNAME", GetType(String))
         dt.Rows.Add(1, 501, "0001", "001", "Jones")
         dt.Rows.Add(2, 502, "0002", "002", DBNull.Value)
+        dt.Rows.Add(3, 503, "0003", "003", "White")
+        dt.Rows.Add(4, 504, "0004", "004", "Black")
+        dt.Rows.Add(5, 505, "0005", "005", "Green")
         dt.AcceptChanges()
-        ' A value where the original was null, and a new row.
+        ' A value where the original was null, a deleted row, a new row and an invalid new row.
         dt.Rows(1)("MOWNERNAME") = "Smith"
-        dt.Rows.Add(3, 503, "0003", "003", "Brown")
+        dt.Rows(3).Delete()
+        dt.Rows.Add(6, 506, "0006", "006", "Brown")
+        dt.Rows.Add(7, 507, "0007", "007", "Gray").SetColumnError("MOWNERNAME", "no such owner")
         Dim oTracker As New ImportTracker()
 
         oTracker.Evaluate(dt)
@@ -150,8 +155,10 @@ Public Class ReportJobsTests
         Dim sLines() As String = Viewed(Sub() oFactory.Make("Import Results", New ReportParameters, oTracker.DataSet)).Split({vbCrLf, vbLf}, StringSplitOptions.None)
 
         Assert.Contains(sLines, Function(s) s.StartsWith("2" & vbTab & "2< Changed Records >" & vbTab & "MOWNERNAME") AndAlso s.Contains(vbTab & "Smith" & vbTab))
-        Assert.Contains(sLines, Function(s) s.StartsWith("3" & vbTab & "1< New >"))
-        Assert.Contains(sLines, Function(s) s.StartsWith("9999994" & vbTab & "9< Counts >" & vbTab & "Total Valid Records") AndAlso s.Contains(vbTab & "3" & vbTab))
+        Assert.Contains(sLines, Function(s) s.StartsWith("6" & vbTab & "1< New >"))
+        Assert.Contains(sLines, Function(s) s.StartsWith("7" & vbTab & "3< Invalid Records >" & vbTab & "MOWNERNAME"))
+        Assert.Contains(sLines, Function(s) s.StartsWith("9999994" & vbTab & "9< Counts >" & vbTab & "Total Valid Records") AndAlso s.EndsWith(vbTab & "5" & vbTab))
+        Assert.Contains(sLines, Function(s) s.StartsWith("9999995" & vbTab & "9< Counts >" & vbTab & "Total Invalid Records") AndAlso s.EndsWith(vbTab & "1" & vbTab))
         Assert.Contains(sLines, Function(s) s.Contains(vbTab & "Records per Second" & vbTab))
     End Sub
 
