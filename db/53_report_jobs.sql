@@ -75,11 +75,13 @@ BEGIN
 END;
 $$ LANGUAGE plpgsql;
 
--- Catalog rows: the delinquent listing printed for a status-update batch, the import results
--- (data set supplied by ImportTracker), and the two setup listings of reports.
+-- Catalog rows: the delinquent listing printed for a status-update batch, the same listing on
+-- simulated rows (type N: the host sets ReportFactory.Simulation), the import results (data set
+-- supplied by ImportTracker), and the two setup listings of reports.
 INSERT INTO T_REPORTCATALOG (REPORTID, REPORTNAME, RPTFILENAME, REPORTDESCRIPTION, SQLCOMMANDTYPE, SQLCOMMANDTEXT) VALUES
   (5301, 'Delinquent Tax Listing', 'DelinquentTaxListing.rpt', 'Delinquent Tax Listing', 'B',
    'SELECT b.MBATCHID, b.MPROPERTYID, b.MTAXYEAR, b.MBALANCE_DUE FROM T_REPORTDELINQUENTBATCH b WHERE b.MBATCHID = :pBatchId ORDER BY b.MPROPERTYID'),
+  (5305, 'Simulated Delinquent Tax Listing', 'DelinquentTaxListing.rpt', 'Delinquent Tax Listing on simulated rows', 'N', NULL),
   (5302, 'Import Results', 'ImportResults.rpt', 'Import Results', 'D', NULL),
   (5303, 'Report Catalog Listing', 'ReportCatalogListing.rpt', 'Report Catalog Listing', 'T',
    'SELECT REPORTNAME, REPORTDESCRIPTION, SQLCOMMANDTYPE FROM V_REPORTCATALOG WHERE REPORTID > 0 ORDER BY REPORTNAME'),

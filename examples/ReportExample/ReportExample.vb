@@ -26,6 +26,8 @@ Module ReportExample
 
     ''' <summary>Makes the report; a parameter form it opens runs until the report is done or cancelled.</summary>
     Private Sub MakeReport(ByVal sReportName As String)
+        ' A report of type N is made on simulated rows, which the host turns on for it.
+        moFactory.Simulation = moFactory.getCatalog().Select("REPORTNAME = '" & sReportName.Replace("'", "''") & "' AND SQLCOMMANDTYPE = 'N'").Length > 0
         moFactory.Make(sReportName)
         Dim frm As Form = Application.OpenForms.OfType(Of frmReportParameters)().LastOrDefault()
         If frm IsNot Nothing AndAlso Not frm.Modal Then

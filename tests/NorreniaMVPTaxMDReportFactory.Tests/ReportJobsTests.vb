@@ -163,20 +163,19 @@ Public Class ReportJobsTests
     End Sub
 
     <Fact>
-    Public Sub RP6_Simulation_FillsTheLayoutsTables_AndWritesSimXml()
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "Simulated.rpt"),
-            "<Report><Table Name=""OWNER""><Field Name=""MNAME"" Type=""StringField""/><Field Name=""MFLAG"" Type=""Int8sField""/><Field Name=""MAMOUNT"" Type=""CurrencyField""/></Table></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
-        oFactory.Simulation = True
-        Dim dr As DataRow = DbFixture.CatalogRow("Simulated", "N", DBNull.Value, "Simulated.rpt")
+    Public Sub RP6_CatalogReportOfTypeN_IsSimulatedFromItsLayoutsFields_AndWritesSimXml()
+        Const NAME As String = "Simulated Delinquent Tax Listing"
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
+        ' As the example does: simulation on when the report is of type N.
+        oFactory.Simulation = oFactory.getCatalog().Select("REPORTNAME = '" & NAME & "' AND SQLCOMMANDTYPE = 'N'").Length > 0
         Dim sText As String = Nothing
 
-        InDirectory(moDb.ReportDir, Sub() sText = Viewed(Sub() oFactory.Make(dr)))
+        InDirectory(moDb.ReportDir, Sub() sText = Viewed(Sub() oFactory.Make(NAME)))
 
-        Assert.Contains("str1MNAME" & vbTab & "-118" & vbTab & "38.58", sText)
+        Assert.Contains("MBATCHID" & vbTab & "MPROPERTYID" & vbTab & "MTAXYEAR" & vbTab & "MBALANCE_DUE" & vbLf & "38.58" & vbTab, sText.Replace(vbCr, ""))
         Dim ds As New DataSet
-        ds.ReadXml(Path.Combine(moDb.ReportDir, "Simulated.rpt_SIM.xml"))
-        Assert.Equal(CSByte(-118), ds.Tables("OWNER").Rows(0)("MFLAG"))
+        ds.ReadXml(Path.Combine(moDb.ReportDir, "DelinquentTaxListing.rpt_SIM.xml"))
+        Assert.Equal(38.58D, ds.Tables("Table").Rows(0)("MBALANCE_DUE"))
     End Sub
 
     <Fact>
