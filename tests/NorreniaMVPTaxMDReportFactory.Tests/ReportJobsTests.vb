@@ -64,8 +64,7 @@ Public Class ReportJobsTests
     Public Sub RP3_ReportData_GoesToXmlAndExcelFiles_AndTheSchemaDatasetAndFormatExports()
         Dim sOut As String = Path.Combine(moDb.ReportDir, "rp3")
         Directory.CreateDirectory(sOut)
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "ReportCatalogListing.rpt"), "<Report><Table Name=""TABLE""/></Report>")
-        Dim oManager As New ReportManager(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+        Dim oManager As New ReportManager(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim rp As New ReportParameters
         rp("XMLExportPath") = sOut
         rp("XLSExportPath") = sOut
@@ -90,15 +89,14 @@ Public Class ReportJobsTests
         dsXml = New DataSet
         dsXml.ReadXml(Path.Combine(sOut, "catalog.XML"))
         Assert.Contains(dsXml.Tables(0).Rows.Cast(Of DataRow), Function(r) r("REPORTNAME").ToString = "Delinquent Tax Listing")
-        Assert.Contains("<Table Name=""TABLE""", File.ReadAllText(Path.Combine(sOut, "catalog.rpt")))
+        Assert.Contains("<Table Name=""Table""", File.ReadAllText(Path.Combine(sOut, "catalog.rpt")))
     End Sub
 
     <Fact>
-    Public Sub RP4_SelectReportUpdate_PrintsTheBatch_ThenExecutesIt()
+    Public Sub RP4_SelectReportUpdate_PrintsTheBatch_ThenExecutesIt_AlsoWhenTheReportFails()
         Dim sPrint As String = Path.Combine(moDb.ReportDir, "printer")
         Environment.SetEnvironmentVariable("MVPTAX_PRINT_DIR", sPrint)
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "DelinquentTaxListing.rpt"), "<Report><Table Name=""TABLE""/></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim oConn As OracleConnection = oFactory.DataConnection
         Execute(oConn, "DELETE FROM T_DELINQUENTDETAIL WHERE MTAXYEAR = 2091")
         Execute(oConn, "DELETE FROM T_TAXDETAIL WHERE MTAXYEAR = 2091")
@@ -118,12 +116,18 @@ Public Class ReportJobsTests
         Call New OracleDataAdapter("SELECT d.MPROPERTYID, (SELECT COUNT(*) FROM T_REPORTDELINQUENTBATCH b WHERE b.MBATCHID = d.MBATCHID) AS LEFTOVER FROM T_DELINQUENTDETAIL d WHERE d.MTAXYEAR = 2091", oConn).Fill(dt)
         Assert.Equal(9101, CInt(dt.Rows.Cast(Of DataRow).Single()("MPROPERTYID")))
         Assert.Equal(0, CInt(dt.Rows(0)("LEFTOVER")))
+
+        ' A report that cannot be made (not in the catalog): the next batch is still executed and deleted.
+        Execute(oConn, "INSERT INTO T_TAXDETAIL (MTAXDETAILID, MTAXYEAR, MPROPERTYID, MBALANCE_DUE, MEFFSTATUS, MBEGEFFDATE, MENDEFFDATE) VALUES (:p0, 2091, :p1, :p2, 'A', SYSDATE - 1, SYSDATE + 1)", 9109103, 9103, 7D)
+        RunWithin(Sub() oStatus.SelectReportUpdate("PK_ReportDelinquent.SelectDelinquent", "No Such Report", New ReportParameters))
+        dt = New DataTable
+        Call New OracleDataAdapter("SELECT d.MPROPERTYID, (SELECT COUNT(*) FROM T_REPORTDELINQUENTBATCH b WHERE b.MBATCHID = d.MBATCHID) AS LEFTOVER FROM T_DELINQUENTDETAIL d WHERE d.MTAXYEAR = 2091 AND d.MPROPERTYID = 9103", oConn).Fill(dt)
+        Assert.Equal(0, CInt(dt.Rows.Cast(Of DataRow).Single()("LEFTOVER")))
     End Sub
 
     <Fact>
-    Public Sub RP5_ImportTracker_ReportsNewAndChangedRows_AndItsRates()
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "ImportResults.rpt"), "<Report><Table Name=""Results""/></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
+    Public Sub RP5_ImportTracker_ReportsNewChangedAndInvalidRows_PastADeletedOne_AndItsRates()
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
         Dim dt As New DataTable("Import")
         dt.Columns.Add("MROWNUMBER", GetType(Integer))
         dt.Columns.Add("MPROPERTYID", GetType(Long))
@@ -132,10 +136,15 @@ Public Class ReportJobsTests
         dt.Columns.Add("MOWNERNAME", GetType(String))
         dt.Rows.Add(1, 501, "0001", "001", "Jones")
         dt.Rows.Add(2, 502, "0002", "002", DBNull.Value)
+        dt.Rows.Add(3, 503, "0003", "003", "White")
+        dt.Rows.Add(4, 504, "0004", "004", "Black")
+        dt.Rows.Add(5, 505, "0005", "005", "Green")
         dt.AcceptChanges()
-        ' A value where the original was null, and a new row.
+        ' A value where the original was null, a deleted row, a new row and an invalid new row.
         dt.Rows(1)("MOWNERNAME") = "Smith"
-        dt.Rows.Add(3, 503, "0003", "003", "Brown")
+        dt.Rows(3).Delete()
+        dt.Rows.Add(6, 506, "0006", "006", "Brown")
+        dt.Rows.Add(7, 507, "0007", "007", "Gray").SetColumnError("MOWNERNAME", "no such owner")
         Dim oTracker As New ImportTracker()
 
         oTracker.Evaluate(dt)
@@ -146,26 +155,27 @@ Public Class ReportJobsTests
         Dim sLines() As String = Viewed(Sub() oFactory.Make("Import Results", New ReportParameters, oTracker.DataSet)).Split({vbCrLf, vbLf}, StringSplitOptions.None)
 
         Assert.Contains(sLines, Function(s) s.StartsWith("2" & vbTab & "2< Changed Records >" & vbTab & "MOWNERNAME") AndAlso s.Contains(vbTab & "Smith" & vbTab))
-        Assert.Contains(sLines, Function(s) s.StartsWith("3" & vbTab & "1< New >"))
-        Assert.Contains(sLines, Function(s) s.StartsWith("9999994" & vbTab & "9< Counts >" & vbTab & "Total Valid Records") AndAlso s.Contains(vbTab & "3" & vbTab))
+        Assert.Contains(sLines, Function(s) s.StartsWith("6" & vbTab & "1< New >"))
+        Assert.Contains(sLines, Function(s) s.StartsWith("7" & vbTab & "3< Invalid Records >" & vbTab & "MOWNERNAME"))
+        Assert.Contains(sLines, Function(s) s.StartsWith("9999994" & vbTab & "9< Counts >" & vbTab & "Total Valid Records") AndAlso s.EndsWith(vbTab & "5" & vbTab))
+        Assert.Contains(sLines, Function(s) s.StartsWith("9999995" & vbTab & "9< Counts >" & vbTab & "Total Invalid Records") AndAlso s.EndsWith(vbTab & "1" & vbTab))
         Assert.Contains(sLines, Function(s) s.Contains(vbTab & "Records per Second" & vbTab))
     End Sub
 
     <Fact>
-    Public Sub RP6_Simulation_FillsTheLayoutsTables_AndWritesSimXml()
-        File.WriteAllText(Path.Combine(moDb.ReportDir, "Simulated.rpt"),
-            "<Report><Table Name=""OWNER""><Field Name=""MNAME"" Type=""StringField""/><Field Name=""MFLAG"" Type=""Int8sField""/><Field Name=""MAMOUNT"" Type=""CurrencyField""/></Table></Report>")
-        Dim oFactory As New ReportFactory(DbFixture.CONNECT, moDb.ReportDir, DbFixture.CONNECT, "tester")
-        oFactory.Simulation = True
-        Dim dr As DataRow = DbFixture.CatalogRow("Simulated", "N", DBNull.Value, "Simulated.rpt")
+    Public Sub RP6_CatalogReportOfTypeN_IsSimulatedFromItsLayoutsFields_AndWritesSimXml()
+        Const NAME As String = "Simulated Delinquent Tax Listing"
+        Dim oFactory As New ReportFactory(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
+        ' As the example does: simulation on when the report is of type N.
+        oFactory.Simulation = oFactory.getCatalog().Select("REPORTNAME = '" & NAME & "' AND SQLCOMMANDTYPE = 'N'").Length > 0
         Dim sText As String = Nothing
 
-        InDirectory(moDb.ReportDir, Sub() sText = Viewed(Sub() oFactory.Make(dr)))
+        InDirectory(moDb.ReportDir, Sub() sText = Viewed(Sub() oFactory.Make(NAME)))
 
-        Assert.Contains("str1MNAME" & vbTab & "-118" & vbTab & "38.58", sText)
+        Assert.Contains("MBATCHID" & vbTab & "MPROPERTYID" & vbTab & "MTAXYEAR" & vbTab & "MBALANCE_DUE" & vbLf & "38.58" & vbTab, sText.Replace(vbCr, ""))
         Dim ds As New DataSet
-        ds.ReadXml(Path.Combine(moDb.ReportDir, "Simulated.rpt_SIM.xml"))
-        Assert.Equal(CSByte(-118), ds.Tables("OWNER").Rows(0)("MFLAG"))
+        ds.ReadXml(Path.Combine(moDb.ReportDir, "DelinquentTaxListing.rpt_SIM.xml"))
+        Assert.Equal(38.58D, ds.Tables("Table").Rows(0)("MBALANCE_DUE"))
     End Sub
 
     <Fact>
