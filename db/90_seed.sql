@@ -51,3 +51,28 @@ INSERT INTO T_SiteAddress (msite_addressid, mpropertyid, mbegtaxyear, mendtaxyea
     maddrseq, mstreetnumber, mstreetname, mcity, mstrtzip1, muserid, mchangetimestamp)
   VALUES (1, 1, 200000000, 999999999, 'A', '2000-01-01', '9999-12-31',
     1, '100', 'MAIN', 'BALTIMORE', '21201', 'setup', '2000-01-01');
+
+-- System types: two codes of each category the report controls of 012 fill their lists from
+-- (and BR's SysType reads by category), active for all tax years: property types (90; 800 real,
+-- 801 personal, as basBr numbers them, with the bill-type letter of MVPparamTaxRateSetup's filter),
+-- bill types (9930; 15600 and 15603 as TaxBillCalculator names them), funds (9000; 9101 state and
+-- 9102 city as TaxBillCalculator splits them), street directions (40), street suffixes (140),
+-- transaction types (170, with the number MVPparamTransactionHistory lists by), land use groups
+-- (1860), state exempt codes (3300), owner occupancy (3500), personal property status (9400) and
+-- adjustment types (9970).
+INSERT INTO T_SysType (msysTypeId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mtypeCode, mdescr, mrequired,
+    mdisplayOrder, msystypevalue1, muserId, meffStatus, mchangeTimeStamp, msysTypeCategoryId)
+  SELECT id, 200000000, 999999999, '2000-01-01', '9999-12-31', code, descr, 0, n, value1, 'setup', 'A', '2000-01-01', category
+    FROM (VALUES
+      (90, 800, 'RP', 'Real Property', 'R', 1), (90, 801, 'PP', 'Personal', 'P', 2),
+      (9930, 15600, 'RPTL', 'Real Property Tax Levy', 'R', 1), (9930, 15603, 'PPTL', 'Personal Property Tax Levy', 'P', 2),
+      (9000, 9101, 'STATE', 'State Tax', NULL, 1), (9000, 9102, 'CITY', 'City Tax', NULL, 2),
+      (40, 4001, 'N', 'North', NULL, 1), (40, 4002, 'S', 'South', NULL, 2),
+      (140, 14001, 'ST', 'Street', NULL, 1), (140, 14002, 'AVE', 'Avenue', NULL, 2),
+      (170, 17001, 'PAY', 'Payment', '1', 1), (170, 17002, 'REV', 'Reversal', '2', 2),
+      (1860, 186001, 'R', 'Residential', NULL, 1), (1860, 186002, 'C', 'Commercial', NULL, 2),
+      (3300, 330001, 'F', 'Federal Government', NULL, 1), (3300, 330002, 'S', 'State Government', NULL, 2),
+      (3500, 350001, 'H', 'Owner Occupied', NULL, 1), (3500, 350002, 'N', 'Not Owner Occupied', NULL, 2),
+      (9400, 940001, 'A', 'Active', NULL, 1), (9400, 940002, 'C', 'Closed', NULL, 2),
+      (9970, 997001, 'ASMT', 'Assessment Change', NULL, 1), (9970, 997002, 'CRED', 'Credit Change', NULL, 2)
+    ) AS t (category, id, code, descr, value1, n);
