@@ -35,14 +35,14 @@ INSERT INTO T_CalendarComponent VALUES (1, (SELECT min(mcalendarId) FROM T_Calen
   date_trunc('year', CURRENT_DATE) + interval '1 year' - interval '1 second',
   '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 
--- Real property 0100001, all tax years.
+-- Real property 0100001 in ward 01 (its number's first two digits), all tax years.
 INSERT INTO T_DeededOwner (mdeededownerid, mname, meffstatus, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, muserid, mchangetimestamp)
   VALUES (1, 'JONES MARY', 'A', 200000000, 999999999, '2000-01-01', '9999-12-31', 'setup', '2000-01-01');
 INSERT INTO T_Property (mpropertyid, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, mpropertytype, mpropertynumber,
     mmapnumber, mpoliticaltownship, muserid, meffstatus, mchangetimestamp, mdeededownerid, mpropertyclass,
-    mbusinesstypecode, mgroundrentflag, mgroundrentamount, mdelflag)
+    mbusinesstypecode, mgroundrentflag, mgroundrentamount, mdelflag, mpropertynum1)
   VALUES (1, 200000000, 999999999, '2000-01-01', '9999-12-31', 800, '0100001',
-    'M1', 0, 'setup', 'A', '2000-01-01', 1, 1, 0, 'N', '0', 'N');
+    'M1', 0, 'setup', 'A', '2000-01-01', 1, 1, 0, 'N', '0', 'N', '01');
 INSERT INTO T_Description (mdescriptionid, mpropertyid, mbegtaxyear, mendtaxyear, meffstatus, mbegeffdate, mendeffdate,
     mlegaldescription, mlocstrno, mlocstrname, mloccity, mloczipcode, muserid, mchangetimestamp)
   VALUES (1, 1, 200000000, 999999999, 'A', '2000-01-01', '9999-12-31',
