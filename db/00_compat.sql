@@ -43,3 +43,14 @@ CREATE OR REPLACE FUNCTION public.ucase(str text)
 RETURNS text LANGUAGE sql IMMUTABLE AS $$
     SELECT upper(str);
 $$;
+
+-- ||: Oracle's concatenation passes over a NULL (Oracle reads '' as NULL, and the stand-in binds ''
+-- as NULL), so only NULL || NULL is NULL; PostgreSQL's text || text yields NULL for either (the
+-- report catalog's "LIKE :pWard || '%'", where an empty ward stands for all wards). The
+-- database's search_path puts public before pg_catalog, so this operator takes text || text.
+CREATE OR REPLACE FUNCTION public.oracle_concat(a text, b text)
+RETURNS text LANGUAGE sql IMMUTABLE AS $$
+    SELECT CASE WHEN a IS NULL AND b IS NULL THEN NULL
+                ELSE pg_catalog.textcat(coalesce(a, ''), coalesce(b, '')) END;
+$$;
+CREATE OPERATOR public.|| (FUNCTION = public.oracle_concat, LEFTARG = text, RIGHTARG = text);
