@@ -767,24 +767,29 @@ Public Class ReportParameters
         Formula
         RefObject
         Internal
-        ' The kinds the parameter controls and StatusProcessor name; none of them reaches a formula.
-        [String] = Database
-        System = Database
-        Report = Database
-        CrystalReportParameter = Database
-        user = Database
-        StringType = Database
-        ReportHeading = Database
-        [CStr] = Database
-        String_Type = Database
-        PromptOnly = Database
-        Expression = Database
-        Text = Database
-        SingleValue = Database
-        Misc = Database
-        CriteriaOnly = Database
-        Header = Database
-        Generic = Database
+        ' The kinds the parameter controls name all tag text the report shows: the heading and
+        ' criteria lines (Criteria, PayableTaxYear), letter text and the sort or layout choices of
+        ' its formulas. They reach the report as formula values; a catalog parameter of the same
+        ' name still takes its value, as every key's does. What only the SQL or the procedure
+        ' takes is set without a kind (Database).
+        [String] = Formula
+        System = Formula
+        Report = Formula
+        CrystalReportParameter = Formula
+        user = Formula
+        StringType = Formula
+        ReportHeading = Formula
+        [CStr] = Formula
+        String_Type = Formula
+        PromptOnly = Formula
+        Expression = Formula
+        Text = Formula
+        SingleValue = Formula
+        Misc = Formula
+        CriteriaOnly = Formula
+        Header = Formula
+        Generic = Formula
+        ' StatusProcessor's count of the properties its selection procedure chose: data.
         CoreDataType = Database
     End Enum
     Private slType As SortedList
