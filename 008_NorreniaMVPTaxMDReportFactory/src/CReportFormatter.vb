@@ -512,8 +512,9 @@ Public Class ReportFactory
         ' the same day, get the same file name.
         Const FORMAT As String = "yyyyMMdd_hhmmss"
         ' The report name is joined straight to the timestamp with no separator, giving
-        ' REPORTNAME, then yyyyMMdd_hhmmss, then the extension.
-        Dim fileName As String = Combine(path, report & DateTime.Now.ToString(FORMAT) & extension)
+        ' REPORTNAME, then yyyyMMdd_hhmmss, then the extension; a character a file name cannot hold
+        ' (the "/" of "Res/Comm ...") becomes "-".
+        Dim fileName As String = Combine(path, String.Join("-", report.Split(GetInvalidFileNameChars())) & DateTime.Now.ToString(FORMAT) & extension)
         Return fileName
     End Function
 
