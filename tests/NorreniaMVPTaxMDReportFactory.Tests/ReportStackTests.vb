@@ -84,7 +84,7 @@ Public Class ReportStackTests
         Assert.Equal("Smith", sLines(Array.IndexOf(sLines, "Table OWNER") + 2))
         Assert.Contains("Formula Title = ""Bills 2024""", sLines)
         Assert.Contains("Formula UserName = ""tester""", sLines)
-        Assert.Contains("Formula Criteria = ", sLines)
+        Assert.Contains("Formula Criteria = ""Ward 3""", sLines)
         Assert.DoesNotContain(sLines, Function(s) s.StartsWith("Formula pTaxYear"))
     End Sub
 End Class

@@ -12,10 +12,12 @@ Imports Xunit
 ''' <summary>
 ''' A report session on its own UI thread, within a time limit, with the catalog's reports folder.
 ''' A timer there turns the viewer's report to landscape and closes it (keeping the text of the
-''' document it shows), and closes any message box, so modal windows do not hold the test.
+''' document it shows), and closes any message box, so modal windows do not hold the test. Errors
+''' keeps the message of each error WinForms caught in an event handler.
 ''' </summary>
 Public Class UiSession
     Public ReadOnly Viewed As New List(Of String)
+    Public ReadOnly Errors As New List(Of String)
     Public Factory As ReportFactory
     Private ReadOnly mStart As DateTime = DateTime.Now.AddSeconds(-1)
 
@@ -49,7 +51,7 @@ Public Class UiSession
 
     ''' <summary>The text of the PDF the factory saved for the report in RESULTFILEPATH since the session began, or Nothing.</summary>
     Public Function Saved(ByVal reportName As String) As String
-        Dim f As FileInfo = New DirectoryInfo("/tmp").GetFiles(reportName & "*.PDF").Where(Function(x) x.LastWriteTime >= mStart).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
+        Dim f As FileInfo = New DirectoryInfo("/tmp").GetFiles(reportName.Replace("/", "-") & "*.PDF").Where(Function(x) x.LastWriteTime >= mStart).OrderBy(Function(x) x.LastWriteTime).LastOrDefault()
         Return If(f Is Nothing, Nothing, File.ReadAllText(f.FullName))
     End Function
 
@@ -59,12 +61,15 @@ Public Class UiSession
                                 Dim closer As New System.Windows.Forms.Timer With {.Interval = 100}
                                 AddHandler closer.Tick, AddressOf CloseModal
                                 closer.Start()
+                                Dim onError As New ThreadExceptionEventHandler(Sub(o, e) Errors.Add(e.Exception.Message))
+                                AddHandler Application.ThreadException, onError
                                 Try
                                     Factory = New ReportFactory(DbFixture.CONNECT, ReportsDir(), DbFixture.CONNECT, "tester")
                                     body(Me)
                                 Catch ex As Exception
                                     err = ex
                                 Finally
+                                    RemoveHandler Application.ThreadException, onError
                                     closer.Stop()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToArray()
                                         f.Dispose()
@@ -125,22 +130,26 @@ Public Class RunReportTests
         Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Viewed.Single())
         Assert.StartsWith("Report repSummaryOfAssessments  (Landscape)", ui.Viewed.Single())
         Assert.Contains("Formula UserName = ""tester""", ui.Viewed.Single())
+        Assert.Contains("Formula Criteria = ""Tax Year = " & UiSession.TaxYear & """", ui.Viewed.Single())
         Assert.Contains("R52" & vbTab & "1" & vbTab & "1500", ui.Saved("Summary Of Assessments"))
         Assert.Contains("W52", File.ReadAllText(Directory.GetFiles(sPrintDir).Single()))
         Assert.Contains("W52", ui.Saved("Street Name List"))
     End Sub
 
     ''' <summary>
-    ''' Every control of the catalog opens in the parameter form and fills its lists; OK then makes
-    ''' the report from what it hands the factory. Controls that return nothing keep the form open,
-    ''' as do those whose choice is missing here; the SQL list hands its SQL, which is empty.
+    ''' Every control of the catalog opens in the parameter form and fills its lists, with no error;
+    ''' OK then makes the report from what it hands the factory, viewed and saved as a PDF
+    ''' (All Wards takes every ward). Controls that return nothing keep the form open, as do those
+    ''' whose choice is missing here; the SQL list hands its SQL, which is empty.
     ''' </summary>
     <Fact>
     Public Sub EveryCatalogControl_OpensFromItsRow_AndItsOkHandsTheFactoryItsChoices()
         Dim keepOpen() As String = {"MVPChooseSQLSet", "MVPChooseTaxYears", "MVPPrintingOptions", "MVPStartEndDate", "MVPAuditVerification", "MVPSpecialAssessment", "MVPparam10DayNotice"}
         Dim failures As New List(Of String)
         UiSession.Execute("INSERT INTO T_LENDER (mlenderid, mname, mlendercode, meffstatus) VALUES (95201, 'Lender 52', 'L52', 'A')",
-                          "INSERT INTO T_REPORTTAXSETDETAILS (mtaxyear, mfundid, mfundtype, mlongname) VALUES (" & UiSession.TaxYear & ", 9201, 400, 'Credit 52')")
+                          "INSERT INTO T_REPORTTAXSETDETAILS (mtaxyear, mfundid, mfundtype, mlongname) VALUES (" & UiSession.TaxYear & ", 9201, 400, 'Credit 52')",
+                          "INSERT INTO T_SDAT_REAL_TAXVALUES (mpropertyid, mtaxyear, mgroup, mcurr_taxbase, meffstatus) VALUES (95202, " & UiSession.TaxYear & ", 'R52', 1500, 'A')",
+                          "INSERT INTO T_PROPERTY (mpropertyid, mbegeffdate, mpropertynumber, mpropertynum1) VALUES (95202, LOCALTIMESTAMP, '52-000002', '52')")
         Dim ui As New UiSession
         Try
             ui.Run(Sub(s)
@@ -150,6 +159,7 @@ Public Class RunReportTests
                            Dim sName As String = dr("REPORTNAME").ToString
                            Dim sControl As String = dr("FORMCLASSNAME").ToString
                            s.Viewed.Clear()
+                           s.Errors.Clear()
                            Dim frm As frmReportParameters = Nothing
                            Try
                                s.Factory.Make(dr)
@@ -157,9 +167,11 @@ Public Class RunReportTests
                                If Not String.Equals(frm.myControl.GetType().Name, sControl, StringComparison.OrdinalIgnoreCase) Then failures.Add(sName & ": hosts " & frm.myControl.GetType().Name)
                                If sControl = "MVPInterfaceTest" Then UiSession.Child(frm, "tbICID").Text = "1"
                                UiSession.Press(frm)
-                               Dim bMade As Boolean = s.Viewed.Count > 0 OrElse s.Saved(sName) IsNot Nothing
+                               Dim bMade As Boolean = s.Viewed.Count > 0 AndAlso s.Saved(sName) IsNot Nothing
                                Dim bOpen As Boolean = Not frm.IsDisposed AndAlso frm.Visible
                                If bOpen <> keepOpen.Contains(sControl) OrElse bMade = bOpen Then failures.Add(sName & ": report made " & bMade & ", form open " & bOpen)
+                               If s.Errors.Count > 0 Then failures.Add(sName & ": " & String.Join(", ", s.Errors))
+                               If sName = "Adjusted Tax Base" AndAlso Not s.Viewed.Single().Contains("52-000002") Then failures.Add(sName & ": All Wards leaves out ward 52")
                            Catch ex As Exception
                                If Not (sControl = "MVPSQLListbox" AndAlso ex.Message.StartsWith("DataRepository.getDataset(  )")) Then failures.Add(sName & ": " & ex.Message)
                            Finally
@@ -168,7 +180,8 @@ Public Class RunReportTests
                        Next
                    End Sub)
         Finally
-            UiSession.Execute("DELETE FROM T_LENDER WHERE mlenderid = 95201", "DELETE FROM T_REPORTTAXSETDETAILS WHERE mfundid = 9201")
+            UiSession.Execute("DELETE FROM T_LENDER WHERE mlenderid = 95201", "DELETE FROM T_REPORTTAXSETDETAILS WHERE mfundid = 9201",
+                              "DELETE FROM T_SDAT_REAL_TAXVALUES WHERE mpropertyid = 95202", "DELETE FROM T_PROPERTY WHERE mpropertyid = 95202")
         End Try
         Assert.True(failures.Count = 0, String.Join(Environment.NewLine, failures))
     End Sub
