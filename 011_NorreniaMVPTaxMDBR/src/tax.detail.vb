@@ -23,6 +23,8 @@ Public Class TaxDetail
         msOBJECTNAME = "TaxDetail"
         msEffectiveDating = "Date"
 
+        InitializeProperty("begTaxYear", 0, "mbegTaxYear")
+        InitializeProperty("endTaxYear", 0, "mendTaxYear")
         InitializeProperty("id", 0, "mtaxDetailId")
         InitializeProperty("taxYear", 0, "mtaxYear")
         InitializeProperty("TAXBILLNO", 0, "MTAXBILLNO")

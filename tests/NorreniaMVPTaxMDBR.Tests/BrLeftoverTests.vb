@@ -45,11 +45,10 @@ Public Class BrLeftoverTests
         oLink.partyType = 680
         oProp.colPartyProperty.Add(oLink)
         Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
-        Dim oConnection As New OracleConnection(ConfigurationManager.ConnectionStrings("Prod").ConnectionString)
-        oConnection.Open()
-        BrJobsFixture.exec(oConnection, "INSERT INTO T_TaxDetail (mtaxDetailId, mpropertyId, mtaxSetId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, meffStatus) " &
-                           "VALUES (:id, :prop, 910001, 200000000, 999999999, :beg, :end, 'A')", "id", oRandom.Next(), "prop", oProp.propertyId, "beg", #1/1/2000#, "end", #12/31/9999#)
-        oConnection.Close()
+        Dim oDetail As New TaxDetail
+        oDetail.propertyId = oProp.propertyId
+        oDetail.taxSetId = 910001
+        Assert.True(oDetail.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Return oProp
     End Function
 
