@@ -324,7 +324,11 @@ CREATE TABLE T_DEEDEDOWNER (
   mbegeffdate timestamp,
   mendeffdate timestamp,
   muserid varchar,
-  mchangetimestamp timestamp
+  mchangetimestamp timestamp,
+  mdeededdate timestamp,
+  mliber varchar,
+  mpage varchar,
+  minitials varchar
 );
 
 CREATE TABLE T_DELACTCHARGESMAINT (

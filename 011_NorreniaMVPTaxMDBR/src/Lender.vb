@@ -82,10 +82,10 @@ Public Class Lender
 
     Public Property lenderid() As Integer
         Get
-            lenderid = CInt(mcolLenderInfo.item("id"))
+            lenderid = CInt(mColProperties.item("id"))
         End Get
         Set(ByVal Value As Integer)
-            If mcolLenderInfo.item("id") <> Value Then
+            If mColProperties.item("id") <> Value Then
                 HasChanged = True
                 mColProperties.item("id") = Value
             End If

@@ -145,6 +145,19 @@ Public Class BrJobsTests
         Assert.Equal(oParty.partyId, oReadLink.theParty.partyId)
         Assert.Equal(sName, oReadLink.theParty.name)
         Assert.Equal("BALTIMORE", oReadLink.theParty.city)
+
+        ' The deeded owner is found by the property's number; a lender is saved and found by name.
+        Dim iEffTaxYear As Integer
+        Assert.True((New MVPCalendar).effTaxYearByTaxYear(TAXYEAR, iEffTaxYear, lErrNo, sErrDescr), sErrDescr)
+        Dim oOwner As New DeededOwner
+        Assert.True(oOwner.getInfoByPropertyNumber(oProp.propertyNumber, iEffTaxYear, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sName, oOwner.name)
+        Dim oLender As New Lender
+        oLender.lendername = sName & " BANK"
+        Assert.True(oLender.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim dtLender As DataTable = Nothing
+        Assert.True(oLender.getLenderInfoByLenderId(Now, New Collection, dtLender, lErrNo, sErrDescr, sName), sErrDescr)
+        Assert.Equal(oLender.lenderid, CInt(Assert.Single(dtLender.Rows)("MLENDERID")))
     End Sub
 
     <Fact>
