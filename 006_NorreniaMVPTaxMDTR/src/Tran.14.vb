@@ -355,7 +355,7 @@ Partial Public Class Tran
         Dim sSQL As String
 
         sSQL = " Select mtransferToMOID, mentryMethod, mpercOfOwnership, mnumerator, mdenominator, mprimaryOwner"
-        sSQL = sSQL & ", mdisplayOrder, mpartyID, mdeededOwnerID,muserid, mchangetimestamp,mtransfertoID "
+        sSQL = sSQL & ", mdisplayOrder, mpartyID, mdeededOwnerID,muserid, mchangetimestamp,mtransfertoID, mmultipleOwnerId "
         sSQL = sSQL & " From T_TransferToMultOwner"
         sSQL = sSQL & " Where mtransfertoID=" & lTransferToID
 

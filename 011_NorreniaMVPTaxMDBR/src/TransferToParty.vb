@@ -213,6 +213,7 @@ hError:
         ' The whole attribute collection is inserted, so the parent transfer id must be set before
         ' the insert.
         Me("mtransfertoid") = mtheTransferTo.transferToId
+        Me("mpartyId") = mtheParty.partyId
         Do
             ' Random.Next returns a value from 0 up to but not including Int32.MaxValue. A new
             ' value is drawn until the count query finds no row of this class already using it.

@@ -199,13 +199,33 @@ Public Class BrJobsTests
         oTo.propertyNumber = oProp.propertyNumber
         oTo.name = "BUYER BETTY"
         Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        ' The buyers: two owners of a half each, the first also linked as the buyer party.
+        Dim oBuyer As Party = Nothing
+        For Each sBuyer As String In New String() {"BUYER BETTY", "BUYER BILL"}
+            Dim oShare As New TransferToMultOwner
+            oShare.theTransferTo = oTo
+            oShare.theParty = newParty(sBuyer)
+            oShare.theDeededOwner = oProp.theDeededOwner
+            oShare("mpercOfOwnership") = 50
+            Assert.True(oShare.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+            If oBuyer Is Nothing Then oBuyer = oShare.theParty
+        Next
+        Dim oLink As New TransferToParty
+        oLink.theTransferTo = oTo
+        oLink.theParty = oBuyer
+        Assert.True(oLink.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
 
-        Dim oRead As New TransferHistory
-        Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
-        Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
-        Assert.Equal(1600D, oReadTransfer.conveyanceFee)
-        Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
-        Assert.Equal("BUYER BETTY", CType(oReadTransfer.theTransferTo(1), TransferTo).name)
+        RunWithin(Sub()
+                      Dim oRead As New TransferHistory
+                      Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
+                      Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
+                      Assert.Equal(1600D, oReadTransfer.conveyanceFee)
+                      Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
+                      Dim oReadTo As TransferTo = CType(oReadTransfer.theTransferTo(1), TransferTo)
+                      Assert.Equal("BUYER BETTY", oReadTo.name)
+                      Assert.Equal(2, oReadTo.theTransferToMultOwner.Count)
+                      Assert.Equal(oBuyer.partyId, CType(oReadTo.theTransferToParty(1), TransferToParty).theParty.partyId)
+                  End Sub)
     End Sub
 
     <Fact>
