@@ -92,6 +92,7 @@ INSERT INTO T_ClassTableMap (mClassName, mTableName, mIdColumnName) VALUES
   ('SDat_Real_ARValues', 'T_SDat_Real_ARValues', 'msdatrealarvaluesid'),
   ('SDat_Real_Inquiry', 'T_SDat_Real_Inquiry', 'msdatrealinquiryid'),
   ('SDat_Real_TaxValues', 'T_SDat_Real_TaxValues', 'msdatrealtaxvaluesid'),
+  ('SearchCriteria', 'T_SearchCriteria', 'msearchCriteriaId'),
   ('SiteAddress', 'T_SiteAddress', 'msite_addressId'),
   ('SpecialAssessment', 'T_SpecialAssessment', 'mSpecialAssessmentId'),
   ('SQLWhereUsed', 'T_SQLWhereUsed', 'mSQLWhereUsedId'),

@@ -51,3 +51,22 @@ INSERT INTO T_SiteAddress (msite_addressid, mpropertyid, mbegtaxyear, mendtaxyea
     maddrseq, mstreetnumber, mstreetname, mcity, mstrtzip1, muserid, mchangetimestamp)
   VALUES (1, 1, 200000000, 999999999, 'A', '2000-01-01', '9999-12-31',
     1, '100', 'MAIN', 'BALTIMORE', '21201', 'setup', '2000-01-01');
+
+-- BR's searches and transfers (011): one search criterion for each search type the searches read
+-- (T_SearchCriteria.msearchType: 0 property, 1 deeded owner, 2 party, 3 remittance, 4 transfer;
+-- type "s" is text), and the transfer parameters of all tax years with two conveyance fee bands:
+-- 0.5% up to 100,000.00, then 1% plus 100.00.
+INSERT INTO T_SearchCriteria (msearchcriteriaid, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, msearchtype,
+    mcriteriatable, mcriterianame, mcriteriadescription, mcriteriatype, mcriterialength, muserid, meffstatus, mchangetimestamp) VALUES
+  (1, 200000000, 999999999, '2000-01-01', '9999-12-31', 0, 'T_Property', 'mpropertyNumber', 'Property Number', 's', 20, 'setup', 'A', '2000-01-01'),
+  (2, 200000000, 999999999, '2000-01-01', '9999-12-31', 1, 'T_DeededOwner', 'mname', 'Deeded Owner', 's', 60, 'setup', 'A', '2000-01-01'),
+  (3, 200000000, 999999999, '2000-01-01', '9999-12-31', 2, 'T_Party', 'mname', 'Party Name', 's', 60, 'setup', 'A', '2000-01-01'),
+  (4, 200000000, 999999999, '2000-01-01', '9999-12-31', 3, 'T_Remittance', 'mpropertyNumber', 'Property Number', 's', 20, 'setup', 'A', '2000-01-01'),
+  (5, 200000000, 999999999, '2000-01-01', '9999-12-31', 4, 'T_TransferHistory', 'minstrumentNumber', 'Instrument Number', 's', 20, 'setup', 'A', '2000-01-01');
+INSERT INTO T_TransferParameter (mTransParamID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mAutoConveyNo, mautoDeedNo,
+    mAllowMailAddrChg, mautoInstNo, mtransferFee, mallowMultOwnTxfr, mallowTrfOnPending, muserId, meffStatus, mchangeTimeStamp, museCashiering)
+  VALUES (1, 200000000, 999999999, '2000-01-01', '9999-12-31', 0, 0, 0, 0, 5, 1, 1, 'setup', 'A', '2000-01-01', 0);
+INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent,
+    mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES
+  (1, 200000000, 999999999, '2000-01-01', '9999-12-31', 0, 100000, 0.5, 0, 1, 'setup', 'A', '2000-01-01'),
+  (2, 200000000, 999999999, '2000-01-01', '9999-12-31', 100000.01, 999999999, 1, 100, 1, 'setup', 'A', '2000-01-01');

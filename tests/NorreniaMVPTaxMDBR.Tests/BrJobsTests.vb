@@ -29,25 +29,6 @@ Public Class BrJobsFixture
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
         exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
-        ' The transfer parameters of the year with two conveyance fee bands: 0.5% up to 100,000.00,
-        ' then 1% plus 100.00.
-        For Each sTable As String In New String() {"T_TransferParameter", "T_ConveyanceFee", "T_PermissiveFee"}
-            exec(oConnection, "DELETE FROM " & sTable & " WHERE mTransParamID = 910001")
-        Next
-        exec(oConnection, "INSERT INTO T_TransferParameter (mTransParamID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mAutoConveyNo, mautoDeedNo, " &
-             "mAllowMailAddrChg, mautoInstNo, mtransferFee, mallowMultOwnTxfr, mallowTrfOnPending, muserId, meffStatus, mchangeTimeStamp, museCashiering) " &
-             "VALUES (910001, 200000000, 999999999, :beg, :end, 0, 0, 0, 0, 5, 1, 1, 'setup', 'A', :beg, 0)", "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
-             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910001, 200000000, 999999999, :beg, :end, 0, 100000, 0.5, 0, 910001, 'setup', 'A', :beg)",
-             "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
-             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910002, 200000000, 999999999, :beg, :end, 100000.01, 999999999, 1, 100, 910001, 'setup', 'A', :beg)",
-             "beg", #1/1/2000#, "end", #12/31/9999#)
-        ' The party search's criterion: the party name, a text ("s") field.
-        exec(oConnection, "DELETE FROM T_SearchCriteria WHERE msearchCriteriaId = 910001")
-        exec(oConnection, "INSERT INTO T_SearchCriteria (msearchCriteriaId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, msearchType, mcriteriaTable, " &
-             "mcriteriaName, mcriteriaDescription, mcriteriaType, mcriteriaLength, muserId, meffStatus, mchangeTimeStamp) " &
-             "VALUES (910001, 200000000, 999999999, :beg, :end, 2, 'T_Party', 'mname', 'Party Name', 's', 60, 'setup', 'A', :beg)", "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
     End Sub
 
@@ -235,22 +216,25 @@ Public Class BrJobsTests
             newParty(sPrefix & sName)
         Next
 
-        Dim oSearch As New SearchParty
-        Dim sCriteria(3, 0) As String
-        sCriteria(0, 0) = "T_Party"
-        sCriteria(1, 0) = "mname"
-        sCriteria(3, 0) = sPrefix & "*"
-        Dim sDisplay(,) As String = Nothing
-        Dim colResults As Collection = Nothing
-        Dim bMore As Boolean
-        Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
-        Assert.Equal(2, colResults.Count)
-        Assert.True(bMore)
+        ' On the seeded party criterion (the party name).
+        RunWithin(Sub()
+                      Dim oSearch As New SearchParty
+                      Dim sCriteria(3, 0) As String
+                      sCriteria(0, 0) = "T_Party"
+                      sCriteria(1, 0) = "mname"
+                      sCriteria(3, 0) = sPrefix & "*"
+                      Dim sDisplay(,) As String = Nothing
+                      Dim colResults As Collection = Nothing
+                      Dim bMore As Boolean
+                      Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(2, colResults.Count)
+                      Assert.True(bMore)
 
-        Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
-        Assert.Equal(3, colResults.Count)
-        Assert.False(bMore)
-        Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+                      Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(3, colResults.Count)
+                      Assert.False(bMore)
+                      Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+                  End Sub)
     End Sub
 
     <Fact>
