@@ -77,11 +77,11 @@ Public Class ProductRate
         End Set
     End Property
 
-    Public Property Rate() As Integer
+    Public Property Rate() As Decimal
         Get
             Return mColProperties.Item("Rate")
         End Get
-        Set(ByVal Value As Integer)
+        Set(ByVal Value As Decimal)
             If mColProperties.Item("Rate") = Value Then
             Else
                 HasChanged = True
@@ -90,11 +90,11 @@ Public Class ProductRate
         End Set
     End Property
 
-    Public Property Override() As Integer
+    Public Property Override() As Decimal
         Get
             Return mColProperties.Item("Override")
         End Get
-        Set(ByVal Value As Integer)
+        Set(ByVal Value As Decimal)
             If mColProperties.Item("Override") = Value Then
             Else
                 HasChanged = True
@@ -108,11 +108,11 @@ Public Class ProductRate
     ''' Total has its own setter and is stored as given. Nothing here computes it from Qty and
     ''' Rate.
     ''' </summary>
-    Public Property Total() As Integer
+    Public Property Total() As Decimal
         Get
             Return mColProperties.Item("Total")
         End Get
-        Set(ByVal Value As Integer)
+        Set(ByVal Value As Decimal)
             If mColProperties.Item("Total") = Value Then
             Else
                 HasChanged = True
@@ -121,11 +121,11 @@ Public Class ProductRate
         End Set
     End Property
 
-    Public Property OverrideTot() As Integer
+    Public Property OverrideTot() As Decimal
         Get
             Return mColProperties.Item("OverrideTot")
         End Get
-        Set(ByVal Value As Integer)
+        Set(ByVal Value As Decimal)
             If mColProperties.Item("OverrideTot") = Value Then
             Else
                 HasChanged = True

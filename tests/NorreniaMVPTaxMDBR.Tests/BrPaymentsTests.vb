@@ -160,6 +160,24 @@ Public Class BrPaymentsTests
                    Dim iFirst As Integer = (New DTCPayment).getReceiptNumber()
                    Assert.NotEqual(0, iFirst)
                    Assert.Equal(iFirst + 1, (New DTCPayment).getReceiptNumber())
+
+                   ' A misc product (a code of category 3700) sold as 3 x 12.50 reads back in cents.
+                   Dim oProduct As New SysType
+                   Assert.True(oProduct.storeInfo("MP", "Misc product", 3700, 0, 1, lErrNo, sErrDescr), sErrDescr)
+                   Assert.True(oProduct.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                   Dim oLine As New ProductRate
+                   oLine.ProductID = oProduct.sysTypeId
+                   oLine.Qty = 3
+                   oLine.Rate = 12.5D
+                   oLine.Total = 37.5D
+                   Assert.True(oLine.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                   Dim iEffTaxYear As Integer
+                   Assert.True((New MVPCalendar).effTaxYearByTaxYear(TAXYEAR, iEffTaxYear, lErrNo, sErrDescr), sErrDescr)
+                   Dim oReadLine As New ProductRate
+                   Dim dt As DataTable = Nothing
+                   Assert.True(oReadLine.getInfo(oProduct.sysTypeId, iEffTaxYear, dt, lErrNo, sErrDescr), sErrDescr)
+                   Assert.Equal(12.5D, oReadLine.Rate)
+                   Assert.Equal(37.5D, oReadLine.Total)
                End Sub)
     End Sub
 
