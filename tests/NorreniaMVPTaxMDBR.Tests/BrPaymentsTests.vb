@@ -252,6 +252,16 @@ Public Class BrPaymentsTests
                    Assert.Equal("Pay by phone", CType(colSetup(1), BillSetup).BoxText)
 
                    Assert.Equal(Right(CStr(TAXYEAR), 2) & "12340156702", (New TaxSet).getIVRReference(lProp, TAXYEAR, lErrNo, sErrDescr))
+
+                   ' The bill's calculation update keeps its processing and new construction dates.
+                   Dim oUpdate As New TaxUpdate
+                   oUpdate.PropertyID = lProp
+                   oUpdate.ProcessedDate = Today
+                   oUpdate.NewConstructionDate = New Date(TAXYEAR, 7, 1)
+                   Assert.True(oUpdate.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                   dt = oTranConnect.tran.getDataTable("TaxCalculation", "SELECT mprocessedDate, mdateNewConstruction FROM T_TaxCalculation WHERE mtaxCalculationId = " & oUpdate.TaxCalcID)
+                   Assert.Equal(Today, CDate(dt.Rows(0)("mprocessedDate")))
+                   Assert.Equal(New Date(TAXYEAR, 7, 1), CDate(dt.Rows(0)("mdateNewConstruction")))
                End Sub)
     End Sub
 
