@@ -515,19 +515,20 @@ CREATE TABLE T_DTCWORKFLOWXREF (
   mdtcworkflowstep numeric
 );
 
+-- Integer where Escrow's accessors take the loaded value as an Integer (EscrowID, ParcelCount).
 CREATE TABLE T_ESCROWBULK (
   mbegtaxyear numeric,
   mendtaxyear numeric,
   mname varchar,
   meffstatus varchar,
   mescrowbulkcd varchar,
-  mEscrowBulkID numeric,
+  mEscrowBulkID integer,
   mescrowBulkType varchar,
   mAddress1 varchar,
   mAddress2 varchar,
   mAddress3 varchar,
   mZipcode varchar,
-  mparcelcount numeric,
+  mparcelcount integer,
   mbegEffDate timestamp,
   mendEffDate timestamp,
   muserId varchar,

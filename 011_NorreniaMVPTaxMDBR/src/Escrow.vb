@@ -54,11 +54,11 @@ Public Class Escrow
 	
 	Public Property EscBulktype() As Char
 		Get 
-			EscBulktype = DirectCast(mColProperties.Item("EscBulktype"), Char)
+			EscBulktype = CChar(mColProperties.Item("EscBulktype"))
 		End Get
 		
 		Set(ByVal Value As Char)
-			If Value <> DirectCast(mColProperties.Item("EscBulktype"), Char) Then
+			If Value <> CChar(mColProperties.Item("EscBulktype")) Then
 				
 				HasChanged = True
 				

@@ -85,13 +85,13 @@ Public Class FundProfile
 	
 	Public Property FixedRate() As Char
 		Get 
-			FixedRate = DirectCast(mColProperties.Item("FixedRate"), Char)
+			FixedRate = CChar(mColProperties.Item("FixedRate"))
 		End Get
 		
 		Set(ByVal Value As Char)
 			' Unlike the Escrow setters, an equal value is not rewritten here; the store happens
 			' only inside the difference check.
-			If DirectCast(mColProperties.Item("FixedRate"), Char) <> Value Then
+			If CChar(mColProperties.Item("FixedRate")) <> Value Then
 				
 				HasChanged = True
 				

@@ -38,6 +38,7 @@ Public Class BaseTests
         oFund.RateFactor = 3
         oFund.Multiplier = 1
         oFund.JuryHierarchy = 1
+        oFund.FixedRate = "Y"c
         Assert.True(oFund.Persist(oTranConnect, 2024, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Dim lId As Integer = oFund.FundprofileId
         Assert.NotEqual(0, lId)
@@ -53,6 +54,7 @@ Public Class BaseTests
         Assert.Equal(lId, oNew.FundprofileId)
         Assert.Equal(202400001, oNew.BegTaxYear)
         Assert.Equal(2, oNew.Multiplier)
+        Assert.Equal("Y"c, oNew.FixedRate)
 
         Dim oOld As New FundProfile
         dt = Nothing

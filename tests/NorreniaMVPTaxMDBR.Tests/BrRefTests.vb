@@ -73,6 +73,17 @@ Public Class BrRefTests
                       Assert.True(oReadAbatement.getInfo(oProp.propertyNumber, effTaxYear(), dt, lErrNo, sErrDescr), sErrDescr)
                       Assert.Equal(1, dt.Rows.Count)
                       Assert.Equal(TAXYEAR, CInt(dt.Rows(0)("MYEARENROLLED")))
+
+                      ' An escrow's bulk type is a one-letter code, new and loaded; it reads back by its id.
+                      Dim oEscrow As New Escrow
+                      Assert.Equal(" "c, oEscrow.EscBulktype)
+                      oEscrow.EscBulktype = "B"c
+                      Assert.True(oEscrow.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim oReadEscrow As New Escrow
+                      dt = Nothing
+                      Assert.True(oReadEscrow.getInfo("T_EscrowBulk.mEscrowBulkID = " & oEscrow.EscrowID, effTaxYear(), dt, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal("B"c, oReadEscrow.EscBulktype)
+                      Assert.Equal(oEscrow.EscrowID, oReadEscrow.EscrowID)
                   End Sub)
     End Sub
 
