@@ -324,7 +324,11 @@ CREATE TABLE T_DEEDEDOWNER (
   mbegeffdate timestamp,
   mendeffdate timestamp,
   muserid varchar,
-  mchangetimestamp timestamp
+  mchangetimestamp timestamp,
+  mdeededdate timestamp,
+  mliber varchar,
+  mpage varchar,
+  minitials varchar
 );
 
 CREATE TABLE T_DELACTCHARGESMAINT (
@@ -511,19 +515,20 @@ CREATE TABLE T_DTCWORKFLOWXREF (
   mdtcworkflowstep numeric
 );
 
+-- Integer where Escrow's accessors take the loaded value as an Integer (EscrowID, ParcelCount).
 CREATE TABLE T_ESCROWBULK (
   mbegtaxyear numeric,
   mendtaxyear numeric,
   mname varchar,
   meffstatus varchar,
   mescrowbulkcd varchar,
-  mEscrowBulkID numeric,
+  mEscrowBulkID integer,
   mescrowBulkType varchar,
   mAddress1 varchar,
   mAddress2 varchar,
   mAddress3 varchar,
   mZipcode varchar,
-  mparcelcount numeric,
+  mparcelcount integer,
   mbegEffDate timestamp,
   mendEffDate timestamp,
   muserId varchar,
@@ -1601,8 +1606,8 @@ CREATE TABLE T_TAXCALCULATION (
   massessedLand numeric,
   massessedBldg numeric,
   mmonths numeric,
-  mprocessedDate numeric,
-  mdateNewConstruction numeric,
+  mprocessedDate timestamp,
+  mdateNewConstruction timestamp,
   mbegEffDate timestamp,
   mendEffDate timestamp,
   muserId varchar,

@@ -29,25 +29,6 @@ Public Class BrJobsFixture
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
         exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
-        ' The transfer parameters of the year with two conveyance fee bands: 0.5% up to 100,000.00,
-        ' then 1% plus 100.00.
-        For Each sTable As String In New String() {"T_TransferParameter", "T_ConveyanceFee", "T_PermissiveFee"}
-            exec(oConnection, "DELETE FROM " & sTable & " WHERE mTransParamID = 910001")
-        Next
-        exec(oConnection, "INSERT INTO T_TransferParameter (mTransParamID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mAutoConveyNo, mautoDeedNo, " &
-             "mAllowMailAddrChg, mautoInstNo, mtransferFee, mallowMultOwnTxfr, mallowTrfOnPending, muserId, meffStatus, mchangeTimeStamp, museCashiering) " &
-             "VALUES (910001, 200000000, 999999999, :beg, :end, 0, 0, 0, 0, 5, 1, 1, 'setup', 'A', :beg, 0)", "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
-             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910001, 200000000, 999999999, :beg, :end, 0, 100000, 0.5, 0, 910001, 'setup', 'A', :beg)",
-             "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_ConveyanceFee (mConveyanceFeeID, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, mminAmount, mmaxAmount, mpercent, " &
-             "mfixedAmount, mTransParamID, muserId, meffStatus, mchangeTimeStamp) VALUES (910002, 200000000, 999999999, :beg, :end, 100000.01, 999999999, 1, 100, 910001, 'setup', 'A', :beg)",
-             "beg", #1/1/2000#, "end", #12/31/9999#)
-        ' The party search's criterion: the party name, a text ("s") field.
-        exec(oConnection, "DELETE FROM T_SearchCriteria WHERE msearchCriteriaId = 910001")
-        exec(oConnection, "INSERT INTO T_SearchCriteria (msearchCriteriaId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, msearchType, mcriteriaTable, " &
-             "mcriteriaName, mcriteriaDescription, mcriteriaType, mcriteriaLength, muserId, meffStatus, mchangeTimeStamp) " &
-             "VALUES (910001, 200000000, 999999999, :beg, :end, 2, 'T_Party', 'mname', 'Party Name', 's', 60, 'setup', 'A', :beg)", "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
     End Sub
 
@@ -145,6 +126,19 @@ Public Class BrJobsTests
         Assert.Equal(oParty.partyId, oReadLink.theParty.partyId)
         Assert.Equal(sName, oReadLink.theParty.name)
         Assert.Equal("BALTIMORE", oReadLink.theParty.city)
+
+        ' The deeded owner is found by the property's number; a lender is saved and found by name.
+        Dim iEffTaxYear As Integer
+        Assert.True((New MVPCalendar).effTaxYearByTaxYear(TAXYEAR, iEffTaxYear, lErrNo, sErrDescr), sErrDescr)
+        Dim oOwner As New DeededOwner
+        Assert.True(oOwner.getInfoByPropertyNumber(oProp.propertyNumber, iEffTaxYear, Now, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal(sName, oOwner.name)
+        Dim oLender As New Lender
+        oLender.lendername = sName & " BANK"
+        Assert.True(oLender.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim dtLender As DataTable = Nothing
+        Assert.True(oLender.getLenderInfoByLenderId(Now, New Collection, dtLender, lErrNo, sErrDescr, sName), sErrDescr)
+        Assert.Equal(oLender.lenderid, CInt(Assert.Single(dtLender.Rows)("MLENDERID")))
     End Sub
 
     <Fact>
@@ -186,13 +180,33 @@ Public Class BrJobsTests
         oTo.propertyNumber = oProp.propertyNumber
         oTo.name = "BUYER BETTY"
         Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        ' The buyers: two owners of a half each, the first also linked as the buyer party.
+        Dim oBuyer As Party = Nothing
+        For Each sBuyer As String In New String() {"BUYER BETTY", "BUYER BILL"}
+            Dim oShare As New TransferToMultOwner
+            oShare.theTransferTo = oTo
+            oShare.theParty = newParty(sBuyer)
+            oShare.theDeededOwner = oProp.theDeededOwner
+            oShare("mpercOfOwnership") = 50
+            Assert.True(oShare.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+            If oBuyer Is Nothing Then oBuyer = oShare.theParty
+        Next
+        Dim oLink As New TransferToParty
+        oLink.theTransferTo = oTo
+        oLink.theParty = oBuyer
+        Assert.True(oLink.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
 
-        Dim oRead As New TransferHistory
-        Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
-        Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
-        Assert.Equal(1600D, oReadTransfer.conveyanceFee)
-        Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
-        Assert.Equal("BUYER BETTY", CType(oReadTransfer.theTransferTo(1), TransferTo).name)
+        RunWithin(Sub()
+                      Dim oRead As New TransferHistory
+                      Assert.True(oRead.getInfo(oTransfer.transferHistoryId, lErrNo, sErrDescr), sErrDescr)
+                      Dim oReadTransfer As TransferHistory = CType(oRead.colTransferHistory(1), TransferHistory)
+                      Assert.Equal(1600D, oReadTransfer.conveyanceFee)
+                      Assert.Equal(oProp.propertyNumber, CType(oReadTransfer.theTransferFrom(1), TransferFrom).propertyNumber)
+                      Dim oReadTo As TransferTo = CType(oReadTransfer.theTransferTo(1), TransferTo)
+                      Assert.Equal("BUYER BETTY", oReadTo.name)
+                      Assert.Equal(2, oReadTo.theTransferToMultOwner.Count)
+                      Assert.Equal(oBuyer.partyId, CType(oReadTo.theTransferToParty(1), TransferToParty).theParty.partyId)
+                  End Sub)
     End Sub
 
     <Fact>
@@ -202,22 +216,25 @@ Public Class BrJobsTests
             newParty(sPrefix & sName)
         Next
 
-        Dim oSearch As New SearchParty
-        Dim sCriteria(3, 0) As String
-        sCriteria(0, 0) = "T_Party"
-        sCriteria(1, 0) = "mname"
-        sCriteria(3, 0) = sPrefix & "*"
-        Dim sDisplay(,) As String = Nothing
-        Dim colResults As Collection = Nothing
-        Dim bMore As Boolean
-        Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
-        Assert.Equal(2, colResults.Count)
-        Assert.True(bMore)
+        ' On the seeded party criterion (the party name).
+        RunWithin(Sub()
+                      Dim oSearch As New SearchParty
+                      Dim sCriteria(3, 0) As String
+                      sCriteria(0, 0) = "T_Party"
+                      sCriteria(1, 0) = "mname"
+                      sCriteria(3, 0) = sPrefix & "*"
+                      Dim sDisplay(,) As String = Nothing
+                      Dim colResults As Collection = Nothing
+                      Dim bMore As Boolean
+                      Assert.True(oSearch.search(TAXYEAR, Now, sCriteria, 2, sDisplay, colResults, False, bMore, False, "", 0, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(2, colResults.Count)
+                      Assert.True(bMore)
 
-        Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
-        Assert.Equal(3, colResults.Count)
-        Assert.False(bMore)
-        Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+                      Assert.True(oSearch.nextSet(colResults, 2, bMore, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(3, colResults.Count)
+                      Assert.False(bMore)
+                      Assert.Equal(sPrefix & " ADAMS", CType(colResults(3), SearchParty).name) ' by name, descending
+                  End Sub)
     End Sub
 
     <Fact>
