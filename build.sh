@@ -14,8 +14,10 @@ fi
 export MONO_IOMAP=all
 bash db/start.sh --reset
 # The build and the tests share one X server, so every process they start has its DISPLAY;
-# test projects run one after another on the shared database.
-xvfb-run -a bash -c '
+# test projects run one after another on the shared database. -noreset: by default the server
+# resets when its last client leaves, and a test process that connects during that reset gets
+# "Could not open display".
+xvfb-run -a -s "-screen 0 1280x1024x24 -noreset" bash -c '
 dotnet build Suite.sln || exit 1
 rc=0
 for p in tests/*/*.*proj; do
