@@ -24,12 +24,15 @@ INSERT INTO T_Role VALUES (1, 'Administrator', '', 1, 'System administrator', '2
 INSERT INTO T_Responsibility VALUES (1, '', 1, 2, 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01');
 
 -- This year's tax calendar (property type 800), unless the report catalog's years hold it (one
--- calendar a year), and its assessment component (type 4).
+-- calendar a year), and its assessment component (type 4). The component types the code reads:
+-- 1 the tax-year period (db/52's components), 2 and 3 the first and second due dates
+-- (MVPCalendar.obtainDueDates), 4 the assessment year.
 INSERT INTO T_Calendar SELECT 1, EXTRACT(YEAR FROM CURRENT_DATE), 'Tax year', 'TY', 'O', 800,
   '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
   WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = EXTRACT(YEAR FROM CURRENT_DATE));
-INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
-  WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4);
+INSERT INTO T_CalendarComponentType SELECT t, d, 1, '2000-01-01', '9999-12-31', 'setup', 'A', '2000-01-01'
+  FROM (VALUES (1, 'Tax Year Period'), (2, 'First Due Date'), (3, 'Second Due Date'), (4, 'Assessment')) AS v(t, d)
+  WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = t);
 INSERT INTO T_CalendarComponent VALUES (1, (SELECT min(mcalendarId) FROM T_Calendar WHERE mtaxYear = EXTRACT(YEAR FROM CURRENT_DATE)),
   4, 'Assessment year', date_trunc('year', CURRENT_DATE),
   date_trunc('year', CURRENT_DATE) + interval '1 year' - interval '1 second',

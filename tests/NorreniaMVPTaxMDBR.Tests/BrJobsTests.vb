@@ -27,8 +27,6 @@ Public Class BrJobsFixture
         exec(oConnection, "INSERT INTO T_CalendarComponent SELECT 910001, 910001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg " &
              "WHERE EXISTS (SELECT 1 FROM T_Calendar WHERE mcalendarId = 910001)",
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", #1/1/2000#, "end", #12/31/9999#)
-        exec(oConnection, "INSERT INTO T_CalendarComponentType SELECT 4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg " &
-             "WHERE NOT EXISTS (SELECT 1 FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4)", "beg", #1/1/2000#, "end", #12/31/9999#)
         oConnection.Close()
     End Sub
 

@@ -23,7 +23,6 @@ Public Class CsJobsTests
         Db.exec("DELETE FROM T_CalendarComponent WHERE mcalendarId = 900091")
         Db.exec("DELETE FROM T_Calendar WHERE mcalendarId = 900092")
         Db.exec("DELETE FROM T_CalendarComponent WHERE mcalendarId = 900092")
-        Db.exec("DELETE FROM T_CalendarComponentType WHERE mcalendarComponentTypeId IN (2, 3)")
         Db.exec("INSERT INTO T_Calendar VALUES (900092, :y, 'Tax year 2092', 'TY92', 'O', 801, :beg, :end, 'setup', 'A', :beg)",
                 "y", YEAR + 1, "beg", #1/1/2000#, "end", #12/31/9999#)
         Db.exec("INSERT INTO T_CalendarComponent VALUES (900094, 900092, 4, 'Assessment', :from, :to, :beg, :end, 'setup', 'A', :beg)",
@@ -31,8 +30,6 @@ Public Class CsJobsTests
         Db.exec("INSERT INTO T_Calendar VALUES (900091, :y, 'Tax year 2091', 'TY91', 'O', 800, :beg, :end, 'setup', 'A', :beg)",
                 "y", YEAR, "beg", #1/1/2000#, "end", #12/31/9999#)
         For Each iType As Integer In New Integer() {2, 3}
-            Db.exec("INSERT INTO T_CalendarComponentType VALUES (:t, :d, 1, :beg, :end, 'setup', 'A', :beg)",
-                    "t", iType, "d", "Due date " & iType, "beg", #1/1/2000#, "end", #12/31/9999#)
             Db.exec("INSERT INTO T_CalendarComponent VALUES (:id, 900091, :t, 'Due', :from, :to, :beg, :end, 'setup', 'A', :beg)",
                     "id", 900090 + iType, "t", iType, "from", New Date(YEAR, iType * 4 - 1, 1), "to", New Date(YEAR, iType * 4 - 1, 28, 23, 59, 59),
                     "beg", #1/1/2000#, "end", #12/31/9999#)

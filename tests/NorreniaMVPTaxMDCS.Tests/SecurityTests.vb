@@ -33,7 +33,6 @@ Public Class CsFixture
                 "T_PanelItem:mpanelItemId", "T_PanelItemControl:mpanelItemId", "T_RoleFunction:mroleId", "T_RoleControl:mroleFunctionId"}
             exec("DELETE FROM " & sTable.Split(":"c)(0) & " WHERE " & sTable.Split(":"c)(1) & " BETWEEN 900000 AND 900999")
         Next
-        exec("DELETE FROM T_CalendarComponentType WHERE mcalendarComponentTypeId = 4")
 
         exec("INSERT INTO T_Policy VALUES (900001, 0, 0, 0, 0, :minLen, :maxLen, 2, 12, :uniq, 0, 30, 0, 0, 3, 0, :beg, :end, 'setup', 'A', :beg)",
              "minLen", 6, "maxLen", 12, "uniq", 3, "beg", dtBeg, "end", dtEnd)
@@ -55,7 +54,6 @@ Public Class CsFixture
         exec("INSERT INTO T_Calendar SELECT 900001, :year, 'Tax year', 'TY', 'O', 800, :beg, :end, 'setup', 'A', :beg " &
              "WHERE NOT EXISTS (SELECT 1 FROM T_Calendar WHERE mtaxYear = :year AND meffStatus = 'A')",
              "year", Today.Year, "beg", dtBeg, "end", dtEnd)
-        exec("INSERT INTO T_CalendarComponentType VALUES (4, 'Assessment', 1, :beg, :end, 'setup', 'A', :beg)", "beg", dtBeg, "end", dtEnd)
         exec("INSERT INTO T_CalendarComponent VALUES (900001, 900001, 4, 'Assessment year', :from, :to, :beg, :end, 'setup', 'A', :beg)",
              "from", New Date(Today.Year, 1, 1), "to", New Date(Today.Year, 12, 31, 23, 59, 59), "beg", dtBeg, "end", dtEnd)
 
