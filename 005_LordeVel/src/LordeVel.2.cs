@@ -386,12 +386,7 @@ namespace LordeVel {
         
         calModifyNoteText = 42,
         
-        /// <summary>
-        /// This has the same numeric value as calModifyNoteText. Enum.GetName, ToString and switch
-        /// statements over these values therefore cannot tell the two apart, and a switch cannot
-        /// have a case label for both.
-        /// </summary>
-        calModifyPageSetUserData = 42,
+        calModifyPageSetUserData = 43,
         
         calModifyPageModified = 44,
         
