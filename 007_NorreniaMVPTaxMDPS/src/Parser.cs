@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.Data.OracleClient;
 using System.Data.Common;
 using Microsoft.VisualBasic;
@@ -23,12 +24,12 @@ namespace Norrenia.MVPTax.MD.PS
 		}
 
 		/// <summary>
-		/// Conversions.ToString uses the current culture, while the mask expects month/day/year
-		/// with AM/PM; another culture's date text will not match it.
+		/// The date is written with the invariant culture as month/day/year with AM/PM,
+		/// matching the mask whatever the current culture is.
 		/// </summary>
 		public static string parseDate(DateTime dtDate)
 		{
-			return " TO_DATE('" + Conversions.ToString(dtDate) + "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') ";
+			return " TO_DATE('" + dtDate.ToString("MM/dd/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture) + "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') ";
 		}
 
 		/// <summary>
@@ -42,7 +43,7 @@ namespace Norrenia.MVPTax.MD.PS
 
 		public static string parseTimeStamp(DateTime dtDate)
 		{
-			return " TO_DATE('" + Conversions.ToString(dtDate) + "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') ";
+			return " TO_DATE('" + dtDate.ToString("MM/dd/yyyy hh:mm:ss tt", CultureInfo.InvariantCulture) + "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') ";
 		}
 
 		public static string parseTimeStamp(string aDate)

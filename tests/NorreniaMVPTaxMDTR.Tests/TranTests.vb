@@ -58,6 +58,24 @@ Public Class TranTests
     End Sub
 
     <Fact>
+    Public Sub InsertCounter_UnderADayFirstCulture_KeepsTheMonthAndDay()
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Dim oTran As Tran = newTran()
+            Dim lId As Integer = newId()
+            Dim dtBeg As Date = #3/5/2024 2:07:09 PM#
+            Dim sData(,) As String
+
+            Assert.True(insertCounter(oTran, lId, 9, dtBeg), sErrDescr)
+            Assert.True(oTran.getCounter(sData, 202412345, lId, lErrNo, sErrDescr), sErrDescr)
+            Assert.Equal(dtBeg, CDate(sData(6, 0)))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub InsertByClassName_ThenGetZipAll_ReturnsOnlyRowsCurrentAtSysdate()
         Dim oTran As Tran = newTran()
         Dim lCurrent As Integer = newId()
