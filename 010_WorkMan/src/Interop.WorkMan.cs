@@ -133,6 +133,8 @@ namespace WorkMan
       Monitor.Enter((object) desktopEventProvider);
       try
       {
+        if (this.m_aEventSinkHelpers == null)
+          return;
         // This count is taken before RemoveAt. A value of 1 therefore means the list held only the
         // sink being removed.
         int count = this.m_aEventSinkHelpers.Count;
@@ -200,6 +202,8 @@ namespace WorkMan
       Monitor.Enter((object) desktopEventProvider);
       try
       {
+        if (this.m_aEventSinkHelpers == null)
+          return;
         int count = this.m_aEventSinkHelpers.Count;
         int index = 0;
         if (count <= 0)
