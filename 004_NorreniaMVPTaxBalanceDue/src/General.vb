@@ -39,9 +39,7 @@ Module General
     End Function
 
     Public Function parseTimeStamp(ByVal dtDate As Date) As String
-        ' Concatenation formats the date with the current culture. The Oracle mask only matches
-        ' month/day/year with AM/PM.
-        parseTimeStamp = " TO_DATE('" & dtDate & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        parseTimeStamp = " TO_DATE('" & dtDate.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
     End Function
 
     Public Function Round(ByVal DecimalNumber As Decimal, ByVal DecimalPlaces As Integer) As Decimal
@@ -49,7 +47,7 @@ Module General
     End Function
 
     Public Function parseDate(ByVal dtDate As Date) As String
-        parseDate = " TO_DATE('" & dtDate & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        parseDate = " TO_DATE('" & dtDate.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
     End Function
 
     Public Function getCurrentTimeStamp() As Date

@@ -314,8 +314,8 @@ Partial Public Class Tran
         sSql = sSql & " where  A.MTAXDETAILID=B.MTAXDETAILID"
 
         'To check whether the adjustments were made in the selected dates
-        sSql = sSql & " AND A.MBEGEFFDATE between to_Date('" & dtTimeFrom.Date.ToShortDateString() & " 00:00:00','MM/DD/YYYY HH24:MI:SS')  "
-        sSql = sSql & " AND to_Date('" & dtTimeTo.Date.ToShortDateString() & " 23:59:59','MM/DD/YYYY HH24:MI:SS') "
+        sSql = sSql & " AND A.MBEGEFFDATE between to_Date('" & dtTimeFrom.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " 00:00:00','MM/DD/YYYY HH24:MI:SS')  "
+        sSql = sSql & " AND to_Date('" & dtTimeTo.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " 23:59:59','MM/DD/YYYY HH24:MI:SS') "
 
         sSql = sSql & " AND b.mtaxdetailreason in " & sTaxDetailReason
         'End Add

@@ -170,11 +170,10 @@ Partial Public Class Tran
         Dim mToDate As String
 
 
-        mFromDate = " TO_DATE('" & dFromDate.ToShortDateString() & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        mFromDate = " TO_DATE('" & dFromDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
         ' The end time of 11:59:59 PM takes in the whole last day. For example, a dToDate of
-        ' 3/31 runs through 3/31 11:59:59 PM. Both bounds rely on ToShortDateString producing
-        ' month/day/year text that matches the TO_DATE mask.
-        mToDate = " TO_DATE('" & dToDate.ToShortDateString() & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        ' 3/31 runs through 3/31 11:59:59 PM.
+        mToDate = " TO_DATE('" & dToDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
 
         ' iTaxYear defaults to 0 (Nothing for Integer), so the tax-year summary applies when
         ' no year is given. The other two queries use the same rule, keeping the Taxyear
@@ -290,8 +289,8 @@ Partial Public Class Tran
         Dim mFromDate As String
         Dim mToDate As String
 
-        mFromDate = " TO_DATE('" & dFromDate.ToShortDateString() & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
-        mToDate = " TO_DATE('" & dToDate.ToShortDateString() & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        mFromDate = " TO_DATE('" & dFromDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        mToDate = " TO_DATE('" & dToDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
 
         If bWardSummary And sWard = "" Then
             WardFlag = "ALL"
@@ -409,8 +408,8 @@ Partial Public Class Tran
         Dim mFromDate As String
         Dim mToDate As String
 
-        mFromDate = " TO_DATE('" & dFromDate.ToShortDateString() & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
-        mToDate = " TO_DATE('" & dToDate.ToShortDateString() & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        mFromDate = " TO_DATE('" & dFromDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
+        mToDate = " TO_DATE('" & dToDate.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & " 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') "
 
 
         If bWardSummary And sWard = "" Then

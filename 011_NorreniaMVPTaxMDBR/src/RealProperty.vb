@@ -4297,14 +4297,12 @@ Exit_Path:
             ' order of T_PendingDelete.
             sSQLstring = " insert into T_PendingDelete values("
             sSQLstring = sSQLstring & lMaxCount & ","
-            ' The timestamp is concatenated through its default string form, which has to match
-            ' the TO_DATE mask for Oracle to parse it. The same value is used for the begin date
-            ' and the change timestamp.
-            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
+            ' The same timestamp is used for the begin date and the change timestamp.
+            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
             sSQLstring = sSQLstring & " TO_DATE('12/31/9999 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
             sSQLstring = sSQLstring & iTaxYear & ","
             sSQLstring = sSQLstring & "'" & sEffStatus & "',"
-            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
+            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
             ' Single quotes in the user id are doubled so the string literal stays closed.
             sSQLstring = sSQLstring & "'" & Replace(sUserId, "'", "''") & "',"
             sSQLstring = sSQLstring & "'" & sObjectType & "',"

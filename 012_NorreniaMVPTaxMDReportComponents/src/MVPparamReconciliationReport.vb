@@ -102,21 +102,20 @@ Public Class MVPparamReconciliationReport
 
         If Me.btnEffectDate.Checked = True Then
             ' Both bounds are built at 00:00:00. A row later in the day on the To date falls
-            ' outside the range. The to_date mask expects ToShortDateString to give
-            ' month/day/year, which depends on the current culture.
-            lSql = lSql & " and tr.mcasheffectivedate between to_date ('" & Me.mcStart.Value.ToShortDateString() & _
+            ' outside the range.
+            lSql = lSql & " and tr.mcasheffectivedate between to_date ('" & Me.mcStart.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS')" & _
-                  "                      and  to_date ('" & Me.mcEnd.Value.ToShortDateString() & _
+                  "                      and  to_date ('" & Me.mcEnd.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS') "
         ElseIf Me.btnImportDate.Checked = True Then
-            lSql = lSql & " and ict.mFileDate between to_date ('" & Me.mcStart.Value.ToShortDateString() & _
+            lSql = lSql & " and ict.mFileDate between to_date ('" & Me.mcStart.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS')" & _
-                  "                      and  to_date ('" & Me.mcEnd.Value.ToShortDateString() & _
+                  "                      and  to_date ('" & Me.mcEnd.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS') "
         ElseIf Me.btnPaidDate.Checked = True Then
-            lSql = lSql & " and tr.mcashprocessdate between to_date ('" & Me.mcStart.Value.ToShortDateString() & _
+            lSql = lSql & " and tr.mcashprocessdate between to_date ('" & Me.mcStart.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS')" & _
-                  "                      and  to_date ('" & Me.mcEnd.Value.ToShortDateString() & _
+                  "                      and  to_date ('" & Me.mcEnd.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & _
                   " 00:00:00','MM/DD/YYYY HH24:MI:SS') "
         End If
         If Me.batchNumberTB.Text.Trim.Length > 0 Then
