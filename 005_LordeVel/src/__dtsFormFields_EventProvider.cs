@@ -52,6 +52,8 @@ namespace LordeVel
 		{
 			lock(this)
 			{
+			if (m_aEventSinkHelpers == null)
+				return;
 			int cEventSinks = m_aEventSinkHelpers.Count; 
 			for(int i=0; i < cEventSinks;i++)
 			{
