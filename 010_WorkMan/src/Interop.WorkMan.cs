@@ -48,8 +48,8 @@ namespace WorkMan
     internal __Desktop_SinkHelper()
     {
       this.m_dwCookie = 0;
-      this.m_TerminateDelegate = (__Desktop_TerminateEventHandler) null;
-      this.m_NotifyDelegate = (__Desktop_NotifyEventHandler) null;
+      this.m_TerminateDelegate = null;
+      this.m_NotifyDelegate = null;
     }
   }
 
@@ -65,32 +65,32 @@ namespace WorkMan
     /// </summary>
     private void Init()
     {
-      UCOMIConnectionPoint connectionPoint = (UCOMIConnectionPoint) null;
+      UCOMIConnectionPoint connectionPoint = null;
       // These bytes are in the layout the Guid(byte[]) constructor expects and identify the source
       // interface. Reordering them selects a different interface.
       Guid structure = new Guid(new byte[16]
       {
-        (byte) 40,
-        (byte) 86,
-        (byte) 131,
-        (byte) 84,
-        (byte) 62,
-        (byte) 94,
-        (byte) 212,
-        (byte) 17,
-        (byte) 138,
-        (byte) 86,
-        (byte) 0,
-        (byte) 16,
-        (byte) 164,
-        (byte) 0,
-        (byte) 130,
-        (byte) 163
+        40,
+        86,
+        131,
+        84,
+        62,
+        94,
+        212,
+        17,
+        138,
+        86,
+        0,
+        16,
+        164,
+        0,
+        130,
+        163
       });
       // The lookup goes through the container given to the constructor, so that object must still
       // be alive whenever a subscription restarts from nothing.
       this.m_ConnectionPointContainer.FindConnectionPoint(ref structure, out connectionPoint);
-      this.m_ConnectionPoint = (UCOMIConnectionPoint) connectionPoint;
+      this.m_ConnectionPoint = connectionPoint;
       this.m_aEventSinkHelpers = new ArrayList();
     }
 
@@ -100,8 +100,7 @@ namespace WorkMan
     /// </summary>
     public void add_Terminate(__Desktop_TerminateEventHandler value)
     {
-      __Desktop_EventProvider desktopEventProvider = this;
-      Monitor.Enter((object) desktopEventProvider);
+      Monitor.Enter(this);
       try
       {
         if (this.m_ConnectionPoint == null)
@@ -110,16 +109,16 @@ namespace WorkMan
         int pdwCookie = 0;
         // Advise comes before the sink is stored. If it throws, the list is left unchanged and no
         // cookie is kept.
-        this.m_ConnectionPoint.Advise((object) desktopSinkHelper, out pdwCookie);
+        this.m_ConnectionPoint.Advise(desktopSinkHelper, out pdwCookie);
         desktopSinkHelper.m_dwCookie = pdwCookie;
         // The delegate is set after Advise. An event fired in that short gap finds a null delegate
         // and is skipped.
         desktopSinkHelper.m_TerminateDelegate = value;
-        this.m_aEventSinkHelpers.Add((object) desktopSinkHelper);
+        this.m_aEventSinkHelpers.Add(desktopSinkHelper);
       }
       finally
       {
-        Monitor.Exit((object) desktopEventProvider);
+        Monitor.Exit(this);
       }
     }
 
@@ -129,8 +128,7 @@ namespace WorkMan
     /// </summary>
     public void remove_Terminate(__Desktop_TerminateEventHandler value)
     {
-      __Desktop_EventProvider desktopEventProvider = this;
-      Monitor.Enter((object) desktopEventProvider);
+      Monitor.Enter(this);
       try
       {
         if (this.m_aEventSinkHelpers == null)
@@ -144,7 +142,7 @@ namespace WorkMan
         do
         {
           __Desktop_SinkHelper eventSinkHelper = (__Desktop_SinkHelper) this.m_aEventSinkHelpers[index];
-          if (eventSinkHelper.m_TerminateDelegate != null && eventSinkHelper.m_TerminateDelegate.Equals((object) value))
+          if (eventSinkHelper.m_TerminateDelegate != null && eventSinkHelper.m_TerminateDelegate.Equals(value))
           {
             this.m_aEventSinkHelpers.RemoveAt(index);
             this.m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
@@ -152,9 +150,9 @@ namespace WorkMan
             // This makes the next add call Init again instead of using a released object.
             if (count <= 1)
             {
-              Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-              this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-              this.m_aEventSinkHelpers = (ArrayList) null;
+              Marshal.ReleaseComObject(this.m_ConnectionPoint);
+              this.m_ConnectionPoint = null;
+              this.m_aEventSinkHelpers = null;
               break;
             }
             break;
@@ -165,7 +163,7 @@ namespace WorkMan
       }
       finally
       {
-        Monitor.Exit((object) desktopEventProvider);
+        Monitor.Exit(this);
       }
     }
 
@@ -174,22 +172,21 @@ namespace WorkMan
     /// </summary>
     public void add_Notify(__Desktop_NotifyEventHandler value)
     {
-      __Desktop_EventProvider desktopEventProvider = this;
-      Monitor.Enter((object) desktopEventProvider);
+      Monitor.Enter(this);
       try
       {
         if (this.m_ConnectionPoint == null)
           this.Init();
         __Desktop_SinkHelper desktopSinkHelper = new __Desktop_SinkHelper();
         int pdwCookie = 0;
-        this.m_ConnectionPoint.Advise((object) desktopSinkHelper, out pdwCookie);
+        this.m_ConnectionPoint.Advise(desktopSinkHelper, out pdwCookie);
         desktopSinkHelper.m_dwCookie = pdwCookie;
         desktopSinkHelper.m_NotifyDelegate = value;
-        this.m_aEventSinkHelpers.Add((object) desktopSinkHelper);
+        this.m_aEventSinkHelpers.Add(desktopSinkHelper);
       }
       finally
       {
-        Monitor.Exit((object) desktopEventProvider);
+        Monitor.Exit(this);
       }
     }
 
@@ -198,8 +195,7 @@ namespace WorkMan
     /// </summary>
     public void remove_Notify(__Desktop_NotifyEventHandler value)
     {
-      __Desktop_EventProvider desktopEventProvider = this;
-      Monitor.Enter((object) desktopEventProvider);
+      Monitor.Enter(this);
       try
       {
         if (this.m_aEventSinkHelpers == null)
@@ -211,15 +207,15 @@ namespace WorkMan
         do
         {
           __Desktop_SinkHelper eventSinkHelper = (__Desktop_SinkHelper) this.m_aEventSinkHelpers[index];
-          if (eventSinkHelper.m_NotifyDelegate != null && eventSinkHelper.m_NotifyDelegate.Equals((object) value))
+          if (eventSinkHelper.m_NotifyDelegate != null && eventSinkHelper.m_NotifyDelegate.Equals(value))
           {
             this.m_aEventSinkHelpers.RemoveAt(index);
             this.m_ConnectionPoint.Unadvise(eventSinkHelper.m_dwCookie);
             if (count <= 1)
             {
-              Marshal.ReleaseComObject((object) this.m_ConnectionPoint);
-              this.m_ConnectionPoint = (UCOMIConnectionPoint) null;
-              this.m_aEventSinkHelpers = (ArrayList) null;
+              Marshal.ReleaseComObject(this.m_ConnectionPoint);
+              this.m_ConnectionPoint = null;
+              this.m_aEventSinkHelpers = null;
               break;
             }
             break;
@@ -230,7 +226,7 @@ namespace WorkMan
       }
       finally
       {
-        Monitor.Exit((object) desktopEventProvider);
+        Monitor.Exit(this);
       }
     }
 
@@ -245,7 +241,7 @@ namespace WorkMan
 
     public void Dispose()
     {
-      GC.SuppressFinalize((object) this);
+      GC.SuppressFinalize(this);
     }
   }
 
