@@ -4298,11 +4298,11 @@ Exit_Path:
             sSQLstring = " insert into T_PendingDelete values("
             sSQLstring = sSQLstring & lMaxCount & ","
             ' The same timestamp is used for the begin date and the change timestamp.
-            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
+            sSQLstring = sSQLstring & Norrenia.MVPTax.MD.PS.Parser.parseTimeStamp(dtCurrentTime) & ", "
             sSQLstring = sSQLstring & " TO_DATE('12/31/9999 11:59:59 PM','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
             sSQLstring = sSQLstring & iTaxYear & ","
             sSQLstring = sSQLstring & "'" & sEffStatus & "',"
-            sSQLstring = sSQLstring & " TO_DATE('" & dtCurrentTime.ToString("MM/dd/yyyy hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & "','Mm/dd/YYYY HH:MI:SS AM','NLS_DATE_LANGUAGE = American') , "
+            sSQLstring = sSQLstring & Norrenia.MVPTax.MD.PS.Parser.parseTimeStamp(dtCurrentTime) & ", "
             ' Single quotes in the user id are doubled so the string literal stays closed.
             sSQLstring = sSQLstring & "'" & Replace(sUserId, "'", "''") & "',"
             sSQLstring = sSQLstring & "'" & sObjectType & "',"
