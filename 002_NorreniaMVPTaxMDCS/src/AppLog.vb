@@ -306,7 +306,7 @@ errCatch:
         If IsNew = True And isDeleted = False Then
             If Not create() Then Exit Function
         ElseIf isDeleted = True Then
-            If Not retire() Then Exit Function
+            If Not retire(lErrno, sErrDescr) Then Exit Function
         End If
         persist = True
         Exit Function
