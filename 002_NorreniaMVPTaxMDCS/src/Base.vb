@@ -382,8 +382,8 @@ errExit:
         resetSavedValues = False
         '=============================
         isNew = mbSaveIsNew
-        isDeleted = mbSaveIsDeleted
         hasChanged = mbSaveHasChanged
+        isDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
         resetSavedValues = True
