@@ -263,6 +263,7 @@ Public Class CalendarComponentType
         Dim coll As CalendarComponentType
 
         Try
+            mcolCalendarComponentType.Clear()
             For index = LBound(sData, 2) To UBound(sData, 2)
                 coll = New CalendarComponentType
                 With coll
@@ -281,9 +282,8 @@ Public Class CalendarComponentType
                     .HasChanged = False
 
                 End With
-                ' The id becomes the string key. A repeated id, including one left from an earlier
-                ' load into this object, throws. That error is caught, but rows added before it
-                ' remain in the collection.
+                ' The id becomes the string key. A repeated id within one load throws. That error
+                ' is caught, but rows added before it remain in the collection.
                 mcolCalendarComponentType.Add(coll, coll.calendarComponentTypeId)
             Next index
             unPackAllTypes = True
