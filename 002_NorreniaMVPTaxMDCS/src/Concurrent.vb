@@ -135,9 +135,9 @@ CleanUp:
 						If iLockType = 3002 Then GoTo Object_Locked
 					Case 3001
 						If iLockType <> 3000 Then GoTo Object_Locked
-						' A 3000 request against an existing 3001 lock is granted at once, without
-						' checking the remaining locks.
-						GoTo object_unlocked
+						' For a caller holding no lock, a 3000 request against an existing 3001 lock
+						' is granted at once, without checking the remaining locks.
+						If IsLocked = False Then GoTo object_unlocked
 					Case 3003
 						' When the caller already holds a lock, its own record must be in
 						' mcolConcurrent under its id. A missing key raises an error, and the
