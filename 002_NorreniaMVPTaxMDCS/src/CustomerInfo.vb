@@ -102,9 +102,9 @@ ErrorHandler:
 			
 			.customerDescr = sData(6, iIndex)
 			.customerInfoId = sData(0, iIndex)
-			' CShort limits the customer number to -32768 through 32767, although the property is
-			' an Integer. A larger value overflows, and unPack returns False.
-			.customerNumber = CShort(sData(5, iIndex))
+			' CInt converts the customer number to the Integer range of the property. A value
+			' outside that range overflows, and unPack returns False.
+			.customerNumber = CInt(sData(5, iIndex))
 			.effStatus = sData(8, iIndex)
 			.endEffDate = sData(4, iIndex)
 			.endTaxYear = sData(2, iIndex)
