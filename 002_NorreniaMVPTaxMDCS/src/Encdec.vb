@@ -6,6 +6,7 @@ Public Class Encdec
 	Dim sPassword As String
 	Dim sInputBuffer As String
 	Dim sOutputBuffer As String
+	Dim bEncrypted As Boolean
 
     Private Const CRYPT_NEWKEYSET As Integer = 8
     Private Const MS_DEF_PROV As String = "Microsoft Base Cryptographic Provider v1.0"
@@ -45,6 +46,7 @@ Public Class Encdec
 		On Error GoTo CryptError2
 
 		Dim hProv As Integer, hHash, hKey, hXKey As Integer, rc As Int32
+		bEncrypted = False
 
 
         If (CryptAcquireContext(hProv, 0, MS_DEF_PROV & vbNullChar, PROV_RSA_FULL, 0) = 0) AndAlso (GetLastError() = &H80090016) Then
@@ -74,8 +76,11 @@ Public Class Encdec
 		sEncrypt = LSet(sInputBuffer, Len(sEncrypt))
 
 		If CryptEncrypt(hKey, 0, 1, 0, sEncrypt, lDataSize, lBufferSize) = 0 Then
+			sOutputBuffer = ""
+			GoTo CryptError
 		End If
 		sOutputBuffer = Mid(sEncrypt, 1, lDataSize)
+		bEncrypted = True
 
 CryptError:
 
@@ -114,7 +119,7 @@ CryptError2:
         pszProviderBuffer = MS_DEF_PROV & vbNullChar
 
         If (CryptAcquireContext(hProv, 0, pszProviderBuffer, PROV_RSA_FULL, 0) = 0) Then
-            If (GetLastError() = &H7E) Then
+            If (GetLastError() = &H80090016) Then
                 If (CryptAcquireContext(hProv, 0, pszProviderBuffer, PROV_RSA_FULL, CRYPT_NEWKEYSET) = 0) Then
                     GoTo CryptError2
                 End If
@@ -181,7 +186,7 @@ CryptError2:
 		InBuffer = storedPassword
 		Encrypt()
 		encryptedPassword = OutBuffer
-		If GetLastError() = 0 Then
+		If bEncrypted Then
 			encryptPassword = True
 		Else
 			lErrNo = GetLastError()
