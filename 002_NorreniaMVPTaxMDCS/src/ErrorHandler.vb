@@ -174,7 +174,7 @@ Public Class ErrorHandler
 
 		If Not (merrorNumber = 0) Then
 
-			mdescr = GetErrorTextFromResource(CShort(merrorNumber))
+			mdescr = GetErrorTextFromResource(CInt(merrorNumber))
         Else
             'Return the default message.
             mdescr = GetErrorTextFromResource(CType(1503, Integer))
