@@ -138,7 +138,9 @@ Public Class ErrorLog
 
 	Public Shared Sub entering(ByVal sMsg As String, ByRef iinstance As Integer)
 
-		iinstance = Int(1000 * Rnd() + 1)
+		Do
+			iinstance = Int(1000 * Rnd() + 1)
+		Loop While mcolTimes.Contains(iinstance.ToString)
 		mcolTimes.Add(Date.Now, iinstance.ToString)
         writeApplog("Entering " & iinstance & " " & sMsg)
 	End Sub
