@@ -258,7 +258,7 @@ Public Class MVPCalendar
     createFlag = False
 
     'check to see if the flag already exists
-    If flagExists(iFlagType, lErrno, sErrDescr) = False Then
+    If checkCollection(mcolFlag, CType(iFlagType, String)) = False Then
       oFlag = New Flag()
       ' The flag records the calendarId the calendar has at this moment.
       oFlag.objectId = Me.calendarId
@@ -266,6 +266,7 @@ Public Class MVPCalendar
       Me.mcolFlag.Add(oFlag, CType(iFlagType, String))
     Else
       oFlag = CType(mcolFlag(CType(iFlagType, String)), Flag)
+      oFlag.isDeleted = False
     End If
 
     With oFlag
@@ -579,9 +580,9 @@ cleanUp:
     For iCalendar = LBound(sData, 2) To UBound(sData, 2)
       oCalendar = New MVPCalendar
 
-      ' unpackMe loads only the calendar row, without components or flags. These objects replace
-      ' the shared cache, so later date lookups that find a year here see no components.
-      If unpackMe(oCalendar, sData, iCalendar, dteEffDate, lErrno, sErrDescr) = True Then
+      ' unPack loads the calendar row with its components and flags. These objects replace
+      ' the shared cache, so later date lookups that find a year here see its components.
+      If unPack(oCalendar, sData, iCalendar, dteEffDate, lErrno, sErrDescr) = True Then
         Me.mcolCalendar.Add(oCalendar, CStr(oCalendar.taxYear))
       End If
     Next
@@ -1074,6 +1075,9 @@ getOut:
 
     For iCalendarPropertyLoop = 1 To colFlag.Count()
       With CType(colFlag(iCalendarPropertyLoop), Flag)
+        If mbSaveIsNew Then
+          .objectId = calendarId
+        End If
         If .persist(oTranConnect, iTaxYear, vEffDate, sUserId, lErrno, sErrDescr) = False Then
           Exit Function
         End If
@@ -1098,8 +1102,8 @@ getOut:
     resetSavedValues = False
 
     IsNew = mbSaveIsNew
-    isDeleted = mbSaveIsDeleted
     HasChanged = mbSaveHasChanged
+    isDeleted = mbSaveIsDeleted
     changeTimeStamp = mdtSaveChangeTimeStamp
     begEffDate = mdtSaveBegEffDate
 
@@ -1137,7 +1141,7 @@ getOut:
     End If
 
     ' 12/31/9999 marks the row as open-ended, that is, the current row.
-    endEffDate() = CDate("12/31/9999")
+    endEffDate() = New Date(9999, 12, 31)
     effStatus() = "A"
     If moTranConnect.tran.InsertCalendar(mcalendarId, mbegEffDate, mendEffDate,
                               mtaxYear, parseQuote(mdescr, 1), parseQuote(mdescrShort, 1), mopenStatus, muserId, meffStatus,
@@ -1283,8 +1287,8 @@ getOut:
 
   ''' <summary>
   ''' Returns True when another save has happened since this object was loaded, and sets lErrno to
-  ''' -100000. It compares the change timestamp saved by persist with the one stored now. Only a
-  ''' successful unpack can report a conflict.
+  ''' -100000. It compares the change timestamp saved by persist with the one stored now. A failed
+  ''' query or unpack also returns True.
   ''' </summary>
   Private Function checkForDirtyRead(ByRef dtBegEffDate As Date, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
     Dim sColumns As DataTable
@@ -1295,7 +1299,7 @@ getOut:
     Dim sData(,) As String
     On Error GoTo getOut
 
-    checkForDirtyRead = False
+    checkForDirtyRead = True
 
     'Used to grab the change time stamp where there may be a disconnect
     'getting this information that has to be here.
@@ -1310,6 +1314,8 @@ getOut:
         checkForDirtyRead = True
         lErrno = -100000
         sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+      Else
+        checkForDirtyRead = False
       End If
     End If
     Exit Function

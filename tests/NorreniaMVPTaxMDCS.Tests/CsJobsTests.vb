@@ -72,6 +72,18 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Calendar_DueDatesAfterTheFutureYearsList()
+        Dim oCalendar As New MVPCalendar
+        Dim d1 As Date, d2 As Date, sYears(,) As String = Nothing
+        RunWithin(Sub()
+                         Assert.True(oCalendar.getAllFutureTaxYearsinArray(YEAR - 1, sYears, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oCalendar.obtainDueDates(YEAR, d1, d2, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal(New Date(YEAR, 7, 1), d1)
+        Assert.Equal(New Date(YEAR, 11, 1), d2)
+    End Sub
+
+    <Fact>
     Public Sub Calendar_PersistSavesTheChangedCalendarWithItsComponentsAndFlags()
         Dim oYear As New MVPCalendar
         RunWithin(Sub()
