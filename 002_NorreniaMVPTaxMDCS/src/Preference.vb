@@ -132,7 +132,7 @@ Public Class Preference
             ' Assigning Nothing replaces the object without marking the preference changed.
             If Not Value Is Nothing Then
 
-                If mtheCustomerInfo.customerInfoId <> Value.customerInfoId Then
+                If mtheCustomerInfo Is Nothing OrElse mtheCustomerInfo.customerInfoId <> Value.customerInfoId Then
 
                     hasChanged = True
 
@@ -583,8 +583,8 @@ Function_Error:
     ''' <summary>
     ''' Field order in the first dimension: 0 id, 1 layout path, 2 startup function, 3
     ''' keepFormsVisible, 4 maximizeForm, 5 userId, 6 timestamp, 7 customer info id, 8 user profile
-    ''' id, 9 calendar id, 10 logSQLQuery, 11 findResultLimit. CShort overflows outside -32768
-    ''' through 32767.
+    ''' id, 9 calendar id, 10 logSQLQuery, 11 findResultLimit. CShort on fields 3, 4 and 10
+    ''' overflows outside -32768 through 32767.
     ''' </summary>
     Public Function unPack(ByRef oPreference As Preference, ByRef sData(,) As String, ByVal iIndex As Integer, Optional ByRef lErrNo As Integer = Nothing, Optional ByRef sErrDescr As String = "") As Boolean
 
@@ -606,7 +606,7 @@ Function_Error:
             .theUserProfile.UserProfileId = CInt(sData(8, iIndex))
             .userId = sData(5, iIndex)
             .logSQLQuery = CShort(sData(10, iIndex))
-            .findResultLimit = CShort(sData(11, iIndex))
+            .findResultLimit = CInt(sData(11, iIndex))
 
             iCalendarId = CInt(sData(9, iIndex))
             ' A calendar id of 0 leaves any existing working year untouched.
