@@ -191,17 +191,17 @@ Public Class PriorPassword
     End Property
 
     ''' <summary>
-    ''' Returns True only when the stored row's changeTimeStamp differs from the one saved by
+    ''' Returns True when the stored row's changeTimeStamp differs from the one saved by
     ''' persist, and then sets lErrno to -100000. It reads through moTranConnect, so persist
-    ''' must set that first. A failed read returns False, leaving lErrno and sErrDescr as the
-    ''' data layer set them.
+    ''' must set that first. A failed read or conversion also returns True, leaving lErrno and
+    ''' sErrDescr as the data layer set them.
     ''' </summary>
     Private Function checkForDirtyRead(ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Const sPROCEDURE_NAME As String = "checkForDirtyRead"
         On Error GoTo PROC_ERR
 
         Dim vData(,) As String
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If Me.moTranConnect.tran.getPriorPassword(mpriorPasswordId, vData, lErrno, sErrDescr) = False Then Exit Function
         If unPackDates(vData, sUserId, sEffStatus, dtChangeTimeStamp, lErrno, sErrDescr) Then
@@ -209,6 +209,8 @@ Public Class PriorPassword
                 checkForDirtyRead = True
                 lErrno = -100000
                 sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
         End If
 PROC_EXIT:
@@ -231,7 +233,7 @@ PROC_ERR:
         ' These setters mark the object changed. The new row starts with status "A" and keeps
         ' its end date until retire updates it.
         effStatus = "A"
-        endEffDate = "12/31/9999"
+        endEffDate = #12/31/9999#
         ' Random.Next returns a non-negative Int32 below Int32.MaxValue. The loop repeats only
         ' while isIdAvailable finds a row with this id. Because isIdAvailable returns True
         ' when its lookup fails, a data-layer failure ends the loop with the current id.
@@ -402,6 +404,7 @@ PROC_ERR:
         ' unPack reads.
         For iCount As Integer = LBound(vData, 2) To UBound(vData, 2)
             oTemp = New PriorPassword
+            oTemp.theUserProfile = Me.mtheUserProfile
             If unPack(oTemp, vData, iCount, lErrno, sErrDescr) Then
                 ' Items are keyed by the id as text. Collection.Add raises on a repeated key,
                 ' which jumps to PROC_ERR, stops the loop and returns False. Rows that unPack
