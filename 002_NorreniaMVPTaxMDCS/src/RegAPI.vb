@@ -236,7 +236,7 @@ Public Class RegAPI
                                ' The array has lDataLen + 1 elements and is not trimmed, so
                                ' shorter values come back padded with zero bytes.
                                Dim aValue(lDataLen) As Byte
-                               lNameLen = lMaxValueNameLen
+                               lNameLen = lMaxValueNameLen + 1
                                lDataLen = lMaxValueLen
                                lExitCode = RegEnumValueBinary(hKey, iLocalLoop, sValueName, lNameLen, 0&, lValueLen, aValue(0), lDataLen)
                                aValues(iLocalLoop, 0) = Microsoft.VisualBasic.Left(sValueName, lNameLen)
@@ -245,7 +245,7 @@ Public Class RegAPI
                                End If
                            Case REG_DWORD
                                Dim lValue As Integer
-                               lNameLen = lMaxValueNameLen
+                               lNameLen = lMaxValueNameLen + 1
                                lDataLen = lMaxValueLen
                                lExitCode = RegEnumValueLong(hKey, iLocalLoop, sValueName, lNameLen, 0&, lValueLen, lValue, lDataLen)
                                aValues(iLocalLoop, 0) = Microsoft.VisualBasic.Left(sValueName, lNameLen)
@@ -253,15 +253,16 @@ Public Class RegAPI
                                    aValues(iLocalLoop, 1) = lValue
                                End If
                            Case Else
-                               ' Any other type, such as REG_EXPAND_SZ or REG_MULTI_SZ, reaches
-                               ' Stop.
-                               Stop
+                               ' Any other type, such as REG_EXPAND_SZ or REG_MULTI_SZ, is
+                               ' skipped and its row left as Nothing.
+                               aValues(iLocalLoop, 1) = Nothing
                        End Select
                        iLocalLoop = iLocalLoop + 1
                    Loop
                End If
                GetAllSettings = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(aValues)
            End If
+           lExitCode = RegCloseKey(hKey)
        End Function
 
        ' Returns an array of key values
@@ -300,6 +301,7 @@ Public Class RegAPI
                End If
                GetAllKeys = Microsoft.VisualBasic.Compatibility.VB6.CopyArray(aKeys)
            End If
+           lExitCode = RegCloseKey(hKey)
        End Function
 
        ' sValueName is actually entry name under key
@@ -326,7 +328,7 @@ Public Class RegAPI
        ''' <summary>
        ''' Returns 0 when the open fails. RegQueryInfoKey then fails on that handle and the counts
        ''' stay 0, so GetAllSettings and GetAllKeys return Nothing. The key is opened with
-       ''' KEY_ALL_ACCESS even for reading.
+       ''' KEY_READ.
        ''' </summary>
        Private Function OpenKey(ByRef appname As String, ByRef section As String) As Integer
            Dim hKey As Integer
@@ -336,7 +338,7 @@ Public Class RegAPI
            If Len(sKey) = 0 Then
                OpenKey = mlRoot
            Else
-               lExitCode = RegOpenKeyEx(mlRoot, sKey, 0, KEY_ALL_ACCESS, hKey)
+               lExitCode = RegOpenKeyEx(mlRoot, sKey, 0, KEY_READ, hKey)
                If lExitCode = 0 Then
                    OpenKey = hKey
                End If
@@ -375,7 +377,7 @@ Public Class RegAPI
                Case REG_BINARY
                    ' array of bytes
                    aValue = CType(vValue, Byte())
-                   lExitCode = RegSetValueExBinary(hKey, sValueName, 0&, lType, aValue(0), Len(vValue))
+                   lExitCode = RegSetValueExBinary(hKey, sValueName, 0&, lType, aValue(0), aValue.Length)
                Case REG_DWORD
                    lValue = vValue
                    ' A DWORD is always 4 bytes. The assignment above throws for values that do
