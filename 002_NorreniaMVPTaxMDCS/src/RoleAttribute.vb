@@ -83,8 +83,11 @@ Public Class RoleAttribute
         checkForDirtyRead = False
 
         ' Rereads the stored row for this id and begin date. A True result means another user
-        ' changed the row, not success, and callers must stop on True.
-        If Not moTranConnect.tran.getRoleAttribute(mroleAttributeId, dtBegEffDate, sData, lErrno, sErrDescr) Then Exit Function
+        ' changed the row or it could not be reread, not success, and callers must stop on True.
+        If Not moTranConnect.tran.getRoleAttribute(mroleAttributeId, dtBegEffDate, sData, lErrno, sErrDescr) Then
+            checkForDirtyRead = True
+            Exit Function
+        End If
 
         If unPackDates(sData, sUserId, sEffStatus, dtChangeTimeStamp, lErrno, sErrDescr) Then
             ' Ok we were able to get a row back so now
@@ -121,7 +124,7 @@ checkForDirtyRead_Error:
         ' A new record is always active and gets the last day a Date can hold as its end date. It
         ' stays current until an update closes it.
         Me.effStatus = "A"
-        Me.endEffDate = "12/31/9999"
+        Me.endEffDate = #12/31/9999#
 
         oRandom = New Random
 
