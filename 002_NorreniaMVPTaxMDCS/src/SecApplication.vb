@@ -36,6 +36,8 @@ Public Class SecApplication
     Private mbIsNew As Boolean
     Private mbIsDeleted As Boolean
     Private mbIsLoaded As Boolean
+    ' True while isIdAvailable has not read a count for the current id
+    Private mbIdCheckFailed As Boolean
     'These 3 variables are used to restore settings after a failure of a save
     Private mbSaveIsNew As Boolean
     Private mbSaveIsDeleted As Boolean
@@ -154,7 +156,8 @@ errorHandler:
             ' Next returns a non-negative Int32 below Int32.MaxValue, so ids fall in 0 to
             ' 2147483646.
             secApplicationId = rndGen.Next
-        Loop Until isIdAvailable(lErrNo, sErrDescr)
+        Loop Until isIdAvailable(lErrNo, sErrDescr) Or mbIdCheckFailed
+        If mbIdCheckFailed Then GoTo Cleanup
 
         ' The insert reads the begin date from the field, not the parameter. persist set
         ' mbegEffDate to the same date just before calling create.
@@ -203,9 +206,10 @@ errorHandler:
     ''' <example>blnAvailable=isIdAvailable()</example>
     Private Function isIdAvailable(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' Returns False when any row already uses the current id. create keeps drawing ids until
-        ' this returns True.
+        ' this returns True, and stops when the check could not be completed.
         On Error GoTo errorHandler
         Dim bIdAvailable As Boolean = True
+        mbIdCheckFailed = True
         Dim sData(,) As String
         Dim iCount As Integer
 
@@ -220,6 +224,7 @@ errorHandler:
 
         ' The count arrives as text in the first cell of the result array.
         iCount = CInt(sData(0, 0))
+        mbIdCheckFailed = False
         If iCount > 0 Then
             isIdAvailable = False
             Exit Function
