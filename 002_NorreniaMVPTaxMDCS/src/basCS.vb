@@ -528,8 +528,8 @@ errCatch:
     End Function
     ''' <summary>
     ''' Trims the caller's string in place because vTemp is ByRef, e.g. " 42 " becomes "42" and
-    ''' returns 42. Non-numeric or empty text gives 0. The value must fit in Short, so 40000
-    ''' raises an overflow.
+    ''' returns 42. Non-numeric or empty text gives 0. The value must fit in Integer, or the
+    ''' conversion raises an overflow.
     ''' </summary>
     Public Function convertStrToInt(ByRef vTemp As String) As Integer
 
@@ -537,7 +537,7 @@ errCatch:
         If Not IsNumeric(vTemp) Then
             convertStrToInt = 0
         Else
-            convertStrToInt = CShort(vTemp)
+            convertStrToInt = CInt(vTemp)
         End If
 
     End Function
