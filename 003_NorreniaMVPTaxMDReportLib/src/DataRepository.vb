@@ -505,13 +505,13 @@ Public Class DataRepository
 
             ' A missing XMLExportPath skips the XML file. An empty one writes it under the bare
             ' report name in the current directory. Folder "exports" and report "Sales" give
-            ' "exports\Sales_yyyyMMdd_hhmmss.xml" with the stamp filled in.
+            ' "exports\Sales_yyyyMMdd_HHmmss.xml" with the stamp filled in.
             If Not fpath Is Nothing Then
 
                 If Not fpath Is Nothing AndAlso fpath.Length > 0 Then
-                    xmlfilepath = Path.Combine(fpath, sfilename) & DateTime.Now.ToString("_yyyyMMdd_hhmmss") & ".xml"
+                    xmlfilepath = Path.Combine(fpath, sfilename) & DateTime.Now.ToString("_yyyyMMdd_HHmmss") & ".xml"
                 Else
-                    xmlfilepath = sfilename & DateTime.Now.ToString("_yyyyMMdd_hhmmss") & ".xml"
+                    xmlfilepath = sfilename & DateTime.Now.ToString("_yyyyMMdd_HHmmss") & ".xml"
                 End If
                 ' FilePath is set only when the XML file is written, and it holds that XML path.
                 dsParms.Item("FilePath", ReportParameters.Types.Formula) = xmlfilepath
@@ -526,35 +526,38 @@ Public Class DataRepository
                 ' one uses the bare report name.
                 If Not fpath Is Nothing Then
                     If Not fpath Is Nothing AndAlso fpath.Length > 0 Then
-                        sExcelFile = Path.Combine(fpath, sfilename) & DateTime.Now.ToString("_yyyyMMdd_hhmmss") & ".xls"
+                        sExcelFile = Path.Combine(fpath, sfilename) & DateTime.Now.ToString("_yyyyMMdd_HHmmss") & ".xls"
                     Else
-                        sExcelFile = sfilename & DateTime.Now.ToString("_yyyyMMdd_hhmmss") & ".xls"
+                        sExcelFile = sfilename & DateTime.Now.ToString("_yyyyMMdd_HHmmss") & ".xls"
                     End If
                     Dim oExcel As Object
                     Dim iVersion As Int32
                     oExcel = CreateObject("Excel.Application")
-                    iVersion = CInt(oExcel.Version)
-                    ' With alerts off Excel shows no dialogs, including the overwrite prompt when
-                    ' SaveAs targets an existing file.
-                    oExcel.DisplayAlerts = False
+                    Try
+                        iVersion = CInt(oExcel.Version)
+                        ' With alerts off Excel shows no dialogs, including the overwrite prompt when
+                        ' SaveAs targets an existing file.
+                        oExcel.DisplayAlerts = False
 
-                    ' Version is text such as "11.0", and CInt turns it into 11, which takes the
-                    ' XML path. Version 10 and lower fill the sheet from an array.
-                    If iVersion > 10 Then
-                        BuildExcelSpreadVer11(sExcelFile, ds, oExcel) 'For Excel 11 and later versions
-                    Else
-                        BuildExcelSpreadB4Ver11(sExcelFile, ds, oExcel) 'For Excel 10 and below versions
-                    End If
+                        ' Version is text such as "11.0", and CInt turns it into 11, which takes the
+                        ' XML path. Version 10 and lower fill the sheet from an array.
+                        If iVersion > 10 Then
+                            BuildExcelSpreadVer11(sExcelFile, ds, oExcel) 'For Excel 11 and later versions
+                        Else
+                            BuildExcelSpreadB4Ver11(sExcelFile, ds, oExcel) 'For Excel 10 and below versions
+                        End If
 
-                    ' SaveAs acts on the active workbook, so each Build method must leave its
-                    ' workbook active.
-                    oExcel.ActiveWorkbook.SaveAs(sExcelFile, -4143, , , , , , , True)
-                    oExcel.Quit()
-                    ' Quitting and releasing the COM reference, then collecting, lets the Excel
-                    ' process end after the export.
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
-                    oExcel = Nothing
-                    GC.Collect()
+                        ' SaveAs acts on the active workbook, so each Build method must leave its
+                        ' workbook active.
+                        oExcel.ActiveWorkbook.SaveAs(sExcelFile, -4143, , , , , , , True)
+                    Finally
+                        oExcel.Quit()
+                        ' Quitting and releasing the COM reference, then collecting, lets the Excel
+                        ' process end after the export.
+                        System.Runtime.InteropServices.Marshal.ReleaseComObject(oExcel)
+                        oExcel = Nothing
+                        GC.Collect()
+                    End Try
                 End If
 
             Catch ex As Exception
