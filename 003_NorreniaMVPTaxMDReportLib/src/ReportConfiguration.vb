@@ -168,8 +168,8 @@ Public Class ReportConfiguration
     End Function
 
     ''' <summary>
-    ''' Opens one connection that all four commands share. Because it is already open, Fill uses it
-    ''' without closing it.
+    ''' Opens one connection that all four commands share, then closes it. Because it is closed, Fill
+    ''' opens it and closes it again around each query.
     ''' </summary>
     Public Sub New(ByVal strConfigurationConnect As String)
         Dim ocmd As OracleCommand
@@ -209,6 +209,7 @@ Public Class ReportConfiguration
         ocmd.CommandText = "select * from V_REPORTCATALOG where REPORTID > 0 order by REPORTNAME"
         ocmd.CommandType = CommandType.Text
         odaCatalogAll.SelectCommand = ocmd
+        oconConfig.Close()
 
     End Sub
     ''' <summary>
