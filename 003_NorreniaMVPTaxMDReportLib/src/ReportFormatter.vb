@@ -291,7 +291,7 @@ Public Class ReportFormatter
                 Return BooleanOutputType.TrueOrFalse
             Case "yesorno"
                 Return BooleanOutputType.YesOrNo
-            Case "Yyorn"
+            Case "yorn"
                 Return BooleanOutputType.YOrN
             Case Else
                 Return aDefault
@@ -523,7 +523,7 @@ Public Class ReportFormatter
 
                                     fld.ObjectFormat.HorizontalAlignment = numAlign
                                 Case FieldValueType.StringField
-                                    fld.ObjectFormat.HorizontalAlignment = Alignment.LeftAlign
+                                    fld.ObjectFormat.HorizontalAlignment = strAlign
                                 Case Else
 
                             End Select
