@@ -380,9 +380,9 @@ Public Class ReportManager
 
         ' append an XML extension when the file name has none
         Dim n As Integer = strFileName.LastIndexOf(".")
-        ' Any dot counts, including one in a folder name. "bills" becomes "bills.XML", but
-        ' "C:\rpt.out\bills" is left unchanged.
-        If n < 0 Then
+        ' Only a dot after the last folder separator counts. "bills" and "C:\rpt.out\bills"
+        ' both get ".XML" appended.
+        If n <= strFileName.LastIndexOfAny(New Char() {"\"c, "/"c}) Then
             strFileName = strFileName & ".XML"
         End If
 
@@ -481,9 +481,11 @@ Public Class ReportManager
         ' UserName is kind of special in that it is controled by the caller
         ' this ensures that the expression "(ReportFormula = 'UserName')" will always be "xyz" and never ""
         ' Individual Reports may replace UserName or use their username if they have a better title for the value
+        If (dParms Is Nothing) Then
+            dParms = New ReportParameters
+        End If
         If (dParms("UserName") Is Nothing) Then
-            ' Unlike the DataRow overload, this one does not create dParms when it is Nothing,
-            ' and the read just above already needs an instance.
+            ' Like the DataRow overload, dParms is created above when it is Nothing.
             dParms("UserName", ReportParameters.Types.Formula) = mUserName
         End If
 
@@ -620,7 +622,7 @@ Public Class ReportManager
                     If slPS(tbPS.Name.ToUpper) Is Nothing Then
                         slPS(tbPS.Name.ToUpper) = tbPS
                     Else
-                        If slPS(rSobject.SubreportName & "." & tbPS.Name.ToUpper) Is Nothing Then
+                        If slPS((rSobject.SubreportName & "." & tbPS.Name).ToUpper) Is Nothing Then
                             slPS((rSobject.SubreportName & "." & tbPS.Name).ToUpper) = tbPS
                         Else
                             slPS((rSobject.SubreportName & CStr(iPS) & "." & tbPS.Name).ToUpper) = tbPS

@@ -87,4 +87,15 @@ Public Class ReportStackTests
         Assert.Contains("Formula Criteria = ""Ward 3""", sLines)
         Assert.DoesNotContain(sLines, Function(s) s.StartsWith("Formula pTaxYear"))
     End Sub
+
+    <Fact>
+    Public Sub GetReport_ByName_WithNoParameters_IsMadeForTheUser()
+        Dim oManager As New ReportManager(DbFixture.CONNECT, UiSession.ReportsDir(), DbFixture.CONNECT, "tester")
+        Dim rp As ReportParameters = Nothing
+
+        Dim sText As String = oManager.getReport("Report Catalog Listing", rp).ToText()
+
+        Assert.Contains("Formula UserName = ""tester""", sText)
+        Assert.Contains("Import Results", sText)
+    End Sub
 End Class
