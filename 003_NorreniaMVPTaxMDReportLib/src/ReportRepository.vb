@@ -88,10 +88,18 @@ Public Class ReportRepository
                 ' the file in the report directory.
                 rpt.Load(repFilename, OpenReportMethod.OpenReportByTempCopy)
             Catch ex As Exception
+                rpt.Close()
+                rpt.Dispose()
                 ' The load error is kept as the inner exception.
                 Throw New ReportException("Report File " & strReportFile & " as " & repFilename & " for Report " & strReportName & " cannot be loaded" & vbNewLine, ex)
             End Try
-            formatReport(rpt, strReportName)
+            Try
+                formatReport(rpt, strReportName)
+            Catch
+                rpt.Close()
+                rpt.Dispose()
+                Throw
+            End Try
             Dim strReportTitle As String = DataRepository.ColumnValue(dr, "REPORTDESCRIPTION")
             ' A description of the literal text "NULL" leaves the layout's own title in place.
             If strReportTitle <> "NULL" Then

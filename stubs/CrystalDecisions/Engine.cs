@@ -22,7 +22,7 @@ namespace CrystalDecisions.CrystalReports.Engine
         public PrintException(string message, EngineExceptionErrorID errorID) : base(message) { }
     }
 
-    public class ReportDocument
+    public class ReportDocument : IDisposable
     {
         public string Name { get; set; } = "";
         public string FilePath { get; private set; } = "";
@@ -40,6 +40,11 @@ namespace CrystalDecisions.CrystalReports.Engine
             string text = File.ReadAllText(filename);
             if (text.Trim().Length > 0) ReadLayout(XElement.Parse(text));
         }
+
+        // Unloads the layout; the document holds no file open.
+        public void Close() { FilePath = ""; }
+
+        public void Dispose() { Close(); }
 
         void ReadLayout(XElement layout)
         {
