@@ -162,7 +162,11 @@ Friend Module Constants
             ' cached value.
             If miSEMIANNUALTAXYEAR = Integer.MinValue Then
                 Try
-                    miSEMIANNUALTAXYEAR = CType(System.Configuration.ConfigurationSettings.AppSettings("SEMIANNUALTAXYEAR"), Integer)
+                    Dim sSemiAnnualTaxYear As String = System.Configuration.ConfigurationSettings.AppSettings("SEMIANNUALTAXYEAR")
+                    If sSemiAnnualTaxYear Is Nothing Then
+                        Throw New ApplicationException("SEMIANNUALTAXYEAR is app.config is missing or Invalid")
+                    End If
+                    miSEMIANNUALTAXYEAR = CType(sSemiAnnualTaxYear, Integer)
                 Catch ex As System.Exception
                     ' Any conversion failure is replaced by this exception with a fixed message.
                     Throw New ApplicationException("SEMIANNUALTAXYEAR is app.config is missing or Invalid")
