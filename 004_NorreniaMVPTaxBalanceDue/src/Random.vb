@@ -93,6 +93,8 @@ Public Class random
 
         MyBase.New()
         Class_Initialize_Renamed()
+        Randomize()
+        shuffle(Timer)
     End Sub
 
 End Class
