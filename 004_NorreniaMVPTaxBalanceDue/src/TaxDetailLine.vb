@@ -13,8 +13,8 @@ Public Class TaxDetailLine
 
     Dim mfundFlatTax As Decimal
     Dim mfundNetTax As Decimal
-    Dim mErnDiscount As Integer
-    Dim mAccrueIP As Integer
+    Dim mErnDiscount As Decimal
+    Dim mAccrueIP As Decimal
     Dim mEffStatus As Char
     ''' <summary>
     ''' The begin date is the moment the object is built. Both dates are read-only.
@@ -42,7 +42,7 @@ Public Class TaxDetailLine
             Return mEffStatus
         End Get
         Set(ByVal Value As Char)
-            mEffStatus = "A"
+            mEffStatus = Value
         End Set
     End Property
 

@@ -144,4 +144,12 @@ Public Class BalanceDueTests
             "P/T 0.00>5.03 d=9311 o=0 s=101000 b=15600"}, Ledger())
     End Sub
 
+    <Fact>
+    Public Sub TaxDetailLine_keeps_the_cents_of_its_discount_and_interest()
+        Dim line As New TaxDetailLine With {.ErnDiscount = 12.75D, .AccrueIP = 3.4D}
+
+        Assert.Equal(12.75D, line.ErnDiscount)
+        Assert.Equal(3.4D, line.AccrueIP)
+    End Sub
+
 End Class
