@@ -194,8 +194,8 @@ Partial Public Class Tran
 
         sSQL = " Select "
         sSQL = sSQL & "T_PanelItemControl.MPANELITEMCONTROLID, T_PanelItemControl.MPANELITEMID, T_PanelItemControl.MCONTROLNAME, T_PanelItemControl.MCONTROLTYPE, T_PanelItemControl.MCONTROLDESCRIPTION, "
-        sSQL = sSQL & "T_PanelItemControl.MDISPLAYLABEL, T_PanelItemControl.MENGLISHNAME, T_PanelItemControl.MPANELITEMCONTROLID, T_PanelItemControl.MPOSITIONX, T_PanelItemControl.MPOSITIONY, "
-        sSQL = sSQL & "T_PanelItemControl.MBEGEFFDATE, T_PanelItemControl.MEFFSTATUS, T_PanelItemControl.MUSERID, T_PanelItemControl.MEFFSTATUS, T_PanelItemControl.MCHANGETIMESTAMP, T_PanelItemControl.MSECURITYFLAG, "
+        sSQL = sSQL & "T_PanelItemControl.MDISPLAYLABEL, T_PanelItemControl.MENGLISHNAME, T_PanelItemControl.MPOSITIONX, T_PanelItemControl.MPOSITIONY, "
+        sSQL = sSQL & "T_PanelItemControl.MBEGEFFDATE, T_PanelItemControl.MENDEFFDATE, T_PanelItemControl.MUSERID, T_PanelItemControl.MEFFSTATUS, T_PanelItemControl.MCHANGETIMESTAMP, T_PanelItemControl.MSECURITYFLAG, "
         sSQL = sSQL & "T_PanelItemControl.MLABELCONTROLNAME "
         sSQL = sSQL & " From "
         sSQL = sSQL & "T_PanelItemControl, T_RoleFunction"
