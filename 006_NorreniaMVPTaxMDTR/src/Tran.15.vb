@@ -125,7 +125,7 @@ Partial Public Class Tran
         sSQLDelete = "Delete  From T_TransferToMultOwner"
         sSQLDelete = sSQLDelete & " Where mtransfertomoid = " & lTransferToMultOwnerID
 
-        Call logSQLStatement1("test", Now, "deleteTransferTo", sSQLDelete, 0, "")
+        Call logSQLStatement1("test", Now, "deleteTransferToMultOwner", sSQLDelete, 0, "")
 
         If (moPersist.execBoolean((sSQLDelete), lErrNo, sErrDescr)) Then
             bResult = True
