@@ -589,7 +589,7 @@ Partial Public Class Tran
         TransactionLog.logSQLStatement("test", Now(), "getDTCPaymentInfoByPropertyNumber", sSQL, 0, "")
 
         'Execute the SQL statement.
-        If moPersist.execBoolean(sSQL, 0, "") Then
+        If moPersist.execBoolean(sSQL, lErrNo, sErrDescr) Then
 
             bRS = True
 
