@@ -180,7 +180,7 @@ Partial Public Class Tran
                       " T_FundProfile  ON T_TaxSetDetails.mfundprofileid = T_FundProfile.mfundprofileid"
 
         sSQL = sSQL & " where (T_SpecialAssessment.meffstatus = 'A') and (T_TaxSetDetails.meffstatus = 'A') and (T_SpecialAssessment.mpropertyid = " & iPropID & " ) AND " _
-                    & " (T_SpecialAssessment.mbilltype = " & Billtype & " ) AND ( " & lEffTaxYear & " BETWEEN T_TaxSetDetails.mbegTaxYear AND T_TaxSetDetails.mendTaxYear) AND "
+                    & " (T_SpecialAssessment.mbilltype = " & Billtype & " ) AND ( '" & Replace(lEffTaxYear, "'", "''") & "' BETWEEN T_TaxSetDetails.mbegTaxYear AND T_TaxSetDetails.mendTaxYear) AND "
 
         sSQL = sSQL & "  (  Current_date BETWEEN T_SpecialAssessment.mbegeffdate AND T_SpecialAssessment.mendeffdate)"
         sSQL = sSQL & " and T_SpecialAssessment.mtaxyear = " & Mid(lEffTaxYear, 1, 4)
