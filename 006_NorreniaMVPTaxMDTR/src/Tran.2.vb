@@ -535,11 +535,11 @@ Partial Public Class Tran
 		sSql = sSql & ".mtransferHistoryId = T_TransferFrom.mtransferHistoryId)"
 		sSql = sSql & " Where "
 		sSql = sSql & "T_TransferFrom.mpropertyId = " & lPropertyId & " AND "
-		' The Max is taken over the whole of T_TransferHistory, not per property. Only
-		' TransferFrom rows stamped with that single latest timestamp qualify. Any other
-		' property gets an empty result.
+		' The Max is taken over this property's TransferFrom rows. Only its TransferFrom
+		' rows stamped with that latest timestamp qualify.
 		sSql = sSql & "T_TransferFrom.mchangetimestamp = ( Select Max"
-		sSql = sSql & "(T_TransferHistory.mchangetimestamp) From T_TransferHistory"
+		sSql = sSql & "(TF2.mchangetimestamp) From T_TransferFrom TF2"
+		sSql = sSql & " Where TF2.mpropertyId = " & lPropertyId
 		sSql = sSql & ") Order By T_TransferHistory.mtransferHistoryId"
 
 		logSQLStatement("test", Now, "getTransferHistoryIdByPropertyId", sSql, 0, "")

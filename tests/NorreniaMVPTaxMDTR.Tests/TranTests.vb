@@ -126,6 +126,24 @@ Public Class TranTests
         Assert.True(IsDBNull(dt.Select("ToDeededOwner = 'OWNER B'")(0)("TransferToId")))
     End Sub
 
+    <Fact>
+    Public Sub GetTransferHistoryIdByPropertyIdFrom_FindsTheTransferWhenALaterOneIsOfAnotherProperty()
+        Dim oTran As Tran = newTran()
+        Dim lPropertyId As Integer = newId()
+        Dim lHistoryId As Integer = newId()
+        Dim lLaterId As Integer = newId()
+        Dim dtStamp As Date = Now.AddMinutes(-1)
+        Dim sData(,) As String
+
+        Assert.True(insertRow(oTran, "TransferHistory", "mtransferHistoryId", lHistoryId, "mtransferType", 3, "mchangeTimeStamp", dtStamp), sErrDescr)
+        Assert.True(oTran.insertTransferFrom(newId(), 800, "TF" & lHistoryId, "FROM OWNER", " ", "tester", dtStamp, lPropertyId, lHistoryId, 0, "A", " ", " ", lErrNo, sErrDescr), sErrDescr)
+        Assert.True(insertRow(oTran, "TransferHistory", "mtransferHistoryId", lLaterId, "mtransferType", 4, "mchangeTimeStamp", Now), sErrDescr)
+        Assert.True(oTran.insertTransferFrom(newId(), 800, "TF" & lLaterId, "FROM OWNER", " ", "tester", Now, newId(), lLaterId, 0, "A", " ", " ", lErrNo, sErrDescr), sErrDescr)
+
+        Assert.True(oTran.getTransferHistoryIdByPropertyIdFrom(lPropertyId, sData, lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal({CStr(lHistoryId), "3"}, {sData(0, 0), sData(1, 0)})
+    End Sub
+
     ' Inserts one row of a mapped class through Tran.insert(sClassName, col, Hashtable, ...);
     ' vPairs holds column name, value, column name, value ...
     Private Function insertRow(ByVal oTran As Tran, ByVal sClassName As String, ByVal ParamArray vPairs() As Object) As Boolean
