@@ -464,8 +464,8 @@ Partial Public Class Tran
         ' with no matching property row is dropped.
         sSQL += "  WHERE (t_s.mpropertyid = t_p.mpropertyid) AND  "
         ' The as-of date is checked only against the new-construction row's window. That row's
-        ' own meffstatus is returned but not filtered.
-        sSQL += " (" & parseTimeStamp(dtEffdate) & " BETWEEN t_s.mbegeffdate AND t_s.mendeffdate)  AND t_p.meffstatus = 'A'"
+        ' own meffstatus must also be 'A'.
+        sSQL += " (" & parseTimeStamp(dtEffdate) & " BETWEEN t_s.mbegeffdate AND t_s.mendeffdate)  AND t_s.meffstatus = 'A'"
         ' The property row must be active and its tax-year span must include lEffYear, with
         ' both ends included.
         sSQL += " AND (" & lEffYear & " BETWEEN t_p.mbegtaxyear AND t_p.mendtaxyear) AND (t_p.meffstatus = 'A')"
