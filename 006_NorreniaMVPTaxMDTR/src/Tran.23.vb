@@ -168,8 +168,8 @@ Partial Public Class Tran
 		sSql = sSql & " (" & Parser.parseTimeStamp(dtEffDate) & " Between MBEGEFFDATE and MENDEFFDATE) and MEFFSTATUS ='A' and mpaymentid "
 		sSql = sSql & " IN (SELECT MpaymentId FROM T_Payment WHERE mtaxyear = " & iTaxyear & " AND mpropertyid = " & iPropertyId
 		sSql = sSql & " AND (" & Parser.parseTimeStamp(dtEffDate) & " Between MBEGEFFDATE and MENDEFFDATE) and MEFFSTATUS ='A' )))"
-		If moPersist.execFillDataTable("TaxDet", dtTaxDetData, sSql) Then
-			bRetVal = True
+		If Not moPersist.execFillDataTable("TaxDet", dtTaxDetData, sSql) Then
+			bRetVal = False
 		End If
 		GetReviseTaxDetailByPaymentId = bRetVal
 	End Function
