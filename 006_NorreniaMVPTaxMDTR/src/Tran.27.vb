@@ -34,9 +34,9 @@ Partial Public Class Tran
 		sSql = sSql & " AND T_TaxDetailLine.mTaxDetailLineid in (select distinct mTaxDetailLineid from T_PaymentDetail where mPaymentid = " & iPaymentId
 		sSql = sSql & " AND SYSDATE BETWEEN  T_PaymentDetail.MBEGEFFDATE AND T_PaymentDetail.MENDEFFDATE AND T_PaymentDetail.MEFFSTATUS = 'A')"
 		sSql = sSql & " GROUP BY T_TaxDetail.MBILLDATE, T_TaxDetail.mtaxyear, T_TaxDetail.mBillType,T_systype.MDESCR "
-		' Both fund sums must be above zero, so a bill that carries only one of the two funds is
-		' dropped from the result.
-		sSql = sSql & " HAVING(SUM(DECODE(MTAXSETDETAILSID," & 1000 * 300 & ", MFUNDNETTAX, 0)) > 0 And SUM(DECODE(MTAXSETDETAILSID, " & 1000 * 301 & ", MFUNDNETTAX, 0)) > 0)"
+		' At least one fund sum must be above zero, so a bill that carries only one of the two
+		' funds is kept in the result.
+		sSql = sSql & " HAVING(SUM(DECODE(MTAXSETDETAILSID," & 1000 * 300 & ", MFUNDNETTAX, 0)) > 0 Or SUM(DECODE(MTAXSETDETAILSID, " & 1000 * 301 & ", MFUNDNETTAX, 0)) > 0)"
 		'07/21/08 added city fund for FL
 		sSql = sSql & " UNION"
 		' This mirrors the first half with fund ids 100000 and 101000 and the real assessment
@@ -56,7 +56,7 @@ Partial Public Class Tran
 		sSql = sSql & " AND T_TaxDetailLine.mTaxDetailLineid in (select distinct mTaxDetailLineid from T_PaymentDetail where mPaymentid = " & iPaymentId
         sSql = sSql & " AND SYSDATE BETWEEN  T_PaymentDetail.MBEGEFFDATE AND T_PaymentDetail.MENDEFFDATE AND T_PaymentDetail.MEFFSTATUS = 'A')"
         sSql = sSql & " GROUP BY T_TaxDetail.MBILLDATE,  T_TaxDetail.mBillType,T_TaxDetail.mtaxyear,T_systype.MDESCR "
-		sSql = sSql & " HAVING(SUM(DECODE(MTAXSETDETAILSID, " & 100 * 1000 & ", MFUNDNETTAX, 0)) > 0 And SUM(DECODE(MTAXSETDETAILSID, " & 101 * 1000 & ", MFUNDNETTAX, 0)) > 0)"
+		sSql = sSql & " HAVING(SUM(DECODE(MTAXSETDETAILSID, " & 100 * 1000 & ", MFUNDNETTAX, 0)) > 0 Or SUM(DECODE(MTAXSETDETAILSID, " & 101 * 1000 & ", MFUNDNETTAX, 0)) > 0)"
         'Changed state from done PY only before (no PH prev year before). Now realy due is added. 
 
         Return moPersist.execFillDataTable("Change", dtDataTable, sSql, Nothing)
