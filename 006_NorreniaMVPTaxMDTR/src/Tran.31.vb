@@ -39,7 +39,7 @@ Partial Public Class Tran : Inherits baseTran
 
         sSql = sSql & "WHERE((t_p.mpropertyid = " & iPropertyid & ") AND (t_t.mpropertyid = " & iPropertyid & ")) and (" & iEffTaxYear & " between t_p.mbegtaxyear and t_p.mendtaxyear) "
         sSql = sSql & "and (t_p.meffstatus = 'A') and (" & parseTimeStamp(dtEffDate) & " between t_t.mbegeffdate and t_t.mendeffdate) "
-        sSql = sSql & "and (t_p.meffstatus = 'A') and MTAXDETAILREASON in (" & 15577 & ", " & 15578 & ", " & 15580 & ", " & 15581 & ")"
+        sSql = sSql & "and (t_t.meffstatus = 'A') and MTAXDETAILREASON in (" & 15577 & ", " & 15578 & ", " & 15580 & ", " & 15581 & ")"
         Call logSQLStatement("test", Now, "getAdjustments", sSql, 0, "")
 
         bSuccess = moPersist.execFillDataTable("TaxDetail", dttable, sSql, Nothing)
