@@ -118,7 +118,7 @@ Partial Public Class Tran
             sSQL = sSQL & " T_S.mTaxyear = " & Left(lEffTaxYear.ToString(), 4)
         Else
             sSQL = sSQL & " AND T_PROPERTY.mpropertyId = T_S.mpropertyId(+) AND "
-            sSQL = sSQL & " NVL(mtaxyear," & Left(lEffTaxYear.ToString(), 4) & ") = " & Left(lEffTaxYear.ToString(), 4)
+            sSQL = sSQL & " T_S.mTaxyear(+) = " & Left(lEffTaxYear.ToString(), 4)
         End If
 
         If sPropertyType = 800 Then
@@ -134,7 +134,7 @@ Partial Public Class Tran
 
         If Len(Trim(sActiveType)) = 0 Then  'Does not select for Inactive on Active Roll '
             sSQL = sSQL & " AND (T_Property.meffStatus = 'A')"
-            sSQL = sSQL & " AND (T_Description.meffStatus = 'A')"
+            sSQL = sSQL & " AND (T_Description.meffStatus(+) = 'A')"
             sSQL = sSQL & " AND (T_DeededOwner.meffStatus = 'A')"
             sSQL = sSQL & " AND (T_Party.meffStatus = 'A')"
 
