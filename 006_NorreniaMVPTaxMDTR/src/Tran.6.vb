@@ -153,11 +153,11 @@ Partial Public Class Tran
     ''' </summary>
     Function getDataTable(ByVal sTableName As String, ByVal sSqlString As String) As DataTable
 
-		Dim sSQL = ""
+		Dim sSQL = sSqlString
 		Dim dt As New DataTable 'data table
 
 		Call logSQLStatement("test", Now, "getDataTable", sSQL, 0, "")
-		If moPersist.execFillDataTable("PartyProperty", dt, sSqlString, Nothing) Then
+		If moPersist.execFillDataTable(sTableName, dt, sSqlString, Nothing) Then
 			getDataTable = dt
 		Else
 			getDataTable = Nothing
