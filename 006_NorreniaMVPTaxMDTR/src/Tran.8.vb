@@ -32,10 +32,10 @@ Partial Public Class Tran
 		sSQL = sSQL & " From "
 		sSQL = sSQL & sTableName
 		sSQL = sSQL & " Where "
-		' The integer is appended without quotes, so the column is compared as a number. This
-		' count has no meffStatus filter, unlike getSysTypeCountString, so inactive rows in range
-		' are counted too.
+		' The integer is appended without quotes, so the column is compared as a number. Like
+		' getSysTypeCountString, only rows with status 'A' are counted.
 		sSQL = sSQL & sColumnName & " = " & iFieldName
+		sSQL = sSQL & " AND meffStatus = 'A'"
 		' BETWEEN includes both ends, so a row with mbegTaxYear 10 and mendTaxYear 12 counts for
 		' tax years 10, 11 and 12. The year is placed on the left as a numeric literal.
 		sSQL = sSQL & " AND " & lEffTaxYear & " BETWEEN mbegTaxYear AND mendTaxYear"
