@@ -86,7 +86,7 @@ Partial Public Class Tran
                            Optional ByRef lErrNo As Integer = 0, _
                            Optional ByRef sErrDescr As String = "") As Boolean
 
-        countDescrLotId = countId("T_DescrLot", "mdescrLotId", lDescrLotId, sData)
+        countDescrLotId = countId("T_DescrLot", "mdescrLotId", lDescrLotId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -95,7 +95,7 @@ Partial Public Class Tran
                               Optional ByRef lErrNo As Integer = 0, _
                               Optional ByRef sErrDescr As String = "") As Boolean
 
-        countPriorPassword = countId("T_PriorPassword", "mpriorPasswordId", lPriorPasswordId, sData)
+        countPriorPassword = countId("T_PriorPassword", "mpriorPasswordId", lPriorPasswordId, sData, lErrNo, sErrDescr)
 
     End Function
     Public Function countAppFunction(ByVal lAppFunctionId As Integer, _
@@ -104,7 +104,7 @@ Partial Public Class Tran
                             Optional ByRef sErrDescr As String = "") As Boolean
         Dim bSuccess As Boolean
 
-        If countId("T_AppFunction", "mappFunctionId", lAppFunctionId, sData) Then bSuccess = True
+        If countId("T_AppFunction", "mappFunctionId", lAppFunctionId, sData, lErrNo, sErrDescr) Then bSuccess = True
 
         countAppFunction = bSuccess
     End Function
@@ -114,7 +114,7 @@ Partial Public Class Tran
                            Optional ByRef lErrNo As Integer = 0, _
                            Optional ByRef sErrDescr As String = "") As Boolean
 
-        countCalendarId = countId("T_Calendar", "mcalendarId", lCalendarId, sData)
+        countCalendarId = countId("T_Calendar", "mcalendarId", lCalendarId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -123,7 +123,7 @@ Partial Public Class Tran
                                     Optional ByRef lErrNo As Integer = 0, _
                                     Optional ByRef sErrDescr As String = "") As Boolean
 
-        countCalendarComponentId = countId("T_CalendarComponent", "mcalendarComponentId", lCalendarComponentId, sData)
+        countCalendarComponentId = countId("T_CalendarComponent", "mcalendarComponentId", lCalendarComponentId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -132,7 +132,7 @@ Partial Public Class Tran
                            Optional ByRef lErrNo As Integer = 0, _
                            Optional ByRef sErrDescr As String = "") As Boolean
 
-        countPropertyId = countId("T_Property", "mpropertyId", lPropertyId, sData)
+        countPropertyId = countId("T_Property", "mpropertyId", lPropertyId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -141,7 +141,7 @@ Partial Public Class Tran
                                Optional ByRef lErrNo As Integer = 0, _
                                Optional ByRef sErrDescr As String = "") As Boolean
 
-        countOfficeHolderId = countId("T_OfficeHolder", "mofficeHolderId", lOfficeHolderId, sData)
+        countOfficeHolderId = countId("T_OfficeHolder", "mofficeHolderId", lOfficeHolderId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -150,7 +150,7 @@ Partial Public Class Tran
                           Optional ByRef lErrNo As Integer = 0, _
                           Optional ByRef sErrDescr As String = "") As Boolean
 
-        countSysTypeId = countId("T_SysType", "msysTypeId", iSysTypeId, sData)
+        countSysTypeId = countId("T_SysType", "msysTypeId", iSysTypeId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -159,7 +159,7 @@ Partial Public Class Tran
                              Optional ByRef lErrNo As Integer = 0, _
                              Optional ByRef sErrDescr As String = "") As Boolean
 
-        countPreferenceId = countId("T_Preference", "mpreferenceId", lPreferenceId, sData)
+        countPreferenceId = countId("T_Preference", "mpreferenceId", lPreferenceId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -168,7 +168,7 @@ Partial Public Class Tran
                              Optional ByRef lErrNo As Integer = 0, _
                              Optional ByRef sErrDescr As String = "") As Boolean
 
-        countConcurrentId = countId("T_Concurrent", "mconcurrentId", lConcurrentId, sData)
+        countConcurrentId = countId("T_Concurrent", "mconcurrentId", lConcurrentId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -177,7 +177,7 @@ Partial Public Class Tran
                                   Optional ByRef lErrNo As Integer = 0, _
                                   Optional ByRef sErrDescr As String = "") As Boolean
 
-        countCountyParameterId = countId("T_CountyParameter", "mcountyParameterId", lCountyParameterId, sData)
+        countCountyParameterId = countId("T_CountyParameter", "mcountyParameterId", lCountyParameterId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -186,7 +186,7 @@ Partial Public Class Tran
                        Optional ByRef lErrNo As Integer = 0, _
                        Optional ByRef sErrDescr As String = "") As Boolean
 
-        countFlagId = countId("T_Flag", "mflagId", lFlagId, sData)
+        countFlagId = countId("T_Flag", "mflagId", lFlagId, sData, lErrNo, sErrDescr)
 
     End Function
 
@@ -195,7 +195,7 @@ Partial Public Class Tran
                                 Optional ByRef lErrNo As Integer = 0, _
                                 Optional ByRef sErrDescr As String = "") As Boolean
 
-        countRecordingInfoId = countId("T_RecordingInfo", "mrecordingInfoId", lRecordingInfoId, sData)
+        countRecordingInfoId = countId("T_RecordingInfo", "mrecordingInfoId", lRecordingInfoId, sData, lErrNo, sErrDescr)
 
     End Function
 
