@@ -68,7 +68,7 @@ Partial Public Class Tran
 		sSQL = sSQL & " Where "
 		sSQL = sSQL & "(mpaymentId  = " & lPaymentID & ")"
 		sSQL = sSQL & " AND ("
-		sSQL = sSQL & " Sysdate "
+		sSQL = sSQL & " " & Parser.parseTimeStamp(dtEffDate) & " "
 		sSQL = sSQL & " BETWEEN mbegEffDate AND mendEffDate)"
 		sSQL = sSQL & " AND (meffStatus = 'A')"
 		TransactionLog.logSQLStatement("test", Now, "getOverPaymentsByPaymentId", sSQL, 0, "")
