@@ -787,7 +787,7 @@ errHandler:
                             Else
                                 ' Index 0 assigns rather than appends, so any earlier content of
                                 ' sInClause is discarded.
-                                sInClause = "(" & sData(lItemIndex, lIdx)
+                                sInClause = "(" & sData(lItemIndex, lIdx) & gsCOMMASPACE
                             End If
                         Case lUbound
                             ' The last item closes the bracket and gets no trailing separator.
