@@ -126,7 +126,7 @@ Found_error:
         countIdByClassName = False
 
         If Me.countId(getTableNameByClassName(sClassName), getIdColumnNameByClassName(sClassName), _
-                      lId, sData) = True Then
+                      lId, sData, lErrNo, sErrDescr) = True Then
             countIdByClassName = True
             Exit Function
         End If
@@ -210,10 +210,8 @@ Found_error:
         SetConnect = False
 
         If moPersist.execConnect(sConnect, lErrNo, sErrDescr) = True Then
-            SetConnect = True
+            SetConnect = getAllClassTableMaps(lErrNo, sErrDescr)
         End If
-
-        Call getAllClassTableMaps(lErrNo, sErrDescr)
     End Function
 
     Public Function setContext(ByVal sConnect As String, Optional ByVal bAction As Boolean = False, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
@@ -293,8 +291,8 @@ Found_error:
                     Case VariantType.String
                         sValues = sValues & "'" & parseQuote(vAttributes(lLoopCtr).attributeValue) & "', "
                     Case VariantType.Date
-                        If vAttributes(lLoopCtr).attributeValue = CDate("12/30/1899") Or _
-                            vAttributes(lLoopCtr).attributeValue = CDate("12/31/1899") Then
+                        If vAttributes(lLoopCtr).attributeValue = New Date(1899, 12, 30) Or _
+                            vAttributes(lLoopCtr).attributeValue = New Date(1899, 12, 31) Then
                             sValues = sValues & "null, "
                         Else
                             sValues = sValues & parseTimeStamp(vAttributes(lLoopCtr).attributeValue) & ", "
@@ -304,6 +302,8 @@ Found_error:
                     Case Else
                         If IsNumeric(vAttributes(lLoopCtr).attributeValue) Then
                             sValues = sValues & vAttributes(lLoopCtr).attributeValue & ", "
+                        Else
+                            sValues = sValues & "null, "
                         End If
                 End Select
             End If

@@ -93,6 +93,24 @@ Public Class TranTests
         Assert.Equal("21201", aRows(0)("MZIPCODE"))
     End Sub
 
+    <Fact>
+    Public Sub InsertByClassName_UnderADayFirstCulture_WritesTheRow()
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Dim oTran As Tran = newTran()
+            Dim lId As Integer = newId()
+            Dim dt As DataTable = Nothing
+            Dim sData(,) As String
+
+            Assert.True(insertZipCode(oTran, lId, #12/31/9999#), sErrDescr)
+            Assert.True(oTran.getZipAll("", 0, sData, dt, lErrNo, sErrDescr), sErrDescr)
+            Assert.Single(dt.Select("MZIPCODEID = " & lId))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = oCulture
+        End Try
+    End Sub
+
     Private Function insertZipCode(ByVal oTran As Tran, ByVal lId As Integer, ByVal dtEndEffDate As Date) As Boolean
         Dim colProperties As New col
         Dim colDBNames As New Hashtable
