@@ -119,6 +119,7 @@ Public Class StatusProcessor
 
     Sub Update()
         Try
+            If Not oCmd Is Nothing Then oCmd.Dispose()
             oCmd = New OracleCommand
             oCmd.Connection = oConn
             oCmd.CommandType = CommandType.StoredProcedure
@@ -133,6 +134,7 @@ Public Class StatusProcessor
     Sub SelectProperties(ByVal SpName As String)
         'used on report selection form to get properties 
         Try
+            If Not oCmd Is Nothing Then oCmd.Dispose()
             oCmd = New OracleCommand
             oCmd.Connection = oConn
             oCmd.CommandType = CommandType.StoredProcedure
@@ -160,6 +162,7 @@ Public Class StatusProcessor
                 Trace.WriteLine(String.Format("StatusProcessor.SelectProperties ... pBatchId = {0}  pCount = {1}", pBatchId, pCount))
             End If
         Catch ex As Exception
+            pCount = 0
             Trace.WriteLine(ex.ToString)
         End Try
     End Sub
