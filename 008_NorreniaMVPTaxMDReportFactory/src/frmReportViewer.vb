@@ -87,6 +87,6 @@ Public Class frmReportViewer
 
     Private Sub viewer1_HandleException(ByVal source As Object, ByVal e As CrystalDecisions.Windows.Forms.ExceptionEventArgs) Handles viewer1.HandleException
 
-        MessageBox.Show(e.ToString, "Crystal Report Viewer Exception")
+        MessageBox.Show(e.Exception.Message, "Crystal Report Viewer Exception")
     End Sub
 End Class
