@@ -209,7 +209,7 @@ Public Class BRBase
         End Get
         Set(ByVal stag As String)
             Select Case LCase(skey)
-                Case "id"
+                Case "id", "deededownerid"
                     ' CInt and CDate throw on text that is not a number or a date. The exception
                     ' goes to the caller.
                     Id = CInt(stag)
@@ -217,7 +217,7 @@ Public Class BRBase
                     name = stag
                 Case "begeffdate"
                     begEffDate = CDate(stag)
-                Case "begtaxyear"
+                Case "begtaxyear", "begeffperiod"
                     begTaxYear = CInt(stag)
                 Case "changetimestamp"
                     changeTimeStamp = CDate(stag)
@@ -225,7 +225,7 @@ Public Class BRBase
                     effStatus = stag
                 Case "endeffdate"
                     endEffDate = CDate(stag)
-                Case "endtaxyear"
+                Case "endtaxyear", "endeffperiod"
                     endTaxYear = CInt(stag)
                 Case "userid"
                     userId = stag
@@ -287,8 +287,8 @@ Public Class BRBase
 
     Function parseKey(ByVal skey As String, _
                       ByVal sfindTarget As String, _
-                      ByVal sfrontKey As String, _
-                      ByVal srearKey As String) As Boolean
+                      ByRef sfrontKey As String, _
+                      ByRef srearKey As String) As Boolean
         '-- This function looks for a character in an incoming string and
         '-- returns two strings at that point in the incoming string.
         '-- Accepts    -Incoming string
