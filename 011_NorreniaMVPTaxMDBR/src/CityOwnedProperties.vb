@@ -135,8 +135,12 @@ Public Class CityOwnedProperties
                     ' The collection is new for each call and gets at most one item, so this
                     ' key cannot collide.
                     mcolCityOwnedProperties.Add(tmpCityOwned, tmpCityOwned.Id)
+                Else
+                    Exit Function
                 End If
             End If
+        Else
+            Exit Function
         End If
         getInfo = True
         Exit Function
