@@ -446,7 +446,7 @@ vbErrorHandler:
         Dim asChangeTimeStamp(,) As String
 
         On Error GoTo vbErrorHandler
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then
             Exit Function
@@ -459,14 +459,16 @@ vbErrorHandler:
         End If
 
         ' A timestamp that differs from the one loaded means another user saved a newer row since
-        ' this object was read. The result is inverted: True means a conflict, and retire and
-        ' update stop when they get True.
+        ' this object was read. The result is inverted: True means a conflict or a failed check,
+        ' and retire and update stop when they get True.
         If mdtSaveChangeTimeStamp <> CDate(asChangeTimeStamp(0, 0)) Then
             checkForDirtyRead = True
             ' -100000 marks the concurrency conflict. The text is meant for the user, who has to
             ' reload before saving again.
             lErrNo = -100000
             sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+        Else
+            checkForDirtyRead = False
         End If
         Exit Function
 vbErrorHandler:
@@ -796,7 +798,7 @@ vbErrorHandler:
         ' it.
         endTaxYear = 999999999
         effStatus = "A" 'active
-        endEffDate = "12/31/9999"
+        endEffDate = #12/31/9999#
 
         'Find a unique random classification id
         oRandom = New Random
