@@ -477,6 +477,7 @@ PROC_ERR:
         End If
 
         If Not moTranConnect.tran.getTimeStampByClassName(msOBJECTNAME, mclassificationGroupId, lTaxYearIndex, sData, lErrNo, sErrDescr) Then
+            checkForDirtyRead = True
             Exit Function
         End If
 
@@ -492,6 +493,7 @@ PROC_EXIT:
         Exit Function
 
 PROC_ERR:
+        checkForDirtyRead = True
         If validateError(moErrorHandler, lErrNo, sErrDescr, "checkForDirtyRead", msOBJECTNAME) Then
             Resume PROC_EXIT
         Else
@@ -739,7 +741,9 @@ PROC_ERR:
             Exit Function
         End If
 
-        moTranConnect.setContext(False, lErrNo, sErrDescr)
+        If Not moTranConnect.setContext(False, lErrNo, sErrDescr) Then
+            Exit Function
+        End If
 
         If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Then
             Exit Function
