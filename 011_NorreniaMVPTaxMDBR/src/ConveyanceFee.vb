@@ -301,7 +301,8 @@ rtn:
                     oConveyanceFee = Nothing
                 Next iIndex
             End If
-
+        ElseIf lErrNo <> 0 Then
+            Exit Function
         End If
         Return True
         Exit Function
@@ -335,6 +336,7 @@ ErrorHandler:
         'This routine requires a proper context--a begin tax year.
         If goCalendar.obtainBegTaxYearUpdate(item("mbegTaxYear"), iTaxYear, lEffTaxYear, lErrNo, sErrDescr) = False Then Exit Function
 
+        mdtSaveChangeTimeStamp = item("mchangeTimeStamp")
         If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) = True Then Exit Function
 
         ' The old row ends one second before the new begin. A begin of 10:00:00 gives an end
@@ -348,6 +350,7 @@ ErrorHandler:
 
         item("mbegTaxYear") = lEffTaxYear
         item("meffStatus") = "I"
+        item("mendEffDate") = "12/31/9999"
 
         'Insert a copy of this object but set its effective status to "I"
         If goTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) = False Then Exit Function
@@ -522,7 +525,7 @@ ErrorHandler:
         'enter this process
         If goCalendar.findTaxYear(iTaxYear, lErrNo, sErrDescr) = False Then Exit Function
 
-        If IsDate(dtBegEffDate) = False Then dtBegEffDate = goOSInfo.getCurrentTimeStamp(0, "")
+        If dtBegEffDate = Date.MinValue Then dtBegEffDate = goOSInfo.getCurrentTimeStamp(0, "")
 
         ' We are using a shared tran connect object
         goTranConnect = oTranConnect
