@@ -116,14 +116,15 @@ ErrorHandler:
         msaveChangeTimeStamp = changeTimeStamp
         msaveBegEffDate = begEffDate
         goTranConnect = oTranConnect                       'assignment of the passed-in param to the local obj
-        ' A deleted record that was already saved only gets its stamp fields set here; no database
-        ' call is made.
+        ' A deleted record that was already saved gets its stamp fields set here and is then
+        ' retired.
         If (mbIsDeleted And Not mbIsNew) Then
             ' The fields are assigned directly so the setters do not flip hasChanged, which would
             ' clear isDeleted.
             mBegEffDate = dtEffDate
             mchangeTimeStamp = dtEffDate
             muserId = sUserID
+            If Not retire(iTaxYear, lErrNo, sErrDescr) Then Exit Function
         ElseIf (mbHasChanged And Not mbIsNew) Then
             mBegEffDate = dtEffDate
             mchangeTimeStamp = dtEffDate
@@ -204,6 +205,7 @@ ErrorHandler:
         If checkForDirtyRead(iTaxYear, sUserID, sEffStatus, dtsaveChangeTimeStamp, lErrNo, sErrDescr) Then
             Exit Function
         End If
+        If Not lErrNo = 0 Then Exit Function
         'end the old time
         dtsaveBegEffDate = DateAdd(Microsoft.VisualBasic.DateInterval.Second, -1, begEffDate)
         ' The old begin year is read here, before begTaxYear is reassigned below. The old row ends
@@ -238,6 +240,7 @@ ErrorHandler:
             If checkForDirtyRead(iTaxYear, sUserID, sEffStatus, dtsaveChangeTimeStamp, lErrNo, sErrDescr) Then
                 Exit Function
             End If
+            If Not lErrNo = 0 Then Exit Function
             'end the old time
             dtsaveBegEffDate = DateAdd(Microsoft.VisualBasic.DateInterval.Second, -1, begEffDate)
             ' The old begin year is read here, before begTaxYear is reassigned below. The old row

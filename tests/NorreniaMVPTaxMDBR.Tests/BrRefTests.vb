@@ -248,4 +248,24 @@ Public Class BrRefTests
                       Assert.Equal(12346, oMasked.counter)
                   End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Counter_MarkedDeletedAndSaved_IsNoLongerActive()
+        RunWithin(Sub()
+                      Dim oCounter As New Counter
+                      oCounter.createNew(2444, 700, "RF")
+                      Assert.True(oTranConnect.setContext(False, lErrNo, sErrDescr), sErrDescr)
+                      Assert.True(oCounter.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim oRead As New Counter
+                      oRead.counterId = oCounter.counterId
+                      Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+                      oRead.isDeleted = True
+                      Thread.Sleep(1100)
+                      Assert.True(oRead.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim oGone As New Counter
+                      oGone.counterId = oCounter.counterId
+                      Assert.False(oGone.getInfo(TAXYEAR, lErrNo, sErrDescr))
+                  End Sub)
+    End Sub
 End Class
