@@ -499,10 +499,9 @@ trap:
                 ' A failed unpack stops the loop and returns False, leaving the rows already added
                 ' in the collection.
                 If Not Me.Unpack(objCreditSetup, sColumnInfo, drow, 0, lErrNo, sErrDescr) Then Exit Function
-                If Not checkCollection(colCreditSetup, CStr(objCreditSetup.CreditSetupId)) Then
-                    ' Items are keyed by FundId. Collection.Add raises an error when that key is
-                    ' already present, which jumps to trap and returns False with the items added
-                    ' so far still in the collection.
+                If Not checkCollection(colCreditSetup, CStr(objCreditSetup.FundId)) Then
+                    ' Items are keyed by FundId. A row whose FundId is already present is skipped,
+                    ' so Collection.Add is never given a key it already holds.
                     colCreditSetup.Add(objCreditSetup, CStr(objCreditSetup.FundId))
                     ' This is set only once a row has been added, so an empty result table returns
                     ' False even though the query succeeded.
@@ -620,7 +619,7 @@ Public Class DataConversion
                     ' Integer range raises OverflowException to the caller.
                     iConvertedInteger = Convert.ToDouble(integerValue)
                 Else
-                    If integerValue <> String.Empty Then
+                    If TypeOf integerValue Is String AndAlso CStr(integerValue) <> String.Empty Then
                         iConvertedInteger = Convert.ToDouble(integerValue)
                     End If
                 End If
