@@ -107,14 +107,14 @@ Public Class DTCPayment
 
     Public Property PaymentType() As Integer
         Get
-            PaymentType = mColProperties.Item("PaymentType")
+            PaymentType = mColProperties.Item("PaymentMode")
         End Get
         Set(ByVal Value As Integer)
-            If mColProperties.Item("PaymentType") <> Value Then
+            If mColProperties.Item("PaymentMode") <> Value Then
                 HasChanged = True
             End If
-            Call mColProperties.Remove("PaymentType")
-            Call InitializeProperty("PaymentType", Value)
+            Call mColProperties.Remove("PaymentMode")
+            Call InitializeProperty("PaymentMode", Value)
         End Set
     End Property
 
