@@ -57,8 +57,10 @@ Public Class DTCTran
             Return mColProperties.Item("DTCMainId")
         End Get
         Set(ByVal Value As Integer)
-            ' Like the id, this setter never sets HasChanged, so changing DTCMainId alone
-            ' leaves the object unmarked.
+            ' HasChanged is raised only on a real difference and is never cleared here.
+            If mColProperties.Item("DTCMainId") <> Value Then
+                HasChanged = True
+            End If
             Call mColProperties.Remove("DTCMainId")
             Call InitializeProperty("DTCMainId", Value)
         End Set
