@@ -125,11 +125,11 @@ Public Class DelActchargesMaint : Inherits Base
                                                  dtTable, lErrNo, sErrDescr) Then Exit Function
 
         If dtTable.Rows.Count > 0 Then
-            ' The result of Unpack is not checked, so a failed unpack still leads to True below.
-            Call Unpack(Me, sData, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+            ' A failed unpack returns False so the caller does not read partly loaded properties.
+            If Not Unpack(Me, sData, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
         End If
 
-        ' True whenever the query itself succeeded, even when no row was found. Callers must check
+        ' True whenever the query and any unpack succeeded, even when no row was found. Callers must check
         ' dtTable.Rows.Count to tell whether the properties were loaded.
         Return True
 
