@@ -529,7 +529,7 @@ ErrorHandler:
         ' Only the first row is read; its user, status and change stamp are the values
         ' compared for conflicts.
         For lCtr = LBound(sData, 2) To UBound(sData, 2)
-            If lCtr > 0 Then GoTo CleanUp
+            If lCtr > 0 Then Exit For
             ''' populate fields that might have changed
             sUserId = sData(7, lCtr)
             sEffStatus = sData(8, lCtr)
@@ -576,8 +576,8 @@ ErrorHandler:
 
         resetSavedValues = False
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = dtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
         begTaxYear = mlSaveBegTaxYear
