@@ -14,12 +14,17 @@ Public Class Dictionary
 
     Public Sub Add(ByVal x As Object, ByVal skey As Object)
 
-        Dictionary.Add(x, skey)
+        Dictionary.Add(skey, x)
 
     End Sub
 
     Public Function keys() As Collection
-        Return Dictionary.Keys
+        Dim c As New Collection
+        Dim k As Object
+        For Each k In Dictionary.Keys
+            c.Add(k)
+        Next
+        Return c
     End Function
 
     Public Sub RemoveAll()
