@@ -116,7 +116,7 @@ Public Class HCDZoing
 		' Reset before the lookup, so entries from an earlier call are dropped even if this lookup
 		' fails.
 		mcolHCDZoning = New Collection
-		' A failed lookup leaves the collection empty and getInfo still returns True.
+		' A failed lookup leaves the collection empty and getInfo returns False.
 		If goTranConnect.tran.getHCDZoning(propertyId, lEffTaxYear, strQRow, dtTable, lErrno, sErrDescr) Then
 			If dtTable.Rows.Count > 0 Then
 				oHCDZoning = New BR.HCDZoing
@@ -126,6 +126,8 @@ Public Class HCDZoing
 					mcolHCDZoning.Add(oHCDZoning, oHCDZoning.Id)
 				End If
 			End If
+		Else
+			Exit Function
 		End If
 		
 		getInfo = True
