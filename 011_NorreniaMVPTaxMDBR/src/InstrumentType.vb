@@ -117,9 +117,11 @@ Imports Norrenia.MVPTax.MD.TR
         ' Random.Next gives a non-negative Integer. The loop draws again until no stored row of
         ' this class has that id. The Random is seeded from the clock, so two creates in quick
         ' succession may draw the same values.
+        lErrNo = 0
         Do
             item("mInstrumentTypeId") = oRandom.Next
-        Loop While Not isIdAvailable(lErrNo, sErrDescr)
+        Loop While Not isIdAvailable(lErrNo, sErrDescr) AndAlso lErrNo = 0
+        If lErrNo <> 0 Then GoTo ExitHandler
 
         'insert the row
         If Not moTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) Then GoTo ExitHandler
@@ -147,8 +149,8 @@ ExitHandler:
         Dim sData(,) As String
         Dim lCount As Integer
 
-        ' Starts True, so any early exit below reports the id as available.
-        isIdAvailable = True
+        ' Starts False, so any early exit below reports the id as unavailable.
+        isIdAvailable = False
 
         'set into read only mode
         If Not goTranConnect.setContext(False, lErrNo, sErrDescr) Then Exit Function
@@ -158,12 +160,12 @@ ExitHandler:
 
         ' The count comes back as text in the first cell.
         lCount = CType(sData(0, 0), Integer)
-        If lCount > 0 Then
-            isIdAvailable = False
+        If lCount = 0 Then
+            isIdAvailable = True
         End If
 
-        ' This function does not say whether the id is available when
-        ' an error occurs (does not set isIdAvailable false).
+        ' When an error occurs this function leaves isIdAvailable False
+        ' and the error code set.
 
         Exit Function
 ErrorHandler:
@@ -202,6 +204,7 @@ ErrorHandler:
         ' Retiring adds an inactive row starting at the new beginning tax year rather than
         ' removing rows, so earlier tax years still see the type as it was.
         item("mbegTaxYear") = iBegTaxYear
+        item("mendEffDate") = "12/31/9999"
         item("meffStatus") = "I"
         If Not moTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) Then Exit Function
 
@@ -226,7 +229,7 @@ ErrorHandler:
         Dim sData(,) As String
         Dim iBegYear As Integer
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iBegYear, lErrNo, sErrDescr) Then Exit Function
 
@@ -263,15 +266,15 @@ ErrorHandler:
 
         Dim oIT As InstrumentType
 
-        ' ReDim without Preserve gives a new array with Index + 1 columns. Only column Index is
-        ' filled, and earlier contents are discarded.
-        ReDim sData(17, Index)
+        ' ReDim Preserve grows the array to Index + 1 columns when needed. Only column Index is
+        ' filled, and earlier columns are kept.
+        If sData Is Nothing OrElse UBound(sData, 2) < Index Then ReDim Preserve sData(18, Index)
 
         oIT = oInstrumentType
 
         ' Layout, one column per object: row 0 is the id, 1 the description, 2-5 tax years and
         ' effective dates, 6-13 flags and display order, 14 status, 15 user, 16 timestamp, 17
-        ' transfer parameter id.
+        ' transfer parameter id, 18 exempt.
         sData(0, Index) = oIT("mInstrumentTypeId")
         sData(2, Index) = oIT("mbegTaxYear")
         sData(3, Index) = oIT("mendTaxYear")
@@ -292,6 +295,7 @@ ErrorHandler:
         sData(14, Index) = oIT("meffStatus")
         sData(16, Index) = oIT("mchangeTimeStamp")
         sData(17, Index) = oIT("mTransParamId")
+        sData(18, Index) = oIT("mexempt")
         
         pack = True
 
