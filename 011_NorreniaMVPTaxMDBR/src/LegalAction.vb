@@ -395,7 +395,7 @@ Public Class LegalAction
 
 			If Not goCalendar.effTaxYearByTaxYear(iTaxYear, effTaxYear, lErrNo, sErrDescr) Then Exit Function
 			If goTranConnect.setContext(False, lErrNo, sErrDescr) Then
-				If goTranConnect.tran.getLegalActionByPropertyId(PropertyId, iTaxYear, effTaxYear, sPropertyFilter, dtTable, lErrNo, sErrDescr) Then
+				If goTranConnect.tran.getLegalActionByPropertyId(iPropertyId, iTaxYear, effTaxYear, sPropertyFilter, dtTable, lErrNo, sErrDescr) Then
 					If dtTable.Rows.Count > 0 Then
 						getLegalActionInfo = True
 					End If
