@@ -85,9 +85,11 @@ ErrHand:
             'ex.  50-abc-123
             sItem = Trim(sItem)
             sItem = Replace(sItem, "-", " ")
-            ' This is a single pass, so three spaces become two, and the Split below then yields
-            ' an empty part.
-            sItem = Replace(sItem, "  ", " ")
+            ' This repeats until only single spaces remain, so the Split below yields no empty
+            ' part between separators.
+            Do While InStr(sItem, "  ") > 0
+                sItem = Replace(sItem, "  ", " ")
+            Loop
 
             'arrangement method
             Dim aMask As String() = sMask.Split("-")
@@ -155,7 +157,7 @@ NextArrayItem:
             'ex.  sCaseNo = "A."   sWork="30-000"   result   "30 000 "
             If bEnforceMask Then
                 ' With enforcement, only a trailing dash is dropped. Without it,
-                ' removeSpecialCharacterFromEnd drops the last character whatever it is.
+                ' removeSpecialCharacterFromEnd drops the last character unless it is a letter or digit.
                 vAlphanumeric = Mid(tTargetFormat, Len(tTargetFormat), 1)
                 If vAlphanumeric = "-" Then tTargetFormat = Mid(tTargetFormat, 1, Len(tTargetFormat) - 1)
                 maskString = tTargetFormat
@@ -169,9 +171,13 @@ NextArrayItem:
     End Function
     Private Function removeSpecialCharacterFromEnd(ByVal sNewItem As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrdescr As String = "") As String
         On Error GoTo ErrHand
-        ' Always removes exactly one character. An empty input makes Mid fail, which sets lErrno
-        ' and returns Nothing.
-        removeSpecialCharacterFromEnd = Mid(sNewItem, 1, Len(sNewItem) - 1)
+        ' Removes one character unless it is a letter or digit. An empty input makes Mid fail,
+        ' which sets lErrno and returns Nothing.
+        If Right(sNewItem, 1) Like "[A-Za-z0-9]" Then
+            removeSpecialCharacterFromEnd = sNewItem
+        Else
+            removeSpecialCharacterFromEnd = Mid(sNewItem, 1, Len(sNewItem) - 1)
+        End If
         Exit Function
 ErrHand:
         lErrno = Err.Number
