@@ -17,8 +17,8 @@ Public Class Miscellaneous
     End Function
     ''' <summary>
     ''' sData must have at least 10 elements when iBillType is 0 and at least 2 otherwise, or the
-    ''' clearing loop throws. Any exception lands in the empty Catch, which has no Return, so the
-    ''' function gives False.
+    ''' clearing loop throws. Any exception is passed to errHandle in the Catch, which has no Return,
+    ''' so the function gives False.
     ''' </summary>
     Public Shared Function CheckJournalInfo(ByVal iPropertyid As Integer, ByVal iTaxYear As Integer, ByRef sData As String(), Optional ByVal lErrNo As Integer = 0, Optional ByVal sErrDescr As String = "", Optional ByRef sDisplay As String = "", Optional ByVal iBillType As Integer = 0) As Boolean
         Try
@@ -35,7 +35,7 @@ Public Class Miscellaneous
             If Not goTranConnect.setContext(False, lErrNo, sErrDescr) Then Return False
             Return goTranConnect.tran.CheckJournalInfo(iPropertyid, iTaxYear, sData, lErrNo, sErrDescr, sDisplay, iBillType)
         Catch ex As Exception
-
+            errHandle(ex)
         End Try
     End Function
     ''' <summary>
