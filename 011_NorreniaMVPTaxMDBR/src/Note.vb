@@ -173,12 +173,12 @@ Inherits Base
 
 	Public Property taxYear() As Integer
 		Get
-            taxYear = mColProperties.Item("taxYear")
+            taxYear = mColProperties.Item("begTaxYear")
 		End Get
 		Set(ByVal Value As Integer)
-            If (mColProperties.Item("taxYear") <> Value) Then
+            If (mColProperties.Item("begTaxYear") <> Value) Then
                 HasChanged = True
-                mColProperties.Item("taxYear") = Value
+                mColProperties.Item("begTaxYear") = Value
             End If
 		End Set
 	End Property
@@ -233,9 +233,9 @@ Inherits Base
                             mcolNote.Add(oNote, CStr(oNote.Id))
                         End If
                     Next lRow
+                    getInfo = True
                 End If
             End If
-            getInfo = True
         Catch ex As Exception
             ErrHandle(ex)
             Exit Function
