@@ -448,8 +448,8 @@ ErrLabel:
 
         'set object variables to their saved state
         isNew = mbSaveIsNew
-        isDeleted = mbSaveIsDeleted
         hasChanged = mbSaveHasChanged
+        isDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
         begTaxYear = mlSaveBegTaxYear
