@@ -701,14 +701,14 @@ ErrorHandler:
                     If .mColDBNames.Contains(sKey) Then
                         ' A null column is replaced by an empty value chosen from the runtime type
                         ' of the value already stored under that key, not from the property's
-                        ' declared type. Integers become 0, dates become 1/1/1910, and every other
-                        ' type, strings included, becomes a single space rather than an empty
-                        ' string.
+                        ' declared type. Integers, Doubles and Decimals become 0, dates become
+                        ' 1/1/1910, and every other type, strings included, becomes a single space
+                        ' rather than an empty string.
                         If dtRow.Item(.mColDBNames.Item(sKey)) Is DBNull.Value Then
                             sOut = .mColProperties.Item(iNCount).GetType.ToString   'get type of the value
                             '*** Use the value returned by GetType to set variable / property to base ("empty") value
                             Select Case sOut
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Double", "System.Decimal"
                                     .mColProperties.Item(iNCount) = 0
                                 Case "System.DateTime"
                                     ' This fixed date stands in for a null date column. The
@@ -716,8 +716,7 @@ ErrorHandler:
                                     .mColProperties.Item(iNCount) = CDate("1/1/1910")
                                 Case Else
                                     ' Strings and any type not listed above receive a single
-                                    ' space. That includes Double values, for types other than
-                                    ' Int32 and DateTime.
+                                    ' space.
                                     .mColProperties.Item(iNCount) = " "
                             End Select
                         Else
