@@ -1436,7 +1436,7 @@ L1:
                               ByRef sCont1 As Boolean, _
                               ByRef sCont2 As Boolean, _
                               Optional ByRef bPartyChanged As Boolean = False, _
-                              Optional ByVal iNSFValue As Integer = 0, _
+                              Optional ByRef iNSFValue As Integer = 0, _
                               Optional ByVal iNSFFeeValue As Integer = 0, _
                               Optional ByVal lErrNo As Integer = 0, _
                               Optional ByVal sErrDescr As String = "" _
@@ -1489,33 +1489,33 @@ L1:
 
     End Function
 
-    Public Function fillInfo(ByVal sName As String, _
-                             ByVal sNameSuffix As String, _
-                             ByVal sAttnLine As String, _
-                             ByVal sStreetNumber As String, _
-                             ByVal sStreetDir As String, _
-                             ByVal sStreetName As String, _
-                             ByVal sStreetSuffix As String, _
-                             ByVal sZipCode As String, _
-                             ByVal sCity As String, _
-                             ByVal sState As String, _
-                             ByVal sCountry As String, _
-                             ByVal iGovEmployee As Integer, _
-                             ByVal iBankruptcy As Integer, _
-                             ByVal sSocSecNo As String, _
-                             ByVal sPhoneNo As String, _
-                             ByVal sOptPhoneNo As String, _
-                             ByVal iOptPhoneType As Integer, _
-                             ByVal sEmailAddress As String, _
-                             ByVal lPartyID As Integer, _
-                             ByVal sPartyFirstName As String, _
-                             ByVal sPartyMiddleInit As String, _
-                             ByVal sPartyLastName As String, _
-                             ByVal iBusAddress As Integer, _
-                             ByVal sStreetSuffixDirection As Integer, _
-                             ByVal sSecondaryAddress As String, _
-                             ByVal lreasonForChangeId As Integer, _
-                             ByVal sReasonForChangeDescr As String, _
+    Public Function fillInfo(ByRef sName As String, _
+                             ByRef sNameSuffix As String, _
+                             ByRef sAttnLine As String, _
+                             ByRef sStreetNumber As String, _
+                             ByRef sStreetDir As String, _
+                             ByRef sStreetName As String, _
+                             ByRef sStreetSuffix As String, _
+                             ByRef sZipCode As String, _
+                             ByRef sCity As String, _
+                             ByRef sState As String, _
+                             ByRef sCountry As String, _
+                             ByRef iGovEmployee As Integer, _
+                             ByRef iBankruptcy As Integer, _
+                             ByRef sSocSecNo As String, _
+                             ByRef sPhoneNo As String, _
+                             ByRef sOptPhoneNo As String, _
+                             ByRef iOptPhoneType As Integer, _
+                             ByRef sEmailAddress As String, _
+                             ByRef lPartyID As Integer, _
+                             ByRef sPartyFirstName As String, _
+                             ByRef sPartyMiddleInit As String, _
+                             ByRef sPartyLastName As String, _
+                             ByRef iBusAddress As Integer, _
+                             ByRef sStreetSuffixDirection As Integer, _
+                             ByRef sSecondaryAddress As String, _
+                             ByRef lreasonForChangeId As Integer, _
+                             ByRef sReasonForChangeDescr As String, _
                              Optional ByRef bPartyChanged As Boolean = False, _
                              Optional ByRef iNSFValue As Integer = 0, _
                              Optional ByVal iNSFFeeValue As Integer = 0, _
@@ -1718,6 +1718,10 @@ L1:
                 Me.Cont2 = "C"
             Else
                 Me.Cont2 = " "
+            End If
+
+            If storeNSFFlag(iNSFValue, iNSFFeeValue, lErrNo, sErrDescr) = True Then
+                Me.bankruptcy = iNSFValue
             End If
 
         Catch ex As Exception
@@ -2190,13 +2194,14 @@ L1:
         Dim cFlag As Flag
         Dim bNew As Boolean
 
-        ' There is at most one live flag per type. An existing, undeleted flag of this type is
-        ' updated in place rather than duplicated.
-        If flagExists(iFlagType, lErrNo, sErrDescr) = False Then
+        ' There is at most one flag per type. An existing flag of this type is updated in place
+        ' rather than duplicated; one marked deleted is made live again first.
+        If checkCollection(mcolFlag, CStr(iFlagType)) = False Then
             cFlag = New Flag
             bNew = True
         Else
             cFlag = mcolFlag.Item(CStr(iFlagType))
+            mcolFlag.Item(CStr(iFlagType)).IsDeleted = False
         End If
 
         If cFlag.storeFlag(iTaxYear, iFlagType, sNote, iDuration, iFlagOrigin, iUserRemovable, _
