@@ -126,9 +126,9 @@ Public Class PartyProperty : Inherits Base
 
             Dim oApartyProperty As PartyProperty
             For Each oApartyProperty In Me.colPartyProperty
-                ' Child links are cloned one by one, but they are added without the type keys that
+                ' Child links are cloned one by one and added under the same type keys that
                 ' getInfo uses.
-                .colPartyProperty.Add(oApartyProperty.clone(lErrNo, sErrDescr))
+                .colPartyProperty.Add(oApartyProperty.clone(lErrNo, sErrDescr), CStr(oApartyProperty.partyType))
             Next
 
             .EndEffDate = Me.EndEffDate
@@ -136,9 +136,13 @@ Public Class PartyProperty : Inherits Base
             .partyPropertyId = Me.partyPropertyId
             .partyType = Me.partyType
             ' theParty and theProperty are assigned, not cloned, so the copy shares those objects
-            ' with this one. partyId and propertyId are only set through these setters.
+            ' with this one. partyId is only set through the theParty setter; propertyId is copied
+            ' directly, and theProperty only when one is attached.
             .theParty = Me.theParty
-            .theProperty = Me.theProperty
+            .propertyId = Me.propertyId
+            If TypeOf mColProperties.item("theProperty") Is RealProperty Then
+                .theProperty = Me.theProperty
+            End If
 
             ' HasChanged must be copied after the setters above, because setting theParty or
             ' partyType can set HasChanged to True on the copy.
