@@ -317,11 +317,13 @@ Public Class Payment
                         If dtRow.Item(.mColDBNames(sKey).ToString) Is System.DBNull.Value Then
                             ' The null default is picked by the runtime type of the value this
                             ' property holds now, not by the column type. An Integer gives 0 and a
-                            ' Date gives 1/1/1910. Anything else becomes String.Empty, including a
-                            ' Decimal loaded from an earlier row.
+                            ' Date gives 1/1/1910. A Decimal gives 0D, and anything else becomes
+                            ' String.Empty.
                             Select Case .mColProperties.Item(lCount).GetType.ToString
                                 Case "System.Int32"
                                     .mColProperties.Item(lCount) = 0
+                                Case "System.Decimal"
+                                    .mColProperties.Item(lCount) = 0D
                                 Case "System.DateTime"
                                     ' A null date loads as 1/1/1910, so the date properties return
                                     ' that date rather than Nothing.
