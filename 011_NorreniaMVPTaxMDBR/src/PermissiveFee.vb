@@ -242,7 +242,7 @@ bye:
 		If goCalendar.obtainBegTaxYearUpdate(Me.Item("mbegTaxYear"), iTaxYear, iNewBegTaxYear, lErrno, sErrdescr) = False Then Exit Function
 
 		'set Conetxt
-		goTranConnect.setContext(False, lErrno, sErrdescr)
+		If goTranConnect.setContext(False, lErrno, sErrdescr) = False Then Exit Function
 		If checkForDirtyRead(iTaxYear, lErrno, sErrdescr) = True Then Exit Function
 		' The prior version ends one second before the new begin date. For example, a new begin of
 		' 1/1/2006 00:00:00 closes the old row at 12/31/2005 23:59:59.
@@ -330,7 +330,7 @@ bye:
 
 		If goTranConnect.setContext(False, lErrno, sErrdescr) = False Then Exit Function
 
-		If goTranConnect.tran.countIdByClassName(msOBJECTNAME, Me.Item("mTransParamID"), sData, lErrno, sErrdescr) = False Then Exit Function
+		If goTranConnect.tran.countIdByClassName(msOBJECTNAME, Me.Item("mpermissiveFeeID"), sData, lErrno, sErrdescr) = False Then Exit Function
 		iCount = sData(0, 0)
 
 		If iCount > 0 Then
@@ -348,9 +348,10 @@ bye:
 		Dim iCurrentTaxYear As Integer
 		Dim sData(,) As String
 
-		If goCalendar.effTaxYearByTaxYear(iTaxYear, iCurrentTaxYear, lErrno, sErrdescr) = False Then Exit Function
-		If goTranConnect.tran.getTimeStampByClassName(msOBJECTNAME, Me.Item("mTransParamID"), iCurrentTaxYear, sData, lErrno, sErrdescr) = False Then Exit Function
-		' True means another save has changed the stored timestamp since this record was read.
+		If goCalendar.effTaxYearByTaxYear(iTaxYear, iCurrentTaxYear, lErrno, sErrdescr) = False Then Return True
+		If goTranConnect.tran.getTimeStampByClassName(msOBJECTNAME, Me.Item("mpermissiveFeeID"), iCurrentTaxYear, sData, lErrno, sErrdescr) = False Then Return True
+		' True means another save has changed the stored timestamp since this record was read,
+		' or the stored timestamp could not be read.
 		' Callers stop on True and report lErrno -100000 so the form can refresh.
 		If mdtSaveChangeTimeStamp <> CDate(sData(0, 0)) Then
 			checkForDirtyRead = True
@@ -411,7 +412,7 @@ bye:
 		addAttribute(muserID, "muserId", 8, True, mcolAttributes)
 		addAttribute(mchangeTimeStamp, "mchangeTimeStamp", 7, True, mcolAttributes)
 		addAttribute(meffStatus, "meffStatus", 8, True, mcolAttributes)
-		' unPack, isIdAvailable and checkForDirtyRead read the transfer parameter by this key.
+		' unPack reads the transfer parameter by this key.
 		addAttribute(mtransferParameterID, "mTransParamID", 3, True, mcolAttributes)
 		addAttribute(mbhasChanged, "mhasChanged", 11, False, mcolAttributes)
 		addAttribute(mbisNew, "misNew", 11, False, mcolAttributes)
