@@ -343,7 +343,7 @@ GoExit:
 
         ' After the For loop, lIndex is one past the upper bound, so lIndex - 1 is the last event.
         ' For bounds 0 to 4, lIndex is 5 and entry 4 is checked.
-        If sEventArray(1, lIndex - 1) <> 1313 Then
+        If myStringUBound(sEventArray, 2) <> -1 AndAlso sEventArray(1, lIndex - 1) <> 1313 Then
             'Close Record Added but hasn not been persisted
             Call unlockMe()
         End If
@@ -468,6 +468,7 @@ SignOn:
             Else
 LogIn:
                 If iCalendarId = iLastId Then
+                    bNotAvailable = True
                     GoTo SignOn
                 Else
                     iLastId = iCalendarId
