@@ -359,13 +359,15 @@ Public Class RecordingInfo
 
         On Error GoTo Err_Renamed
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         ' Maps the requested tax year to the begin tax year of the row in effect, which is the key
         ' used to read it back.
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iBegTaxYear, lErrNo, sErrDescr) Then GoTo Exit_Function
         If Not moTranConnect.tran.getRecordingInfo(mrecordingInfoId, iBegTaxYear, sData, lErrNo, sErrDescr) Then GoTo Exit_Function
         If Me.unPackDates(sData, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+
+            checkForDirtyRead = False
 
             ' A stored timestamp that differs from the one captured at the start of persist means
             ' another save happened since this record was loaded. The -100000 code lets the caller
@@ -384,7 +386,7 @@ Exit_Function:
 
 Err_Renamed:
         ' Errors are passed to validateError to fill lErrNo and sErrDescr. The function's return
-        ' stays False.
+        ' stays True.
         If (Not validateError(moErrorHandler, lErrNo, sErrDescr, "checkForDirtyRead", msOBJECTNAME)) Then
 
         End If
@@ -453,7 +455,7 @@ Err_Renamed:
         effStatus = "A"
         ' New rows are open-ended. The far-future end date and end tax year mark them as current
         ' until a later update or retire closes them.
-        endEffDate = "12/31/9999"
+        endEffDate = #12/31/9999#
         begTaxYear = iBegTaxYear ' This value should come from the Calendar operator via obtainBegTaxYearCreate function call above
         endTaxYear = 999999999
 
@@ -462,9 +464,12 @@ Err_Renamed:
         ' Random nonnegative ids are drawn until the count query finds no existing row with that
         ' id. Setting recordingInfoId flags hasChanged, and persist clears it after a successful
         ' create.
+        lErrNo = 0
         Do
             recordingInfoId = oRandom.Next
-        Loop Until isIdAvailable(lErrNo, sErrDescr)
+            If isIdAvailable(lErrNo, sErrDescr) Then Exit Do
+            If lErrNo <> 0 Then GoTo Exit_Function
+        Loop
 
         If (Not moTranConnect.tran.insertRecordingInfo(mrecordingInfoId, mbegTaxYear, mendTaxYear, mbegEffDate, mendEffDate, minstrumentType, minstrumentNumber, minstrumentDate, mrecordedDate, mbookType, mbookNumber, mpageNumber, muserId, meffStatus, mchangeTimeStamp, mtheProperty.propertyId, lErrNo, sErrDescr)) Then GoTo Exit_Function
 
@@ -572,7 +577,7 @@ Err_Renamed:
 
         On Error GoTo Err_Renamed
 
-        isIdAvailable = True
+        isIdAvailable = False
 
         If (Not goTranConnect.setContext(False, lErrNo, sErrDescr)) Then GoTo Exit_Function
 
@@ -758,6 +763,7 @@ Err_Renamed:
             .begEffDate = sData(3, iIndex)
             .begTaxYear = sData(1, iIndex)
             .bookNumber = sData(10, iIndex)
+            .bookType = CShort(sData(9, iIndex))
             .changeTimeStamp = sData(14, iIndex)
             .effStatus = sData(13, iIndex)
             .endEffDate = sData(4, iIndex)
