@@ -32,7 +32,7 @@ Partial Public Class SDatNewConstruction
         Me.InitializeProperty("assmt_change_reason", " ", "massmt_change_reason")
         ' Unlike the other entries, this default is a date, taken from dtNow when the object is
         ' built. unPackme therefore treats a null column for this key as a DateTime and stores its
-        ' fixed date string.
+        ' fixed fallback date.
         Me.InitializeProperty("assmt_lastactivity_date", dtNow, "massmt_lastactivity_date")
         ' Rows are read by the database name given as the third argument here, not by the key. The
         ' key passed here is the one whose presence unPackme and the Load methods check.
@@ -1020,7 +1020,7 @@ Partial Public Class SDatNewConstruction
         End Get
         Set(ByVal Value As Date)
             ' The comparison is against whatever the entry holds. After unPackme has stored its
-            ' fallback date string, that string is converted to a date for this comparison.
+            ' fallback date, that date is compared directly.
             If mColProperties.Item("assmt_lastactivity_date") <> Value Then
                 Me.HasChanged = True
                 mColProperties.Item("assmt_lastactivity_date") = Value
@@ -1132,9 +1132,9 @@ Partial Public Class SDatNewConstruction
                         If dtRow.Item(.mColDBNames(loKey)) Is DBNull.Value Then
                             'store the default value
                             Const dInt As Int32 = 0
-                            ' This fallback is stored as a String, not a Date. The entry's type
-                            ' changes to String, and the Date accessor converts it on each read.
-                            Const dDate As String = "1/1/1910"
+                            ' This fallback is stored as a Date, so the entry keeps its DateTime
+                            ' type across repeated loads.
+                            Const dDate As Date = #1/1/1910#
                             Const dStr As String = " "
                             ' The type tested is that of the value held now, not the column's
                             ' type. On a record loaded before, an entry last filled with a column
@@ -1244,9 +1244,10 @@ Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") A
         If dttable.Rows.Count > 0 Then
             ' Only the first row is unpacked into this object. Any further rows stay in dttable
             ' for the caller. With zero rows, the object keeps its current values and the function
-            ' still returns True. unPackme's own result is not checked here, so a failed unpack
-            ' still returns True.
-            unPackme(Me, sDatNewConstructionData, dttable.Rows(0), 0, lErrNo, sErrDescr)
+            ' still returns True. A failed unpack returns False.
+            If unPackme(Me, sDatNewConstructionData, dttable.Rows(0), 0, lErrNo, sErrDescr) = False Then
+                Exit Function
+            End If
         End If
 
         ' Reached only after both calls succeeded. The rows in dttable are returned through the
