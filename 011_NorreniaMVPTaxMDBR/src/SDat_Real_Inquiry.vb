@@ -1412,7 +1412,7 @@ Public Class SDat_Real_Inquiry
     ''' Loads the record for one property, tax year and effective date into this object and caches
     ''' the object under its property id. dttable goes back to the caller holding every row the
     ''' query returned, though only the first is unpacked. Returns False when setContext or the
-    ''' query returns False, or when a runtime error occurs. lErrNo and sErrDescr are passed through
+    ''' query returns False, when unpacking fails, or when a runtime error occurs. lErrNo and sErrDescr are passed through
     ''' to those calls and to the error handler.
     ''' </summary>
     Public Function getInfo(ByVal mPropertyid As Integer, ByVal iTaxYear As Integer, ByVal dtEffDate As Date, _
@@ -1438,10 +1438,12 @@ Public Class SDat_Real_Inquiry
                 ' argument, and it carries no tax year or date. Collection.Add raises an error for
                 ' a key already present, so the Add runs only when checkCollection returns False.
                 If Not checkCollection(mcolSDATRealInquiry, CStr(propertyid)) Then mcolSDATRealInquiry.Add(Me, CStr(propertyid))
+            Else
+                Exit Function
             End If
         End If
-        ' True means the context and query calls succeeded. It does not mean a row was found or
-        ' unpacked.
+        ' True means the context and query calls succeeded, and any row found was unpacked. It
+        ' does not mean a row was found.
         getInfo = True
 PROC_EXIT:
         Exit Function
@@ -1475,10 +1477,10 @@ PROC_ERR:
                         ' value the key holds now, not from the column or property type. That
                         ' value is the constructor default or whatever an earlier load stored. A
                         ' key seeded with Int32 0, such as taxyear, comes back as 0 when its
-                        ' column is null. Any key whose held value is neither Int32 nor DateTime
-                        ' becomes a single space " ".
+                        ' column is null, as does a key holding a Decimal. Any key whose held value
+                        ' is neither Int32, Decimal nor DateTime becomes a single space " ".
                         Select Case .mColProperties.Item(i).GetType().ToString
-                            Case "System.Int32"
+                            Case "System.Int32", "System.Decimal"
                                 .mColProperties.Item(i) = 0
                             Case "System.DateTime"
                                 .mColProperties.Item(i) = "1/1/1910"
