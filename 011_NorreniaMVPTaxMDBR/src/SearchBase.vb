@@ -77,7 +77,7 @@ Public MustInherit Class SearchBase
         Dim sKey As String
         Dim sValue As String
         Dim sSearchCriteriaType As String
-        Dim sSearchString As String
+        Dim sSearchString As String = String.Empty
 
         If myStringUBound(sData, 2) >= 0 Then
             sSearchString = sSearchString & " Where "
@@ -105,13 +105,16 @@ Public MustInherit Class SearchBase
 
             If buildSQLConstruct("Trim(" & sTable & "." & sField & ")", sValue, sqlString, sSearchCriteriaType, bCaseSensitive, bCannotUseAdvancedWildCard) Then
                 sSearchString = sSearchString & sqlString
+                bFlag = True
             End If
-
-            bFlag = True
         Next iCount
 
         If sOrderBy = String.Empty Then sOrderBy = msDEFAULTORDERBYFIELD
-        buildSearchString = sSearchString.ToUpper
+        If bCaseSensitive Then
+            buildSearchString = sSearchString
+        Else
+            buildSearchString = sSearchString.ToUpper
+        End If
 
     End Function
 
