@@ -127,6 +127,7 @@ Partial Public Class SearchCriteria
             goTranConnect.setContext(False, 0, "")
 
             If goTranConnect.tran.getAllSearchCriteria(Me.searchType, iTaxRollYear, sWhereClause, oData, lErrno, sErrDescr) Then
+                mcolSearchCriteria.Clear()
                 For Each oRow In oData.Rows
                     oSCrit = New SearchCriteria
 
