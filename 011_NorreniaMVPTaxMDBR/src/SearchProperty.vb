@@ -1179,7 +1179,11 @@ ErrorHandler:
         Dim sName As String
         gbCOMPOUNDSEARCH = False
         On Error GoTo ErrorHandler
-        checkForSearchCriteriaType(sData)
+        If bFastFind <> 0 Then
+            checkForSearchCriteriaRealFastSearch(sData)
+        Else
+            checkForSearchCriteriaType(sData)
+        End If
         If Not buildResultSet(sDisplayView, lRow, lErrNo, sErrDescr) Then Exit Function
         If Not buildResultSetRealInfo(sDisplayView, lRow, lErrNo, sErrDescr) Then Exit Function
         gbCOMPOUNDSEARCH = False
@@ -1675,13 +1679,12 @@ CleanUp:
 
             If goTranConnect.tran.searchRealPropertySP(iPartyType, sName, lTaxSetId, lEffTaxYear, dtEffDate, sData, lResultLimit, bMoreRecords, sOrderBy, iOrderByType, lErrNo, sErrDescr) Then
                 If unPackReal(sData, lErrNo, sErrDescr) Then
-                    iCount = mcolSearchProperty.Count
+                    iCount = UBound(sData, 2) + 1
                     ReDim colResultSet(iCount, 4)
-                    For lIndex = 0 To iCount
+                    For lIndex = 0 To iCount - 1
                         colResultSet(lIndex, 0) = sData(2, lIndex)
-                        colResultSet(lIndex, 0) = mcolSearchProperty.Item(lIndex).propertyNumber
-                        colResultSet(lIndex, 0) = mcolSearchProperty.Item(lIndex).propertyNumber
-                        colResultSet(lIndex, 0) = mcolSearchProperty.Item(lIndex).propertyNumber
+                        colResultSet(lIndex, 1) = sData(12, lIndex)
+                        colResultSet(lIndex, 2) = CInt(sData(0, lIndex))
                     Next
                     Return True
                 End If
@@ -1699,7 +1702,8 @@ CleanUp:
             If goTranConnect.tran.searchRealProperty(sSearchString, lEffTaxYear, dtEffDate, sData, lResultLimit, _
                                                 bMoreRecords, sOrderBy, iOrderByType, lErrNo, sErrDescr, 0, "", False) Then
                 If unPackReal(sData, lErrNo, sErrDescr) Then
-                    iCount = mcolSearchProperty.Count
+                    iCount = UBound(sData, 2) + 1
+                    ReDim colResultSet(iCount, 4)
                     For lIndex = 0 To iCount - 1
                         colResultSet(lIndex, 0) = sData(2, lIndex)
                         colResultSet(lIndex, 1) = sData(12, lIndex)
@@ -1728,7 +1732,7 @@ ErrorHandler:
         getFundProFileList = False
         If Not goTranConnect.setContext(False, lErrNo, sErrDescr) Then Exit Function
 
-        If Not goCalendar.effTaxYearByTaxYear(lTaxYear, lEffTaxYear, 0, "") Then Exit Function
+        If Not goCalendar.effTaxYearByTaxYear(lTaxYear, lEffTaxYear, lErrNo, sErrDescr) Then Exit Function
 
         If Not goTranConnect.tran.getFundProFileList(dtTable, lEffTaxYear,
                                                     lErrNo, sErrDescr) Then Exit Function

@@ -81,6 +81,40 @@ Public Class BrLeftoverTests
         Assert.Equal(sOwner & " FRED", sData(22, 0))
     End Sub
 
+    ''' <summary>The same fast find asked of SearchProperty.searchReal, on the owner's party type, name and
+    ''' tax set.</summary>
+    <Fact>
+    Public Sub BR4_SearchRealWithFastFind_FindsThePropertyByOwnerAndTaxSet()
+        Dim sOwner As String = "QUICK" & oRandom.Next(100000, 999999)
+        Dim oProp As RealProperty = newActiveProperty("Q" & oRandom.Next(100000000, 999999999), sOwner & " FRED")
+        Dim oSite As New SiteAddress ' the search rows carry the site address's country code
+        oSite.PropertyId = oProp.propertyId
+        oSite.StrtName = "MAIN"
+        Assert.True(oSite.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim asRows(,) As String = {{"T_PartyProperty", "mpartyType", "680", "n"}, {"T_DeededOwner", "mname", sOwner & "*", "s"},
+                                   {"T_TaxDetail", "mtaxSetId", "910001", "n"}}
+        Dim oSearch As New SearchProperty
+        oSearch.colSearchCriteria = New Collection
+        Dim sCriteria(2, 2) As String
+        For i As Integer = 0 To 2
+            Dim oCriterion As New SearchCriteria
+            oCriterion.criteriaTable = asRows(i, 0)
+            oCriterion.criteriaName = asRows(i, 1)
+            oCriterion.criteriaType = asRows(i, 3)
+            oSearch.colSearchCriteria.Add(oCriterion, asRows(i, 0) & asRows(i, 1))
+            For j As Integer = 0 To 2
+                sCriteria(j, i) = asRows(i, j)
+            Next
+        Next
+        RunWithin(Sub()
+                      Dim sDisplay(,) As String = Nothing
+                      Dim colResults As Collection = Nothing
+                      Dim bMore As Boolean
+                      Assert.True(oSearch.searchReal(TAXYEAR, Now, sCriteria, 10, sDisplay, colResults, False, bMore, False, "", 0, 1, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(oProp.propertyNumber, CType(Assert.Single(colResults), SearchProperty).propertyNumber)
+                  End Sub)
+    End Sub
+
     <Fact>
     Public Sub BR4_ReactivateProperty_MakesAnInactivePropertyActiveAgain()
         Dim oProp As RealProperty = newActiveProperty("R" & oRandom.Next(100000000, 999999999), "GONE GARY")
