@@ -339,6 +339,8 @@ Public Class SearchRemittance
         Catch ex As Exception
             ' bReturn is still False here, because it is set only as the last step of the success
             ' path.
+            lErrNo = Err.Number
+            sErrDescr = ex.Message
             errHandle(ex)
         Finally
         End Try
