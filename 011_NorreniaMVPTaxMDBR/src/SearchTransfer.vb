@@ -721,12 +721,12 @@ nextSet_Error:
 
         Dim sSearch As String = buildSearchString(iTaxYear, dtEffDate, sData, sOrderBy, bCaseSensitive, bCannotUseAdvancedWildCard, lErrNo, sErrDescr)
 
-        If sSearch.Contains("T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'") Then
-            sSearch = sSearch.Replace("T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", " (T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O') ")
+        If InStr(1, sSearch, "T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", CompareMethod.Text) > 0 Then
+            sSearch = Replace(sSearch, "T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", " (T_TRANSFERHISTORY.MTRANSFERSTATUS = 'P' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O') ", 1, -1, CompareMethod.Text)
         End If
 
-        If sSearch.Contains("T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'") Then
-            sSearch = sSearch.Replace("T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", " (T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O') ")
+        If InStr(1, sSearch, "T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", CompareMethod.Text) > 0 Then
+            sSearch = Replace(sSearch, "T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' AND T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O'", " (T_TRANSFERHISTORY.MTRANSFERSTATUS = 'C' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'S' or T_TRANSFERHISTORY.MTRANSFERSTATUS = 'O') ", 1, -1, CompareMethod.Text)
         End If
 
         If goCalendar.effTaxYearByTaxYear(iTaxYear, lTaxYear, lErrNo, sErrDescr) = gbFALSE Then Exit Function
@@ -864,7 +864,7 @@ unPack_Error:
                                        Optional ByRef lErrNo As Integer = 0, _
                                        Optional ByRef sErrDescr As String = "") As String
         Dim bConnected As Boolean
-        Dim sSearch As String
+        Dim sSearch As String = ""
         Dim iIndex As Integer
         Dim sTableName As String
         Dim sField As String
@@ -923,7 +923,11 @@ unPack_Error:
             sSearch = ""
         End If
 
-        buildSearchString = sSearch.ToUpper
+        If bCaseSensitive Then
+            buildSearchString = sSearch
+        Else
+            buildSearchString = sSearch.ToUpper
+        End If
 
     End Function
 
