@@ -620,8 +620,8 @@ Public Class SiteAddress
             ' Replaces earlier results before querying, so a failed query leaves an empty
             ' collection and no stale entries.
             mcolSiteAddress = New Collection
-            ' When the context or the query fails, execution still reaches getInfo = True with an
-            ' empty collection. Only lErrNo and sErrDescr tell the caller what happened.
+            ' When the context or the query fails, the function returns False with an empty
+            ' collection. lErrNo and sErrDescr tell the caller what happened.
             If goTranConnect.setContext(False, lErrNo, sErrDescr) Then
                 If goTranConnect.tran.getSiteAddressByPropertyId(PropertyId, taxyear, dataStr, rsTmp, lErrNo, sErrDescr) Then
                     For i = 0 To rsTmp.Rows.Count - 1
@@ -636,9 +636,13 @@ Public Class SiteAddress
                             mcolSiteAddress.Add(SiteAddress, CStr(SiteAddress.Id), Nothing, Nothing)
                         End If
                     Next
+                Else
+                    Exit Function
                 End If
+            Else
+                Exit Function
             End If
-            ' Reached only when no exception occurred.
+            ' Reached only when the context and query succeed and no exception occurred.
             getInfo = True
         Catch ex As Exception
             ErrHandle(ex)
