@@ -425,6 +425,8 @@ Public Class SysTypeCategory
 
         If goTranConnect.tran.getAllSysTypeCategories(lEffTaxYear, saData, lErrNo, sErrDescr) Then
 
+            Me.colSysTypeCategory.Clear()
+
             ' Each index of the second dimension is one record; the first dimension is the column.
             For i = LBound(saData, 2) To UBound(saData, 2)
 
@@ -433,14 +435,15 @@ Public Class SysTypeCategory
                 ' one.
                 If Me.unPack(oSysTypeCategory, saData, i, lErrNo, sErrDescr) = True Then
 
-                    ' The key is the category id. The collection is not cleared first, so a
-                    ' repeated id makes Add raise and the method returns False through the
-                    ' handler. The repeat can come from this data or from an earlier call on the
-                    ' same instance.
+                    ' The key is the category id. The collection is cleared first, so only a
+                    ' repeated id within this data makes Add raise and the method returns False
+                    ' through the handler.
                     Me.colSysTypeCategory.Add(oSysTypeCategory, oSysTypeCategory.sysTypeCategoryId)
                 End If
 
             Next
+        Else
+            Exit Function
         End If
 
 
@@ -583,12 +586,12 @@ ErrorHandler:
             .effStatus = sData(9, iIndex)
             .endEffDate = sData(4, iIndex)
             .endTaxYear = sData(2, iIndex)
-            ' CShort raises on values outside -32768 to 32767, for example an id of 40000, which
-            ' also ends in the handler.
+            ' CShort raises on values outside -32768 to 32767, for example a required value of
+            ' 40000, which also ends in the handler.
             .required = CShort(sData(7, iIndex))
 
             .sysTypeCategory = sData(5, iIndex)
-            .sysTypeCategoryId = CShort(sData(0, iIndex))
+            .sysTypeCategoryId = CInt(sData(0, iIndex))
 
             .IsLoaded = True
             .isNew = False
