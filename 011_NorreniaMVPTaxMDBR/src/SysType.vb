@@ -788,7 +788,7 @@ ErrorHandler:
 	Private Function checkForDirtyRead(ByVal iTaxYear As Integer, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As DateTime, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
 		On Error GoTo ErrorHandler
 		Dim iEffTaxYear As Integer
-		checkForDirtyRead = False
+		checkForDirtyRead = True
 		
 		If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then Exit Function
 		Dim sData(,) As String
@@ -797,12 +797,14 @@ ErrorHandler:
 		If unPackDates(sData, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
 			' Conflict is detected against the timestamp captured before persist overwrote
 			' changeTimeStamp with the new effective date. The live value would never match the
-			' database. A True result means another user saved first, and callers only write when
-			' this returns False.
+			' database. A True result means another user saved first or the row could not be
+			' read, and callers only write when this returns False.
 			If mdtSaveChangeTimeStamp <> dtChangeTimeStamp Then
 				checkForDirtyRead = True
 				lErrNo = - 100000
 				sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+			Else
+				checkForDirtyRead = False
 			End If
 		End If
 		Exit Function
