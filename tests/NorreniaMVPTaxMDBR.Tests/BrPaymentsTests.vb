@@ -274,6 +274,8 @@ Public Class BrPaymentsTests
         Assert.Equal("1112340156702", oPrint.getIVRReference())
         oPrint.PropertyNumber = "0042 -001 "
         Assert.Equal("1100420000100", oPrint.getIVRReference())
+        oPrint.PropertyNumber = "0042 -001"
+        Assert.Equal("1100420000100", oPrint.getIVRReference())
         ' The bill print's reference and the database's (TaxSet, for bills of a property) agree.
         Dim lProp As Integer = newBilledProperty("0042Z-001C")
         oPrint.PropertyNumber = "0042Z-001C"
