@@ -18,7 +18,7 @@ Public Class TaxSet
     Private mtaxSetId As Integer
     Private mTblTaxSetName As String
     Private mTblTaxSCheduleName As String
-    Private mTblAllocationName As Boolean = True
+    Private mTblAllocationName As String
     ''' <summary>
     ''' Typed Object because it is handed straight to the data component by the tax set and
     ''' allocation fetches.
