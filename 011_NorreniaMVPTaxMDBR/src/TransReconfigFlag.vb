@@ -346,6 +346,7 @@ Imports Norrenia.MVPTax.MD.CS
                         sErrdescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
                         Return True
                     End If
+                    Return False
 
                 End If
 
@@ -355,18 +356,20 @@ Imports Norrenia.MVPTax.MD.CS
             basErrorHandling.validateError(moErrorHandler, lErrno, sErrdescr, "checkForDirtyRead", msOBJECTNAME)
         End Try
 
-        ' Also reached when the calendar or timestamp lookup fails or throws, so callers see False
-        ' and go on to write.
-        Return False
+        ' Reached when the calendar or timestamp lookup fails or throws, so callers see True
+        ' and stop before writing.
+        Return True
     End Function
 	Public Function pack(ByRef oTRF As TransReconfigFlag, ByRef sData(,) As String, ByVal Index As Integer, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrdescr As String = "") As Boolean
 
 		Try
-			sData = Nothing
-			' Any earlier content of sData is discarded and only column Index is filled, so
-			' columns 0 to Index - 1 are left empty. Packing several rows in turn keeps only the
-			' last one.
-			ReDim sData(10, Index)
+			' An array with the same row layout is kept and grown to column Index, so packing
+			' several rows in turn keeps them all. Any other content of sData is replaced.
+			If sData Is Nothing OrElse UBound(sData, 1) <> 10 Then
+				ReDim sData(10, Index)
+			ElseIf UBound(sData, 2) < Index Then
+				ReDim Preserve sData(10, Index)
+			End If
 			With oTRF
 
 				' Row layout shared with unPack: 0 id, 1 begin tax year, 2 end tax year, 3 begin
