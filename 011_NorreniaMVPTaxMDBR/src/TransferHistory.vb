@@ -1518,6 +1518,9 @@ Imports System.Runtime.InteropServices
             .instrumentType = instrumentType
             .instrumentDate = instrumentDate
             .recordedDate = recordedDate
+            .recordedBookType = recordedBookType
+            .recordedBook = recordedBook
+            .recordedPage = recordedPage
             .Initials = Initials
             .Liber = Liber
             .Folio = Folio
@@ -1585,8 +1588,8 @@ Imports System.Runtime.InteropServices
             ' The flags are copied last so that they overwrite the changed mark the setters above
             ' leave on the copy.
             .isNew = isNew
-            .isDeleted = isDeleted
             .hasChanged = hasChanged
+            .isDeleted = isDeleted
         End With
 
         For Each otheTransferTo In theTransferTo
@@ -1740,7 +1743,7 @@ ErrorHandler:
             lMaxNumber = lMaxNumber + 1
             bIsSuccess = True
         End If
-        Return True
+        Return bIsSuccess
 ErrorHandler:
         basErrorHandling.validateError(moErrorHandler, lErrNo, sErrDescr, "getMaxTransferNumber", msOBJECTNAME)
     End Function
@@ -1819,7 +1822,9 @@ ErrorHandler:
         Dim sTransferToInfo(,) As String
         Dim lTransferHistoryId As Integer
 
-        goTranConnect.setContext(False)
+        If goTranConnect.setContext(False, lErrNo, sErrDescr) = False Then
+            Exit Function
+        End If
 
         If goTranConnect.tran.getTransferHistoryIdByTransferToId(lTransferToId, sTransferToInfo, lErrNo, sErrDescr) = False Then
             Exit Function
@@ -2048,8 +2053,8 @@ ErrorHandler:
         ' This restores the state saved at the start of the last persist. Called before any
         ' persist, it sets every flag to False and the timestamp to the default Date.
         isNew = mbSaveIsNew
-        isDeleted = mbSaveIsDeleted
         hasChanged = mbSaveHasChanged
+        isDeleted = mbSaveIsDeleted
         changeTimeStamp = dtSaveChangeTimeStamp
 
         Return True
