@@ -709,7 +709,7 @@ hndlError:
                     If vFeeAmount + cOtherFeeAmounts > 999999999.99D Then
                         vFeeAmount = 999999999.99D - cOtherFeeAmounts
                         sErrDescr = "Calculated conveyance fee exceeded the max allowed.  It has been reset to the available amount."
-                        Exit For
+                        GoTo hndlReturn
                     End If
                     bFound = True
                     Exit For
@@ -766,7 +766,7 @@ hndlReturn:
                     If vFeeAmount + cOtherFeeAmounts > 999999999.99D Then
                         vFeeAmount = 999999999.99D - cOtherFeeAmounts
                         sErrDescr = "Calculated permissive fee exceeded the max allowed.  It has been reset to the available amount."
-                        Exit For
+                        GoTo hndlReturn
                     End If
                     bFound = True
                     Exit For
