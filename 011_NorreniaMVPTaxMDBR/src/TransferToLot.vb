@@ -275,6 +275,7 @@ getInfo:
 
         ' Dimension 2 of sData is the row and dimension 1 is the column. Column 5 is not read.
         ' Columns 0, 4 and 6 rely on implicit conversion to Integer and Date.
+        mcolTransferToLot.Clear()
         For l = LBound(sData, 2) To UBound(sData, 2)
             cTransferToLot = New TransferToLot
             With cTransferToLot
@@ -291,8 +292,8 @@ getInfo:
                 .IsDeleted = False
             End With
             ' The key is the id as text. A duplicate id raises an error, unPack returns False, and
-            ' rows added before it stay in the collection. Calling getInfo twice on the same
-            ' object repeats every key.
+            ' rows added before it stay in the collection. The collection is cleared before the
+            ' loop, so calling getInfo again reloads it.
             mcolTransferToLot.Add(cTransferToLot, CStr(cTransferToLot.transferToLotId))
         Next l
         unPack = True
@@ -309,8 +310,8 @@ unPack:
         resetSavedValues = False
 
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = dtSaveChangeTimeStamp
 
         resetSavedValues = True
