@@ -128,7 +128,7 @@ hError:
     End Function
 
     Public Function unPack(ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-        On Error GoTo hExit
+        On Error GoTo hError
         unPack = False
         Dim i As Integer
         Dim dtEffDate As Date
@@ -154,7 +154,7 @@ hError:
             theParty = New Party
             theParty.partyId = theTransferToParty.item("mpartyId")
             ' Date.Parse uses the current culture. A string it cannot read raises an error that
-            ' jumps to hExit, returning False without calling validateError.
+            ' jumps to hError, returning False after calling validateError.
             dtEffDate = Date.Parse(sData(4, i))
             If Not theParty.getInfo(dtEffDate, 4, lErrNo, sErrDescr) Then
                 GoTo hExit
@@ -171,14 +171,18 @@ hExit:
         ' Only the local reference is cleared. Items already added remain, so a failed unPack can
         ' leave a partial collection.
         theTransferToParty = Nothing
+        Exit Function
+hError:
+        validateError(Me.moErrorHandler, lErrNo, sErrDescr, "unPack", msOBJECTNAME)
+        theTransferToParty = Nothing
     End Function
     Private Function isIdAvailable(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Dim sIdTable(,) As String, lNbr As Integer
 
         On Error GoTo hError
 
-        ' The id is reported taken only when the count query succeeds and returns more than zero.
-        isIdAvailable = True
+        ' The id is reported free only when the count query succeeds and returns zero.
+        isIdAvailable = False
 
         If Not goTranConnect.setContext(False, lErrNo, sErrDescr) Then
             Exit Function
@@ -190,6 +194,7 @@ hExit:
 
         ' The first cell of the result holds the count of rows using this id.
         lNbr = CInt(sIdTable(0, 0))
+        isIdAvailable = True
 
         If lNbr > 0 Then
             isIdAvailable = False
@@ -216,9 +221,14 @@ hError:
         Me("mpartyId") = mtheParty.partyId
         Do
             ' Random.Next returns a value from 0 up to but not including Int32.MaxValue. A new
-            ' value is drawn until the count query finds no row of this class already using it.
+            ' value is drawn until the count query finds no row of this class already using it,
+            ' or the check reports an error.
             Me("mTransferToPartyID") = theRandom.Next
-        Loop While Not isIdAvailable(lErrNo, sErrDescr)
+            lErrNo = 0
+        Loop While Not isIdAvailable(lErrNo, sErrDescr) And lErrNo = 0
+        If lErrNo <> 0 Then
+            Exit Function
+        End If
 
         'Save data to database
         If Not goTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) Then
