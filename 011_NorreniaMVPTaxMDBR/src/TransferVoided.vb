@@ -192,10 +192,10 @@ hError:
     End Function
 
     ''' <summary>
-    ''' The error number and text are passed by value, so anything set here is not returned to the
+    ''' The error number and text are passed by reference, so anything set here is returned to the
     ''' caller.
     ''' </summary>
-    Public Function getAllInfo(ByVal lDeededOwnerId() As Integer, ByVal dtEffDate As Date, Optional ByVal lErrNo As Long = 0, Optional ByVal sErrDescr As String = "") As Boolean
+    Public Function getAllInfo(ByVal lDeededOwnerId() As Integer, ByVal dtEffDate As Date, Optional ByRef lErrNo As Long = 0, Optional ByRef sErrDescr As String = "") As Boolean
 
 
         On Error GoTo hError
@@ -206,8 +206,10 @@ hError:
 
         getAllInfo = False
 
-        ' Errors from setContext land in the local lErr and sErr, not in the parameters.
+        ' Errors from setContext land in the local lErr and sErr and are copied to the parameters.
         If Not goTranConnect.setContext(False, lErr, sErr) Then
+            lErrNo = lErr
+            sErrDescr = sErr
             GoTo hExit
         End If
         getAllInfo = True
