@@ -1650,7 +1650,11 @@ L0:
         ElseIf sDataType = "dt" Then
             sDestItem = bSearch + Norrenia.MVPTax.MD.PS.Parser.parseDate(sDestItem)
         Else
-            sDestItem = bSearch + sDestItem
+            If IsNumeric(sDestItem) Then
+                sDestItem = bSearch + sDestItem
+            Else
+                sDestItem = bSearch + "'" + parseQuote(sDestItem) + "'"
+            End If
         End If
     End Sub
 
@@ -1929,7 +1933,6 @@ L0:
         Else
 
             sitem = Mid(sitem, 1, iPosition - 1) + Mid(sitem, iPosition + 1)
-            iPosition = iPosition + 1
             removeChar = removeChar(sitem, sChar, iPosition)
         End If
 
@@ -1962,7 +1965,7 @@ L0:
 
         On Error GoTo L0
 
-        roundCurrency = Fix((Convert.ToDouble(cValue) + 0.005) * 100) / 100
+        roundCurrency = Math.Round(cValue, 2, MidpointRounding.AwayFromZero)
 
         Exit Function
 L0:
@@ -2015,7 +2018,7 @@ L0:
                         If CDbl(Right(CStr(iTemp), 1)) >= 5 And CDbl(Right(CStr(iTemp), 1)) < 10 Then
                             iTemp = ((iTemp \ 10) + 1) * 10
                             If iTemp > 99 Then
-                                lReturnValue = (CDbl(Left(CStr(lValue), Len(CStr(lValue)) - 2)) + 1) * 100
+                                lReturnValue = (Val(Left(CStr(lValue), Len(CStr(lValue)) - 2)) + 1) * 100
                                 Exit Select
                             End If
                         Else
@@ -2374,8 +2377,8 @@ L0:
     '
     ' Parameters:
     ' sParam     - I - Multiple tag=value pairs as a string
-    '               DLP|effDate=990114
-    '               DLP|ExEmPtYear=1999
+    '               DLP|effDate = 990114
+    '               DLP|ExEmPtYear = 1999
     ' sTag          - I - Name of tag to get the value for
     ' sValue        - O - Value of Tag if tag found.
     ' lErrNo        - Err.Number if any
