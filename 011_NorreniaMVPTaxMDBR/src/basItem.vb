@@ -15,7 +15,7 @@ Module basItem
                 vAttributeList = vAttributeList & oAttribute.AttributeName & " = " & oAttribute.AttributeValue & "|"
             Next
             ' Drops the "|" left after the last pair.
-            vAttributeList = Left(CStr(vAttributeList), Len(vAttributeList) - 1)
+            If Len(vAttributeList) > 0 Then vAttributeList = Left(CStr(vAttributeList), Len(vAttributeList) - 1)
         Else
             oAttribute = CType(colAttributes.Item(sAttributeKey), MAttribute)
             vAttributeList = oAttribute.AttributeValue
@@ -58,6 +58,7 @@ Module basItem
                 End If
             End If
         End If
+        letItem = True
     End Function
     Public Sub addAttribute(ByRef oAttribute As MAttribute, ByRef sAttributeName As String, ByRef iAttributeType As Integer, ByRef bIsPersistable As Boolean, ByRef colAttributes As Collection)
         With oAttribute
