@@ -464,7 +464,7 @@ ErrorHandler:
         moTranConnect.setContext(False, lErrNo, sErrDescr)
         ' This check must run before the old row is closed. On a mismatch it returns True with
         ' lErrNo -100000, and nothing is written.
-        If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Then
+        If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Or lErrNo <> 0 Then
             Exit Function
         End If
 
