@@ -209,8 +209,10 @@ Public Class Utility
             End If
 
         Catch myError As Exception
-            ' Exceptions here return False without calling validateError, so lErrNo and sErrDescr
-            ' carry only what earlier calls set.
+            ' Exceptions here return False, with the error number and message placed in lErrNo
+            ' and sErrDescr.
+            lErrNo = Err.Number
+            sErrDescr = myError.Message
             getPropertyByPropNumAndPropType = False
         End Try
 
@@ -230,7 +232,9 @@ Public Class Utility
                 getInfo = False
             End If
         Catch myError As Exception
-            ' As above, a thrown exception becomes False with no report through validateError.
+            ' As above, a thrown exception becomes False with its number and message returned.
+            lErrNo = Err.Number
+            sErrDescr = myError.Message
             getInfo = False
         End Try
     End Function
