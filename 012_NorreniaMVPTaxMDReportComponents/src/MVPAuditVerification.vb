@@ -41,9 +41,9 @@ Public Class MVPAuditVerification
         Get
             If rp Is Nothing Then rp = New ReportParameters
 
-            ' With Option Strict Off the combo text converts implicitly, so non-numeric text
-            ' throws here.
-            miTaxYear = TaxYearCombo.Text
+            ' Empty or non-numeric combo text keeps the last valid tax year.
+            Dim iYear As Integer
+            If Integer.TryParse(TaxYearCombo.Text, iYear) Then miTaxYear = iYear
 
             ' Only shown in the Criteria text; for 2024 this gives 2024 * 100000 + 99999 =
             ' 202499999.
@@ -102,8 +102,14 @@ Public Class MVPAuditVerification
                 labCount.Text = String.Format("There are {0} batches to choose from.", DTPropTypes.Rows.Count)
             End If
         Catch ex As Exception
-            ' Errors are only traced, and the list keeps its earlier contents.
+            ' Errors are traced, and the list is emptied so no earlier batch stays selectable.
             Trace.WriteLine(String.Format("MVPTaxBillDemonstrator.BuildParameters ... {0}", ex.ToString))
+            If DTPropTypes IsNot Nothing Then
+                DTPropTypes = DTPropTypes.Clone()
+                lbCodes.DataSource = DTPropTypes
+                labCount.Text = String.Format("There are {0} batches to choose from.", DTPropTypes.Rows.Count)
+            End If
+            bReady = False
         End Try
     End Sub
 
