@@ -63,14 +63,17 @@ Public Class MVPHTCRedemption
             End If
             Dim yr As Integer
             ' Any failure here, including TaxYearCombo still being Nothing because Load could not
-            ' find it, leaves yr at 0, and Date.DaysInMonth then throws
-            ' ArgumentOutOfRangeException.
+            ' find it, is raised as an InvalidOperationException that names the tax year.
             Try
                 yr = Convert.ToInt32(TaxYearCombo.Text)
-            Catch
+            Catch ex As Exception
+                Throw New InvalidOperationException("A numeric tax year must be selected in cmbTaxYear.", ex)
             End Try
-            ' With no item selected, mo is Nothing and mo.Num throws NullReferenceException.
+            ' With no item selected, mo is Nothing and an InvalidOperationException is thrown.
             Dim mo As CMonth = CType(cmbMonth.SelectedItem, CMonth)
+            If mo Is Nothing Then
+                Throw New InvalidOperationException("A month must be selected from the list.")
+            End If
 
             Dim intMonth As Integer = mo.Num
             Dim intDaysOfMonth As Integer = Date.DaysInMonth(yr, intMonth)
