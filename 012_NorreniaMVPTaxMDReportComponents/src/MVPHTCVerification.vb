@@ -63,10 +63,11 @@ Public Class MVPHTCVerification
             End If
             Dim yr As Integer
             Try
-                ' If the cmbYear text is not a whole number, yr stays 0 and Date.DaysInMonth then
-                ' throws ArgumentOutOfRangeException.
+                ' If the cmbYear text is not a whole number, the conversion error is passed on to
+                ' the caller.
                 yr = Convert.ToInt32(cmbYear.Text)
             Catch
+                Throw
             End Try
             ' With no item selected, mo is Nothing and mo.Num throws NullReferenceException.
             Dim mo As CMonth = CType(cmbMonth.SelectedItem, CMonth)
