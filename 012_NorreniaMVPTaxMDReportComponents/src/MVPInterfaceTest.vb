@@ -29,12 +29,13 @@ Public Class MVPInterfaceTest
             Dim clear As String = String.Empty
             Dim decl As Double
 
-            ' With blank text pRType is not written, so a value from an earlier read stays in rp.
+            ' With blank text pRType is written as an empty string, so no earlier value stays in rp.
             Dim intx As String = Trim(Me.cbInterface.Text.ToUpper)
             If intx.Length > 0 Then
                 rp("pRType") = intx
                 clear = "pRType=" & intx
-
+            Else
+                rp("pRType") = String.Empty
             End If
 
             rp("pEndEffDate") = "31-Dec-9999" ' kind of meaningless, but whatever...
@@ -124,11 +125,11 @@ Public Class MVPInterfaceTest
 
         Dim dr As DataRow
 
-        ' Loaded once. Errors are swallowed and leave the designer items in place.
+        ' Loaded once. Errors are reported and leave the list empty.
         Try
-            da.Fill(ds)
             Me.cbInterface.BeginUpdate()
             Me.cbInterface.Items.Clear()
+            da.Fill(ds)
             With ds.Tables(0)
                 For Each dr In .Rows
                     If dr(0) > " " Then
@@ -136,8 +137,10 @@ Public Class MVPInterfaceTest
                     End If
                 Next
             End With
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        Finally
             Me.cbInterface.EndUpdate()
-        Catch
         End Try
 
     End Sub
