@@ -93,8 +93,8 @@ Public Class MVPParamAdjustmentDetail
                 Dim item As Object
                 Dim row As DataRow
                 ' Index 0 is "All", and the click handler keeps it as the only selection when
-                ' chosen.
-                If lstAdjustmentTypes.SelectedIndices(0) = 0 Then
+                ' chosen. An empty selection is treated the same as "All".
+                If lstAdjustmentTypes.SelectedIndices.Count = 0 OrElse lstAdjustmentTypes.SelectedIndices(0) = 0 Then
                     adjs = "All"
                     description = "All"
                 Else
