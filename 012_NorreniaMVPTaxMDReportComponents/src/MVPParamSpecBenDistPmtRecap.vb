@@ -51,10 +51,11 @@ Public Class MVPparamSpecBenDistPmtRecap
 
 
     ''' <summary>
-    ''' Handles Enter, not Load, so the query reruns and the combo is rebound each time the control
+    ''' Handles Enter, not Load; the query runs and the combo is bound the first time the control
     ''' gains focus.
     ''' </summary>
     Private Sub MVPparamSpecBenDistPmtRecap_OnLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+        If cboSpecBenDist.DataSource IsNot Nothing Then Exit Sub
         Dim aReportFactory As IReportFactory = CType(Me.ParentForm, Object).FactoryCallback
         Dim aSQL As String
         Dim aConnection As OracleClient.OracleConnection = aReportFactory.DataConnection
