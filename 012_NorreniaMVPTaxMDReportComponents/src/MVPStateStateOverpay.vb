@@ -30,11 +30,12 @@ Public Class MVPStateStateOverpay
             ' take action if you like here
             Dim y As Integer
             ' DaysInMonth and the DateTime constructor accept only years 1 to 9999. With the
-            ' switch off, a failed parse leaves y at 0.
+            ' switch off, a failed parse is reported as an invalid year.
             Try
                 y = Convert.ToInt32(cmbYear.Text)
             Catch e As Exception
                 If Not ReportConfiguration.throwExceptionsSwitch.Enabled Then
+                    Throw New ArgumentException("The year """ & cmbYear.Text & """ is not a valid year.", e)
                 Else
                     Throw e
                 End If
@@ -149,7 +150,8 @@ Public Class MVPStateStateOverpay
             cmbYear.SelectedIndex = 0
 
         Catch ex As Exception
-            MsgBox("It appears you have placed the MVPStateStateOverpay.vb" + vbCrLf + _
+            MsgBox("Unable to load the tax year list: " + ex.Message + vbCrLf + vbCrLf + _
+                   "It appears you may have placed the MVPStateStateOverpay.vb" + vbCrLf + _
                    "component on an incorrect form that does not have a tax year" + vbCrLf + _
                    "combobox called cmbTaxYear.")
             ' With the switch off, Load ends after the message box and the panel stays on screen.
