@@ -137,9 +137,11 @@ Public Class MVPTaxBillDemonstrator
 
         'get selections from form
         taxBillCalc = New TaxBillCalculator(Me.connect, New TaxBillSchedule(Me.connect), False, False)
-        ' An empty or non-numeric bill code throws an InvalidCastException here, since no code is
-        ' preselected.
-        billType = Me.cmbBillType.Text
+        ' No code is preselected, so an empty or non-numeric bill code stops here with a prompt.
+        If Not Integer.TryParse(Me.cmbBillType.Text, billType) Then
+            MsgBox("Please choose a bill code.")
+            Return
+        End If
         taxYear = Me.TaxYearCombo.Text
         Select Case Me.cmbQueue.Text
             Case "N"
