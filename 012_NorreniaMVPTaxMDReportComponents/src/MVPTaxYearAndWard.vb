@@ -92,11 +92,11 @@ Public Class MVPTaxYearAndWard
 
     Private Sub txtWard_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtWard.KeyPress
         Try
-            ' Only allow numeric characters and spaces to be entered on form
+            ' Only allow numeric characters to be entered on form
             Select Case AscW(e.KeyChar)
-                ' Codes 48-57 are the digits 0-9, 8 is Backspace and 32 is space.
-                Case 48 To 57, 8, 32
-                    ' Let these characters happen. BackSpace, space and numbers are all validated characters
+                ' Codes 48-57 are the digits 0-9 and 8 is Backspace.
+                Case 48 To 57, 8
+                    ' Let these characters happen. BackSpace and numbers are all validated characters
                     e.Handled = False
                 Case Else
                     ' don't allow entry of other characters
