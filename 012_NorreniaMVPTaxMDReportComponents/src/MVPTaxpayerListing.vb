@@ -110,14 +110,14 @@ Public Class MVPTaxpayerListing
                 txtPercent.Text = 100
             End If
             pCriteria = pCriteria & txtPercent.Text & "%; "
-            rp("pDisplayPercent") = Convert.ToInt32(txtPercent.Text)
+            rp("pDisplayPercent") = CInt(txtPercent.Text)
 
             ' -1 means no bound. A blank or non-numeric entry gives -1, and each bound is passed
             ' on its own.
             If Len(Trim(txtRangeFrom.Text)) = 0 Then
                 pRangeFrom = -1
             ElseIf IsNumeric(txtRangeFrom.Text) = True Then
-                pRangeFrom = Convert.ToInt32(txtRangeFrom.Text)
+                pRangeFrom = CInt(txtRangeFrom.Text)
             Else
                 pRangeFrom = -1
             End If
@@ -127,7 +127,7 @@ Public Class MVPTaxpayerListing
             If Len(Trim(txtRangeTo.Text)) = 0 Then
                 pRangeTo = -1
             ElseIf IsNumeric(txtRangeTo.Text) = True Then
-                pRangeTo = Convert.ToInt32(txtRangeTo.Text)
+                pRangeTo = CInt(txtRangeTo.Text)
             Else
                 pRangeTo = -1
             End If
@@ -144,7 +144,7 @@ Public Class MVPTaxpayerListing
             If Len(Trim(txtMaxLines.Text)) = 0 Then
                 pMaxproperties = -1
             ElseIf IsNumeric(txtMaxLines.Text) = True Then
-                pMaxproperties = Convert.ToInt32(txtMaxLines.Text)
+                pMaxproperties = CInt(txtMaxLines.Text)
                 pCriteria = pCriteria & "Limit: " & txtMaxLines.Text & " items of each property type; "
 
             Else
