@@ -49,7 +49,7 @@ Public Class MVPValuationListing
             'Set report parameters
             If rp Is Nothing Then rp = New MVPTax.MD.ReportLib.ReportParameters
             rp("p_intSortOrder") = intSortType
-            If txtProperty.Text.Length > 0 Then strProperty = processPropertyMask(txtProperty.Text.Trim)
+            If txtProperty.Text.Trim.Length > 0 Then strProperty = processPropertyMask(txtProperty.Text.Trim) Else strProperty = ""
             ' Must come before the Criteria line, which reads txtProperty.Text and so shows the
             ' masked form.
             txtProperty.Text = strProperty
