@@ -115,9 +115,12 @@ Public Class MVPparam10DayNotice
             Return 1
         Else
 
-            For Each dr As DataRow In tbl.Rows
-                CheckNumberComboBox.Items.Add(New ChecknumberItem(dr("MREFUNDCHECKNUMBER"), dr("MAMOUNT"), Date.Parse(dr("MCHECKISSUANCEDATE")).ToShortDateString))
-            Next
+            If Not CheckNumberComboBox.Enabled Then
+                CheckNumberComboBox.Items.Clear()
+                For Each dr As DataRow In tbl.Rows
+                    CheckNumberComboBox.Items.Add(New ChecknumberItem(dr("MREFUNDCHECKNUMBER"), dr("MAMOUNT"), Date.Parse(dr("MCHECKISSUANCEDATE")).ToShortDateString))
+                Next
+            End If
         End If
         Return tbl.Rows.Count
 
@@ -149,7 +152,7 @@ Public Class MVPparam10DayNotice
 
             ' Runs the parent form's own OK handler only when exactly one check was found or a
             ' check was picked from the list.
-            If Numchecks = 1 Or CheckNumberComboBox.SelectedIndex >= 0 Then
+            If Numchecks = 1 Or (Numchecks > 1 And CheckNumberComboBox.SelectedIndex >= 0) Then
                 CType(ParentForm, Object).btnOK_Click(sender, e)
             End If
 

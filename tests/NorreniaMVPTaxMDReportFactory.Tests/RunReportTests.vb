@@ -187,6 +187,28 @@ Public Class RunReportTests
     End Sub
 
     <Fact>
+    Public Sub TenDayNotice_AfterAnotherPropertyWithNoChecks_MakesNoNotice()
+        UiSession.Execute("INSERT INTO T_REFUNDS (mrefundid, mbegeffdate, mpropertynumber, mrefundchecknumber, mamount, mcheckissuancedate) VALUES " &
+                          "(95201, LOCALTIMESTAMP, '52-000004', '5201', 10, CURRENT_DATE), (95202, LOCALTIMESTAMP, '52-000004', '5202', 20, CURRENT_DATE)")
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make("Ten Day Notice for Erronerous Refund")
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       UiSession.Child(frm, "PropNumTextbox").Text = "52-000004"
+                       UiSession.Press(frm)
+                       CType(UiSession.Child(frm, "CheckNumberComboBox"), ComboBox).SelectedIndex = 0
+                       UiSession.Child(frm, "PropNumTextbox").Text = "52-000005"
+                       UiSession.Press(frm)
+                       Assert.True(frm.Visible)
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_REFUNDS WHERE mrefundid IN (95201, 95202)")
+        End Try
+        Assert.Null(ui.Saved("Ten Day Notice for Erronerous Refund"))
+    End Sub
+
+    <Fact>
     Public Sub SelectionControl_RefusesOkWithoutOne_AndReportsTheItemsChosen()
         UiSession.Execute("INSERT INTO T_CONTROLTABLE (taxbillingyear) VALUES (" & UiSession.TaxYear & ")",
                           "INSERT INTO T_FUNDPROFILE (mfundprofileid, mfundid, mfundtype, mendtaxyear) VALUES (95201, 9252, '100', 999999999)",
