@@ -35,7 +35,7 @@ Public Class MVPparamBadCheck
                 mRP("pEndDate") = dtpEndDate.Value.ToShortDateString
                 mRP("pDateRangeType") = "Processing"
 
-                strCriteria = "Bad Check Processing" & "Date between "
+                strCriteria = "Bad Check Processing " & "Date between "
                 strCriteria = strCriteria & mRP("pBegDate") & " and " & mRP("pEndDate")
 
                 ' Blank filters are sent as the literal "All".
