@@ -156,8 +156,8 @@ Public Class MVPparamBillingAdjustment
 
     Private Sub clBoxAdjustMethod_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles clBoxAdjustMethod.ItemCheck
         ' ItemCheck fires before the check state changes, so e.CurrentValue is the old state. This
-        ' branch therefore runs when Online goes from checked to unchecked. A check change on any
-        ' other item re-enables the made-by controls.
+        ' branch therefore runs when Online goes from checked to unchecked. Checking Online
+        ' re-enables the made-by controls. Changes to other items leave them as they are.
         If Object.Equals(sender.items.Item(e.Index), "Online") And e.CurrentValue.ToString().Equals("Checked") Then
             ' Only City is unchecked here. SDAT keeps whatever state it had while the list is
             ' disabled.
@@ -165,7 +165,7 @@ Public Class MVPparamBillingAdjustment
             clBoxAdjustMadeBy.Enabled = False
             ClearAllAdjustMadeBy.Enabled = False
             SelectAllAdjustMadeBy.Enabled = False
-        Else
+        ElseIf Object.Equals(sender.items.Item(e.Index), "Online") And e.NewValue = CheckState.Checked Then
             clBoxAdjustMadeBy.Enabled = True
             ClearAllAdjustMadeBy.Enabled = True
             SelectAllAdjustMadeBy.Enabled = True
