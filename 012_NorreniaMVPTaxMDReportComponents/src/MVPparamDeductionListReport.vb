@@ -79,6 +79,7 @@ Public Class MVPparamDeductionListReport
                 Return mRP
             Catch ex As Exception
                 MessageBox.Show(ex.Message, ex.GetType.ToString)
+                Throw
             End Try
         End Get
         Set(ByVal Value As ReportParameters)
