@@ -54,8 +54,8 @@ Public Class MVPparamDistReport
             ' and cboWard_SelectedIndexChanged matches the text "All".
             cboWard.Items.Add("All")
             For Each dr As DataRow In dt.Rows
-                ' Rows whose value is a single space are left out of the list.
-                If dr(0) <> " " Then
+                ' Rows whose value is null or a single space are left out of the list.
+                If Not IsDBNull(dr(0)) AndAlso dr(0) <> " " Then
                     cboWard.Items.Add(dr(0).ToString)
                 End If
             Next
