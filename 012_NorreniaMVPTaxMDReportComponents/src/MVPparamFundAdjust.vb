@@ -76,9 +76,10 @@ Public Class MVPparamFundAdjust
                 rp.Item("Criteria", 1) = "Report Parameters: " & beginDate & rp.Item("pBegSearchDate") & " and " & rp.Item("pEndSearchDate") & _
                                             ", Tax Year equals " & rp.Item("pTaxYear") & ", Adjusment Type equals " & selectAdjusmentTypesNames
             Catch ex As Exception
-                ' After any failure the parameters are still returned, holding whatever was set
-                ' before it.
+                ' After any failure the message is shown and the error is passed on, so no
+                ' parameters are returned.
                 MessageBox.Show(ex.Message, ex.GetType.ToString)
+                Throw
             End Try
             Return rp
         End Get
