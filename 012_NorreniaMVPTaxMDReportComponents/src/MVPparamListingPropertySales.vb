@@ -27,8 +27,8 @@ Public Class MVPparamListingPropertySales
             Dim objOracleConnection As OracleClient.OracleConnection
             Dim adapter As OracleClient.OracleDataAdapter
             Dim ds As DataSet
-            ' Any exception here is swallowed, and the getter still returns rp with the items set
-            ' before the failure.
+            ' Any exception here is reported and passed on, so rp is never returned partly
+            ' filled.
             Try
                 ' Short-date strings follow the current culture's date format.
                 rp.Item("pDeedBeginDate") = mcDeedBeginDate.Value.ToShortDateString
@@ -63,6 +63,8 @@ Public Class MVPparamListingPropertySales
                 End If
 
             Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show(ex.Message, ex.GetType.ToString)
+                Throw
 
             Finally
                 ds = Nothing
