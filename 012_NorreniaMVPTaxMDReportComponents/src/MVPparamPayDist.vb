@@ -18,21 +18,21 @@ Public Class MVPparamPayDist
             If rp Is Nothing Then
                 rp = New MVPTax.MD.ReportLib.ReportParameters()
             End If
-            ' Any exception stops the filling and is ignored, so the returned object may hold only
-            ' the entries set before the failure.
+            ' Any exception stops the filling and is passed on to the caller, so a partly filled
+            ' object is never returned.
             Try
                 ' Criteria is reset on every read, so repeated reads of Parameters don't keep
                 ' appending to it.
                 rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) = "Report Parameters: "
                 If PersonalRadio.Checked Then
                     rp("pWhichReport") = 1
-                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) &= "Personal Properties; "
+                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]).Value &= "Personal Properties; "
                 ElseIf RealRadio.Checked Then
                     rp("pWhichReport") = 2
-                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) &= "Real Properties; "
+                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]).Value &= "Real Properties; "
                 Else
                     rp("pWhichReport") = 3
-                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) &= "Special Benefits Properties; "
+                    rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]).Value &= "Special Benefits Properties; "
                 End If
 
                 ' "Tax Year" means all payments. Otherwise the date basis picks "Effective" or
@@ -45,10 +45,11 @@ Public Class MVPparamPayDist
                 rp("PayableTaxYear", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) = CObj(Me.ParentForm).getPayableTaxYearString
                 ' Mirrors pWhichReport as text: "1" personal, "2" real, "3" special benefits.
                 rp("ShowSubNum", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) = CStr(rp("pWhichReport"))
-                rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]) &= IIf(optAllPayments.Checked, _
+                rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.[String]).Value &= IIf(optAllPayments.Checked, _
                                         "All Payments in Tax Year: " & TaxYearCombo.Text, _
                                         "Payments between " & rp("pBegDate") & " and " & rp("pEndDate") & " that made accounts become totally paid.")
-            Catch
+            Catch ex As Exception
+                Throw
             End Try
             Return rp
         End Get

@@ -187,6 +187,21 @@ Public Class RunReportTests
     End Sub
 
     <Fact>
+    Public Sub PaymentDistribution_ReportsThePaymentsOfItsDates()
+        UiSession.Execute("INSERT INTO T_PAYMENT (mpaymentid, mtaxyear, mamt_paid, mpropertynumber, mpaymentsource, mpay_date, mbegeffdate) VALUES (95201, " & UiSession.TaxYear & ", 52, '52-000003', 'M', CURRENT_DATE, LOCALTIMESTAMP)")
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make("Payment Distribution Listing")
+                       UiSession.Press(s.ParameterForm())
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_PAYMENT WHERE mpaymentid = 95201")
+        End Try
+        Assert.Contains("52-000003", ui.Saved("Payment Distribution Listing"))
+    End Sub
+
+    <Fact>
     Public Sub TenDayNotice_AfterAnotherPropertyWithNoChecks_MakesNoNotice()
         UiSession.Execute("INSERT INTO T_REFUNDS (mrefundid, mbegeffdate, mpropertynumber, mrefundchecknumber, mamount, mcheckissuancedate) VALUES " &
                           "(95201, LOCALTIMESTAMP, '52-000004', '5201', 10, CURRENT_DATE), (95202, LOCALTIMESTAMP, '52-000004', '5202', 20, CURRENT_DATE)")
