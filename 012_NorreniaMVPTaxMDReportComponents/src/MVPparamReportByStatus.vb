@@ -131,7 +131,7 @@ Public Class MVPparamReportByStatus
             rp("pWithSDATCode") = pWithSDATCode
 
             sCriteria = sCriteria & ".  "
-            sCriteria = sCriteria & ".  Sort Order: "
+            sCriteria = sCriteria & "Sort Order: "
             ' Both radio buttons share GroupBox2, so exactly one is checked; an unchecked
             ' PropertyID means the title holder order.
             If rbPropertyID.Checked Then
