@@ -116,8 +116,9 @@ Public Class MVPparamTaxCredit
             End If
 
         Catch ex As Exception
-            ' Errors are only traced, so the list keeps whatever it showed before.
+            ' Errors are traced and the list is cleared, so no earlier year's credit stays selectable.
             Trace.WriteLine("MVPTaxBillDemonstrator.FillCreditCodeCombo ... " & ex.ToString)
+            lbCodes.DataSource = Nothing
         End Try
     End Sub
 
@@ -131,7 +132,7 @@ Public Class MVPparamTaxCredit
 
         i = cb.SelectedIndex
         dt = cb.DataSource
-        If i >= 0 And i < dt.Rows.Count Then
+        If i >= 0 AndAlso dt IsNot Nothing AndAlso i < dt.Rows.Count Then
             strSelected = dt.Rows(i).Item("DISPLAY")
             Return dt.Rows(i).Item("MFUNDID")
         Else
