@@ -42,7 +42,7 @@ Public Class MVPparamTaxRateSetup
     Private intEffTaxYear As Integer
 
 #Region "form event handlers"
-    Private Sub MVPparamTaxRateSetup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub MVPparamTaxRateSetup_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load, TaxYearCombo.SelectedIndexChanged
         Dim connect As OracleConnection
         Dim factory As ReportLib.IReportFactory
         Dim sqlstr As String
@@ -50,14 +50,16 @@ Public Class MVPparamTaxRateSetup
         Try
             TaxYearCombo = CType(Me.ParentForm, Object).cmbTaxYear
             TaxYearCombo.Enabled = True
-            ' The lookup year is the fixed value 200499999, not the combo's year, so the lists do
-            ' not follow the year. It is set only when the cmbTaxYear lookup succeeds; otherwise
-            ' it stays 0.
-            intEffTaxYear = 200499999
+            ' The lookup year is the combo's year, e.g. "2005" gives 200599999, and the lists are
+            ' filled again each time the year changes. It is set only when the cmbTaxYear lookup
+            ' succeeds; otherwise it stays 0.
+            intEffTaxYear = CInt(TaxYearCombo.Text & "99999")
         Catch ex As Exception
             MsgBox("It appears you have placed the MVPparamFindScreenResults.vb" & Chr(13) & Chr(10) & "component on an incorrect form that does not have a tax year" & Chr(13) & Chr(10) & "combobox called cmbTaxYear.")
             If ReportConfiguration.throwExceptionsSwitch.Enabled Then Throw ex
         End Try
+        ' The host fills its year list after this control loads, so the lists wait for a year.
+        If TaxYearCombo IsNot Nothing AndAlso TaxYearCombo.Text.Length = 0 Then Exit Sub
 
         'get the property types and bill types for the effective tax year
         Try
@@ -87,6 +89,7 @@ Public Class MVPparamTaxRateSetup
                     & " ORDER BY MDESCR"
             dtBillType = New DataTable
             da.Fill(dtBillType)
+            dvBillType = Nothing
             lbBillType.DisplayMember = "MDESCR"
             lbBillType.ValueMember = "MSYSTYPEID"
             ' Selecting the first property type fires the handler that filters the bill types, so
@@ -125,11 +128,11 @@ Public Class MVPparamTaxRateSetup
 
                 ' Late-bound: the parent form must provide getPayableTaxYearString.
                 rp("PayableTaxYear", ReportParameters.Types.Formula) = CType(Me.ParentForm, Object).getPayableTaxYearString
-                ' SelectedItem is a DataRowView. With nothing selected this throws, and rp is
-                ' returned holding only the values set before the error.
+                ' SelectedItem is a DataRowView. With nothing selected this throws, and the error
+                ' is passed on to the caller.
                 rp("Criteria", ReportParameters.Types.Formula) = String.Format("Property Type = '{0}'  Bill Type = '{1}'", lbPropertyType.SelectedItem.Item("MDESCR"), lbBillType.SelectedItem.Item("MDESCR"))
             Catch ex As Exception
-                If ReportConfiguration.throwExceptionsSwitch.Enabled Then Throw ex
+                Throw
             End Try
             Return rp
         End Get
@@ -137,7 +140,7 @@ Public Class MVPparamTaxRateSetup
             rp = Value
         End Set
     End Property
-    Protected TaxYearCombo As System.Windows.Forms.ComboBox
+    Protected WithEvents TaxYearCombo As System.Windows.Forms.ComboBox
 #End Region
 
     Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
@@ -155,7 +158,7 @@ Public Class MVPparamTaxRateSetup
     ''' </summary>
     Private Sub lbBillType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbPropertyType.SelectedIndexChanged
         Try
-            ' The view is created once, and each selection replaces its RowFilter.
+            ' The view is created once for each fill, and each selection replaces its RowFilter.
             If dvBillType Is Nothing Then dvBillType = dtBillType.DefaultView
 
             If lbPropertyType.Text.ToUpper = "PERSONAL" Then

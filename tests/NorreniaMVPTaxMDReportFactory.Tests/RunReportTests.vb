@@ -292,6 +292,29 @@ Public Class RunReportTests
         Assert.DoesNotContain(vbLf & "513" & vbTab, sReport)
     End Sub
 
+    ''' <summary>Tax Rate Setup lists the bill types valid in the tax year chosen in the form, and follows a new choice.</summary>
+    <Fact>
+    Public Sub TaxRateSetup_ListsTheBillTypesOfTheChosenYear()
+        UiSession.Execute("INSERT INTO T_SYSTYPE (msystypeid, mbegtaxyear, mendtaxyear, mbegeffdate, mendeffdate, mtypecode, mdescr, mrequired, mdisplayorder, msystypevalue1, muserid, meffstatus, mchangetimestamp, msystypecategoryid) VALUES " &
+                          "(95201, " & UiSession.TaxYear & "00000, " & UiSession.TaxYear & "99999, '2000-01-01', '9999-12-31', 'PL52', 'Personal Levy 52', 0, 3, 'P', 'setup', 'A', '2000-01-01', 9930)")
+        Dim billTypes As New List(Of String)
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make("Tax Rate Setup")
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       Dim lb As ListBox = CType(UiSession.Child(frm, "lbBillType"), ListBox)
+                       billTypes.Add(String.Join(", ", lb.Items.Cast(Of Object)().Select(Function(o) lb.GetItemText(o))))
+                       frm.cmbTaxYear.SelectedIndex = frm.cmbTaxYear.FindStringExact((UiSession.TaxYear - 1).ToString)
+                       billTypes.Add(String.Join(", ", lb.Items.Cast(Of Object)().Select(Function(o) lb.GetItemText(o))))
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_SYSTYPE WHERE msystypeid = 95201")
+        End Try
+        Assert.Equal("Personal Levy 52, Personal Property Tax Levy", billTypes(0))
+        Assert.Equal("Personal Property Tax Levy", billTypes(1))
+    End Sub
+
     ''' <summary>The catalog rows of these controls name no query: the report comes from the control's SQL.</summary>
     <Theory>
     <InlineData("Reconciliation Report", "MBATCHNUMBER")>
