@@ -49,10 +49,10 @@ Public Class MVPparamTaxSaleByLenderLtr
             ' The value is spliced into a double-quoted report expression, so each CrLf becomes a
             ' closing quote, a chr(013) concatenation and a reopening quote. For example, A<CrLf>B
             ' becomes A"+ chr(013) +"B. A lone LF is left as it is.
-            retAdr = Me.tbRetAdd.Text.Replace(ControlChars.CrLf, """+ chr(013) +""")
-            usrTxt = tbLetterText.Text.Replace(ControlChars.CrLf, """+ chr(013) +""")
+            retAdr = Me.tbRetAdd.Text.Replace("""", """""").Replace(ControlChars.CrLf, """+ chr(013) +""")
+            usrTxt = tbLetterText.Text.Replace("""", """""").Replace(ControlChars.CrLf, """+ chr(013) +""")
             Dim lendAdr As String
-            lendAdr = tbLenderAdr.Text.Replace(ControlChars.CrLf, """+ chr(013) +""")
+            lendAdr = tbLenderAdr.Text.Replace("""", """""").Replace(ControlChars.CrLf, """+ chr(013) +""")
             ' This needs a selected lender. The report gets the bare lender name, not the "name
             ' (code)" text shown in the list.
             rp("LenderName", ReportLib.ReportParameters.Types.String) = cmbLenderName.SelectedItem.getrptValue()
