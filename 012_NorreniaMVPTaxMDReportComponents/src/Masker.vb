@@ -58,6 +58,8 @@ Public Class Masker
                 sCurrFormat(iCurrMask) = Mid(sItem, iCurrFormat, sMaskArr(iCurrMask).Length)
                 iCurrFormat += sMaskArr(iCurrMask).Length
             Next
+        ElseIf sCurrFormat.Length < sMaskArr.Length Then
+            ReDim Preserve sCurrFormat(sMaskArr.Length - 1)
         End If
 
         'Everything has been cleaned up and parsed so that everything is ready to be added together with hyphens
@@ -154,13 +156,14 @@ EndMaskError:
     End Function
 
     ''' <summary>
-    ''' Drops the last character whatever it is, e.g. "17555-7683" becomes "17555-768"; for "" the
-    ''' negative length makes Mid raise and the handler returns Nothing.
+    ''' Drops the last character when it is not a letter or digit, e.g. "17555-768." or "17555-768 "
+    ''' becomes "17555-768"; for "" the start of 0 makes Mid raise and the handler returns Nothing.
     ''' </summary>
     Private Overloads Function removeSpecialCharacterFromEnd(ByVal sNewItem As String, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrdescr As String = "") As String
         On Error GoTo RemoveSpecialError
 
         'If a character is passed in, then take it OFF from the end
+        If Mid(sNewItem, Len(sNewItem), 1) Like "[A-Za-z0-9]" Then Return sNewItem
         Return Mid(sNewItem, 1, Len(sNewItem) - 1)
 
 RemoveSpecialError:
