@@ -47,6 +47,7 @@ Public Class RegsterSecurityRoles
     ''' </summary>
     Public Sub Run()
         connect.Open()
+        Try
         ' Arguments are description, menu path and role name. The path lists menu levels from
         ' "Reports" down to the item, for example "Reports:Setup:Tax Rate Setup". Role names are
         ' written exactly as given here.
@@ -121,7 +122,9 @@ Public Class RegsterSecurityRoles
         ExecuteProc("LenderExport Cover Letter", "Reports:Accounting:Collections:LenderExport Cover Letter", "repPATaxSaleByLenderLtr")
         ExecuteProc("Transfer Activity", "Reports:Transfer:Transfer Activity", "repTRTransferActivity")
         ExecuteProc("Reconciliation Report", "Reports:Accounting:Balancing:Reconciliation Report", "repPAReconciliationReport")
-        ' Reached only after every registration above has succeeded.
+        Finally
+        ' Reached after every registration above, or after the first one that fails.
         connect.Close()
+        End Try
     End Sub
 End Class
