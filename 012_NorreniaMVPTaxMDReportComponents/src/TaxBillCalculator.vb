@@ -45,9 +45,9 @@ Public Class TaxBillCalculator
 
     Shared _Connection As OracleConnection
     ''' <summary>
-    ''' The connection is copied into each command only when that command is first built. Assigning
-    ''' a different connection later, for example by constructing a second calculator, does not
-    ''' rebind commands that already exist.
+    ''' The connection is copied into each command when that command is first built. Assigning
+    ''' a different connection later, for example by constructing a second calculator, also
+    ''' rebinds commands that already exist.
     ''' </summary>
     Public Shared Property Connection() As System.Data.OracleClient.OracleConnection
       Get
@@ -55,6 +55,9 @@ Public Class TaxBillCalculator
       End Get
       Set(ByVal value As System.Data.OracleClient.OracleConnection)
         Commands._Connection = value
+        For Each c As OracleCommand In New OracleCommand() {_InsertStatement, _InsertSchedule, _GetPrintStatusCount, _InsertAmountDueStatement, _InsertTaxBalanceDue, _FinishBills, _UpdateQueue, _AppendBatch, _CreateBatch, _DeleteTaxBalanceDue, _AddNewPage, _GetTaxMessageInfo, _UpdateStubMessages, _SetTaxBillTitles, _SetServiceFee}
+          If c IsNot Nothing Then c.Connection = value
+        Next
       End Set
     End Property
     Shared _InsertStatement As OracleCommand = Nothing
@@ -940,6 +943,7 @@ Public Class TaxBillCalculator
           dFundTotalCredits = 0
           dFundTotalOther = 0
           dFundTotalPayments = 0
+          dtLastPaymentDate = Nothing
           cTaxSaleFlag = " "c
 
           iLastTaxYear = CInt(dr("MTAXYEAR"))
@@ -1208,7 +1212,7 @@ Public Class TaxBillCalculator
     cmd.ExecuteNonQuery()
 
     'gets the messages to be printed on the bill and inserts them into the database
-    AddMessages(iLine, PropertyId, TaxYear, BillCategory, AllOpen)
+    AddMessages(iLine, PropertyId, TaxYear, CInt(cmd.Parameters("pPrintStatusId").Value), AllOpen)
 
     ' Update Titles
     Dim cmdu As OracleCommand = Commands.SetTaxBillTitles
@@ -1282,6 +1286,11 @@ Public Class TaxBillCalculator
       UpdateStatus(String.Format("Records {0} of {1}", iRecordCount, _RecordTotal))
     Loop
     taxBillsBatch.Close()
+    dateSnap = Now
+    tsElapsed = dateSnap - dtmCurrent
+    dElapsed = tsElapsed.TotalSeconds
+    If dElapsed > 0 Then dRate = iRecordCount / dElapsed
+    If _RecordTotal > 0 Then dPercent = 100.0 * iRecordCount / _RecordTotal
     If Running Then
       UpdateStatus(String.Format("Records {0} of {1}{5}Performance: {2:F3} Records per Second. ({4:F3}%){5}Complete at {3} ... {6} [days.]hh:mm:ss", iRecordCount, _RecordTotal, dRate, dateSnap, dPercent, vbNewLine, tsElapsed))
     Else
@@ -1589,7 +1598,7 @@ Public Class TaxBillCalculator
       Dim mostrecenttaxyear As Integer
       cmdGetTaxInfo.Parameters("pPropertyId").Value = PrintStatusReader("mPropertyId")
       cmdGetTaxInfo.Parameters("pTaxYear").Value = PrintStatusReader("mTaxYear")
-      cmdGetTaxInfo.ExecuteReader()
+      cmdGetTaxInfo.ExecuteNonQuery()
       isInTaxSale = CType(cmdGetTaxInfo.Parameters("pIsInTaxSale").Value, String)
       ' pMostRecentTaxYear is an offset from 2000.
       mostrecenttaxyear = CType(cmdGetTaxInfo.Parameters("pMostRecentTaxYear").Value, Integer) + 2000
@@ -1773,7 +1782,7 @@ Public Class TaxBillCalculator
 
       cmdGetTaxInfo.Parameters("pPropertyId").Value = PrintStatusReader("mPropertyId")
       cmdGetTaxInfo.Parameters("pTaxYear").Value = PrintStatusReader("mTaxYear")
-      cmdGetTaxInfo.ExecuteReader()
+      cmdGetTaxInfo.ExecuteNonQuery()
       hasBadChecks = CType(cmdGetTaxInfo.Parameters("pHasBadChecks").Value, String)
       isInTaxSale = CType(cmdGetTaxInfo.Parameters("pIsInTaxSale").Value, String)
       isScheduledForTaxSale = CType(cmdGetTaxInfo.Parameters("pIsScheduledForTaxSale").Value, String)
@@ -2724,7 +2733,7 @@ Public Class TaxBillCalculator
 
     cmdGetTaxInfo.Parameters("pPropertyId").Value = iPropertyId
     cmdGetTaxInfo.Parameters("pTaxYear").Value = iTaxYear
-    cmdGetTaxInfo.ExecuteReader()
+    cmdGetTaxInfo.ExecuteNonQuery()
     hasBadChecks = CType(cmdGetTaxInfo.Parameters("pHasBadChecks").Value, String)
     isInTaxSale = CType(cmdGetTaxInfo.Parameters("pIsInTaxSale").Value, String)
     isScheduledForTaxSale = CType(cmdGetTaxInfo.Parameters("pIsScheduledForTaxSale").Value, String)
@@ -3504,7 +3513,7 @@ Public Class TaxBillCalculator
         Dim cmd As OracleCommand = Commands.InsertAmountDueStatement
         If [Date] Is Nothing Then
           dateStart = Date.Now
-        ElseIf [Date].GetType.Name = "Date" Then
+        ElseIf TypeOf [Date] Is Date Then
           dateStart = CDate([Date])
         Else
           dateStart = Date.Now

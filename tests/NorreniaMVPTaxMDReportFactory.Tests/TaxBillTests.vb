@@ -85,6 +85,24 @@ Public Class TaxBillTests
     End Sub
 
 
+    ' RP7: a second calculator made with a new connection, after the first one's connection was
+    ' closed, writes the nightly balance due (a property with no bills: one row of zeros) through it.
+    <Fact>
+    Public Sub NightlyBalanceDue_OfACalculatorOnANewConnection_IsWrittenThroughIt()
+        Dim ds As New DataSet
+        ds.Tables.Add("tbDueDateData").Columns.Add("mDueDate", GetType(Date))
+        ds.Tables.Add("TaxDetail")
+        Using first As New OracleConnection(DbFixture.CONNECT)
+            first.Open()
+            Call New TaxBillCalculator(first, Nothing).NightlyBalanceDue(72001, 2006, 15600, 200699999, ds, New DataTable, 0)
+        End Using
+
+        Call New TaxBillCalculator(moCon, Nothing).NightlyBalanceDue(72002, 2006, 15600, 200699999, ds, New DataTable, 0)
+
+        Assert.Equal(1, Query("SELECT MPROPERTYID FROM T_TAXBALANCEDUE WHERE MPROPERTYID = 72002").Rows.Count)
+    End Sub
+
+
     ' RP8: the batch rows go to numbered .dat files (one bill each here) with a header and the
     ' wording of master bill type 15600; GetParameters reads the same wording on demand.
     <Fact>
