@@ -328,7 +328,9 @@ Public Class TaxBillExporter
             Loop
 
             oDr.Close()     'Close Reader.
-            fs.Close()      'Close Output File.
+            If Not fs Is Nothing Then
+                fs.Close()      'Close Output File.
+            End If
 
             a_status.Text = String.Format("TaxBill Exporter - Exported {0} of {1} Bills{2}To {3}", iLineCt, iRecordTotal, ControlChars.NewLine, sFileName)
             Application.DoEvents()
@@ -349,7 +351,9 @@ Public Class TaxBillExporter
                 oDr.Close()
             End If
 
-            fs.Close()
+            If Not fs Is Nothing Then
+                fs.Close()
+            End If
 
         End Try
 
@@ -398,7 +402,7 @@ Public Class TaxBillExporter
             Dim dr As DataRow
             For Each dr In dt.Rows
                 Dim pParamName As String = CType(dr("FIELDNAME"), String)
-                Dim pParamTextValue As String = CType(dr("TEXTVALUE"), String)
+                Dim pParamTextValue As String = Convert.ToString(dr("TEXTVALUE"))
 
                 If pParamName = "mField001" Then
                     rp.Item(pParamName, ReportParameters.Types.String_Type) = mField001
@@ -724,10 +728,15 @@ Public Class TaxBillExporter
 
             Next dataRow
 
-            a_status.Text = String.Format("TaxBill Exporter - Exported {0} of {1} Bills {2}To {3}", recordsPerFile, iRecordTotal, ControlChars.NewLine, sFileName)
+            a_status.Text = String.Format("TaxBill Exporter - Exported {0} of {1} Bills {2}To {3}", table.Rows.Count, iRecordTotal, ControlChars.NewLine, sFileName)
             Trace.WriteLine(String.Format("Status: {0}", a_status.Text), "ALT")
 
         Catch ex As Exception
+
+            Trace.WriteLineIf(traceLevel.TraceError, ex.ToString, "Exceptions")
+            If ReportConfiguration.throwExceptionsSwitch.Enabled Then
+                Throw ex
+            End If
 
         Finally
 
