@@ -155,7 +155,7 @@ Public Class Preference
 
             If Not Value Is Nothing Then
 
-                If mtheUserProfile.UserProfileId <> Value.UserProfileId Then
+                If mtheUserProfile Is Nothing OrElse mtheUserProfile.UserProfileId <> Value.UserProfileId Then
 
                     hasChanged = True
 
