@@ -539,11 +539,11 @@ Public Class CalendarComponent
     Public Function resetSavedValues(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Try
 
-            ' isDeleted is restored before HasChanged. Restoring HasChanged as True clears
-            ' isDeleted again.
+            ' HasChanged is restored before isDeleted, as restoring HasChanged as True clears
+            ' isDeleted.
             IsNew = mbSaveIsNew
-            isDeleted = mbSaveIsDeleted
             HasChanged = mbSaveHasChanged
+            isDeleted = mbSaveIsDeleted
             changeTimeStamp = mdtSaveChangeTimeStamp
             begEffDate = mdtSaveBegEffDate
 

@@ -460,8 +460,8 @@ ErrorHandler:
         resetSavedValues = False
 
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
 

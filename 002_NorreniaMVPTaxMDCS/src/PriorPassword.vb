@@ -348,8 +348,8 @@ PROC_ERR:
     Public Function resetSavedValues(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' Puts back what persist saved, after a failed save of the transaction.
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
         Return True

@@ -308,8 +308,8 @@ errorHandler:
     ''' <example>blnSuccess=resetSavedValue()</example>
     Public Function resetSavedValues(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate
         Return True
