@@ -347,11 +347,12 @@ PROC_ERR:
 
     Public Function resetSavedValues(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' Puts back what persist saved, after a failed save of the transaction.
+        ' The date setters mark the object changed, so the flags are restored after them.
+        changeTimeStamp = mdtSaveChangeTimeStamp
+        begEffDate = mdtSaveBegEffDate
         IsNew = mbSaveIsNew
         HasChanged = mbSaveHasChanged
         IsDeleted = mbSaveIsDeleted
-        changeTimeStamp = mdtSaveChangeTimeStamp
-        begEffDate = mdtSaveBegEffDate
         Return True
     End Function
 
