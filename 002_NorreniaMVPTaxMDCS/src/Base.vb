@@ -445,7 +445,7 @@ errExit:
             If mColDBNames.Contains("endTaxYear") And msEffectiveDating = "Date" Then
                 'data is 'updated' for both effective date and tax year
                 msEffectiveDating = "UpdateBoth"
-                If endEffDate = "12/31/9999" Then
+                If endEffDate = #12/31/9999# Then
                     endTaxYear = 999999999
                 End If
                 bUpdateBoth = True
@@ -488,7 +488,7 @@ errExit:
 
         ' A new record is open-ended. It gets the same end date that update tests, plus endTaxYear
         ' 999999999.
-        endEffDate = "12/31/9999" 'set the end date
+        endEffDate = #12/31/9999# 'set the end date
         begTaxYear = iBegTaxYear
         endTaxYear = 999999999
         effStatus = "A" 'set the status flag

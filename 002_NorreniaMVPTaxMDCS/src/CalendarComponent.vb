@@ -568,7 +568,7 @@ Public Class CalendarComponent
 
             ' ensure that initial States are properly set for initial creation...
 
-            endEffDate = "12/31/9999"
+            endEffDate = #12/31/9999#
 
             ' New rows start active and open-ended.
             effStatus = "A"

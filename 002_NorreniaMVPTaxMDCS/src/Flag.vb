@@ -625,7 +625,7 @@ ErrorHandler:
         End If
 
 		effStatus = "A"
-		endEffDate = CDate("12/31/9999")
+		endEffDate = #12/31/9999#
 		begTaxYear = iBegTaxYear
 
 		If moTranConnect.tran.getFlagFromFuture(iEffTaxYear, mflagType, mobjectId, sData, lErrNo, sErrDescr) Then

@@ -147,7 +147,7 @@ errorHandler:
         ' A new row is always written active and open-ended. Nothing here closes it; only a later
         ' update or retire can.
         effStatus = "A"
-        endEffDate = CDate("12/31/9999")
+        endEffDate = #12/31/9999#
         ' Random seeded from the clock can repeat sequences across objects created close together.
         ' The availability check below keeps any repeat from reaching the insert.
         Dim rndGen As New Random

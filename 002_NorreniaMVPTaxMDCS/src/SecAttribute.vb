@@ -131,7 +131,7 @@ errorHandler:
         On Error GoTo errorHandler
         Dim bCreated As Boolean = False
         effStatus = "A"
-        endEffDate = CDate("12/31/9999")
+        endEffDate = #12/31/9999#
         ' A new Random is seeded from the clock, so objects created close together can draw the
         ' same ids. The availability loop rejects any id already stored.
         Dim rndGen As New Random

@@ -472,12 +472,12 @@ bye:
         ouserProfile.ChgPswrdNextLogon = 0
         ouserProfile.GraceLogonCount = thePolicy.graceLogons
         If thePolicy.pswrdExpireDays > 0 Then
-            If ouserProfile.PswrdExpireDate <> CDate("12/31/9999") Then       'if not infinite
+            If ouserProfile.PswrdExpireDate <> #12/31/9999# Then       'if not infinite
                 ouserProfile.PswrdExpireDate = DateAdd(DateInterval.Day, thePolicy.pswrdExpireDays, goOSInfo.dtCurrDate)
             End If
         Else
             If ouserProfile.PswrdExpireDate <= goOSInfo.dtCurrDate Then
-                ouserProfile.PswrdExpireDate = CDate("12/31/9999")
+                ouserProfile.PswrdExpireDate = #12/31/9999#
             End If
         End If
         oTran.colPersistObjects.Add(ouserProfile)
