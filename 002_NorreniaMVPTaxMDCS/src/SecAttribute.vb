@@ -29,6 +29,8 @@ Public Class SecAttribute
     Private mbIsNew As Boolean
     Private mbIsDeleted As Boolean
     Private mbIsLoaded As Boolean
+    ' True while isIdAvailable has not read a count for the current id
+    Private mbIdCheckFailed As Boolean
     'These 3 variables are used to restore settings after a failure of a save
     Private mbSaveIsNew As Boolean
     Private mbSaveIsDeleted As Boolean
@@ -139,7 +141,8 @@ errorHandler:
         Do
             ' Next returns a non-negative Int32 below Int32.MaxValue.
             secAttributeId = rndGen.Next
-        Loop Until isIdAvailable(lErrNo, sErrDescr)
+        Loop Until isIdAvailable(lErrNo, sErrDescr) Or mbIdCheckFailed
+        If mbIdCheckFailed Then GoTo Cleanup
 
         ' The begin date comes from the field, which persist set just before calling create. The
         ' parent's id ties this row to its application.
@@ -188,9 +191,10 @@ errorHandler:
     ''' <example>blnAvailable=isIdAvailable()</example>
     Private Function isIdAvailable(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' Returns False when any row already uses the current id. create loops until this returns
-        ' True.
+        ' True, and stops when the check could not be completed.
         On Error GoTo errorHandler
         Dim bIdAvailable As Boolean = True
+        mbIdCheckFailed = True
         Dim sData(,) As String
         Dim iCount As Integer
 
@@ -205,6 +209,7 @@ errorHandler:
 
         ' The count arrives as text in the first cell of the result array.
         iCount = CInt(sData(0, 0))
+        mbIdCheckFailed = False
         If iCount > 0 Then
             isIdAvailable = False
             Exit Function
