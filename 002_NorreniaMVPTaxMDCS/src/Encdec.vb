@@ -7,6 +7,7 @@ Public Class Encdec
 	Dim sInputBuffer As String
 	Dim sOutputBuffer As String
 	Dim bEncrypted As Boolean
+	Dim bDecrypted As Boolean
 
     Private Const CRYPT_NEWKEYSET As Integer = 8
     Private Const MS_DEF_PROV As String = "Microsoft Base Cryptographic Provider v1.0"
@@ -112,6 +113,7 @@ CryptError2:
 		On Error GoTo CryptError2
 
 		sOutputBuffer = ""
+		bDecrypted = False
 		Dim hProv As Integer, hHash As Integer, hKey, hXKey As Integer, rc As Integer
 		Dim lDataSize As Integer, lBufferSize As Integer
 
@@ -151,6 +153,7 @@ CryptError2:
             GoTo CryptError2
         End If
 		sOutputBuffer = Mid(sEncrypt, 1, lBufferSize / 2)
+		bDecrypted = True
 
 CryptError:
 		' Release provider handle.
@@ -201,7 +204,7 @@ CryptError2:
 		InBuffer = storedPassword
 		Decrypt()
 		decryptedPassword = OutBuffer
-		If GetLastError() = 0 Then
+		If bDecrypted Then
 			decryptPassword = True
 		Else
 			lErrNo = GetLastError()
