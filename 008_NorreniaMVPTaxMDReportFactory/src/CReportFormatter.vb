@@ -507,12 +507,10 @@ Public Class ReportFactory
     End Sub
 
     Private Function uniqueFileName(ByVal path As String, ByVal report As String, ByVal extension As String) As String
-        ' The hh pattern is a 12-hour clock with no AM/PM marker, so 14:05:09 and 02:05:09 both
-        ' become _020509. Two exports of one report in the same second, or twelve hours apart on
-        ' the same day, get the same file name.
-        Const FORMAT As String = "yyyyMMdd_hhmmss"
+        ' Two exports of one report in the same second get the same file name.
+        Const FORMAT As String = "yyyyMMdd_HHmmss"
         ' The report name is joined straight to the timestamp with no separator, giving
-        ' REPORTNAME, then yyyyMMdd_hhmmss, then the extension; a character a file name cannot hold
+        ' REPORTNAME, then yyyyMMdd_HHmmss, then the extension; a character a file name cannot hold
         ' (the "/" of "Res/Comm ...") becomes "-".
         Dim fileName As String = Combine(path, String.Join("-", report.Split(GetInvalidFileNameChars())) & DateTime.Now.ToString(FORMAT) & extension)
         Return fileName

@@ -549,7 +549,7 @@ Public Class ImportTracker
     Public Sub Dump()
         Dim dt As DataTable = dsReport.Tables(0)
         ' The file name has second resolution, so two dumps in the same second use the same name.
-        exportDataSet("ImportTracker" & DateTime.Now.ToString("_yyyyMMdd_hhmmss") & ".xml", dsReport)
+        exportDataSet("ImportTracker" & DateTime.Now.ToString("_yyyyMMdd_HHmmss") & ".xml", dsReport)
         Dump(dt)
     End Sub
 
