@@ -198,7 +198,13 @@ Public Class ReportRepository
             Dim repFilename As String = mReportDirectory & strReportFilename
             If File.Exists(repFilename) Then
                 rpt = New ReportDocument
-                rpt.Load(repFilename, OpenReportMethod.OpenReportByTempCopy)
+                Try
+                    rpt.Load(repFilename, OpenReportMethod.OpenReportByTempCopy)
+                Catch
+                    rpt.Close()
+                    rpt.Dispose()
+                    Throw
+                End Try
             Else
                 Throw New ReportException("Report File " & strReportFilename & " as " & repFilename & " does not exist")
             End If
