@@ -461,7 +461,7 @@ Partial Public Class Tran
     Public Function countSecAttribute(ByVal lSecAttributeId As Integer, ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Dim bRet As Boolean
 
-        If countId("T_SecAttribute", "msecAttributeId", lSecAttributeId, sData, 0, "") Then
+        If countId("T_SecAttribute", "msecAttributeId", lSecAttributeId, sData, lErrNo, sErrDescr) Then
             bRet = True
         End If
 

@@ -77,7 +77,7 @@ Public Function countSecApplication(ByVal lSecApplicationId As Integer, _
 									Optional ByRef sErrDescr As String = "") As Boolean
 
 	' Call Generic Count proc...
-	countSecApplication = countId("T_SecApplication", "msecApplicationId", lSecApplicationId, sData)
+	countSecApplication = countId("T_SecApplication", "msecApplicationId", lSecApplicationId, sData, lErrNo, sErrDescr)
 
 End Function
 
@@ -284,7 +284,7 @@ End Function
    								Optional ByRef sErrDescr As String = "") As Boolean
 
 		' Call Generic Count proc...
-		countRoleAttribute = countId("T_RoleAttribute", "mroleAttributeId", lRoleAttributeId, sData)
+		countRoleAttribute = countId("T_RoleAttribute", "mroleAttributeId", lRoleAttributeId, sData, lErrNo, sErrDescr)
 
 	End Function
 
