@@ -306,9 +306,9 @@ Partial Public Class Tran
         sSql = " Select * from T_TaxDetailLine where mpropertyid = " & iPropertyId & " and"
         sSql = sSql & " mtaxdetailid in (select a.mtaxdetailid from T_TaxDetail a where a.mpropertyid = " & "" & iPropertyId & ""
         ' Both effective windows, on the parent rows and on the lines, are checked against
-        ' sysdate, the database server's current date.
-        sSql = sSql & " and a.mbilledstatus <> " & 15592 & " and sysdate between a.mbegeffdate and a.mendeffdate and a.Meffstatus = 'A')"
-        sSql = sSql & " and sysdate between mbegeffdate and mendeffdate and Meffstatus = 'A'"
+        ' dtEffdate.
+        sSql = sSql & " and a.mbilledstatus <> " & 15592 & " and " & Parser.parseTimeStamp(dtEffdate) & " between a.mbegeffdate and a.mendeffdate and a.Meffstatus = 'A')"
+        sSql = sSql & " and " & Parser.parseTimeStamp(dtEffdate) & " between mbegeffdate and mendeffdate and Meffstatus = 'A'"
         TransactionLog.logSQLStatement("test", Now, "AllOPenBillTypesForAllYearsOfPropertyTaxDetailLine", sSql, 0, "")
 
         If moPersist.execFillDataTable(sTblName, odtDataTable, sSql, Nothing) Then
