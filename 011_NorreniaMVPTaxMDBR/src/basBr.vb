@@ -2034,7 +2034,7 @@ L0:
                         If CDbl(Right(CStr(iTemp), 2)) >= 50 And CDbl(Right(CStr(iTemp), 2)) < 100 Then
                             iTemp = ((iTemp \ 100) + 1) * 100
                             If iTemp > 999 Then
-                                lReturnValue = (CDbl(Left(CStr(lValue), Len(CStr(lValue)) - 3)) + 1) * 1000
+                                lReturnValue = (Val(Left(CStr(lValue), Len(CStr(lValue)) - 3)) + 1) * 1000
                                 Exit Select
                             End If
                         Else
@@ -2050,7 +2050,7 @@ L0:
                         If CDbl(Right(CStr(iTemp), 3)) >= 500 And CDbl(Right(CStr(iTemp), 3)) < 1000 Then
                             iTemp = ((iTemp \ 1000) + 1) * 1000
                             If iTemp > giDWADJUSTMENTTYPE Then
-                                lReturnValue = (CDbl(Left(CStr(lValue), Len(CStr(lValue)) - 4)) + 1) * 10000
+                                lReturnValue = (Val(Left(CStr(lValue), Len(CStr(lValue)) - 4)) + 1) * 10000
                                 Exit Select
                             End If
                         Else
@@ -2066,7 +2066,7 @@ L0:
                         If CDbl(Right(CStr(iTemp), 4)) >= 5000 And CDbl(Right(CStr(iTemp), 4)) < 10000 Then
                             iTemp = ((iTemp \ giREALTYPE) + 1) * giREALTYPE
                             If iTemp > 99999 Then
-                                lReturnValue = (CDbl(Left(CStr(lValue), Len(CStr(lValue)) - 5)) + 1) * 100000
+                                lReturnValue = (Val(Left(CStr(lValue), Len(CStr(lValue)) - 5)) + 1) * 100000
                                 Exit Select
                             End If
                         Else
