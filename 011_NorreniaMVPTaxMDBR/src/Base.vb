@@ -539,7 +539,7 @@ errHandler:
 
         Dim lAsmtActnId As Integer
         Dim sData(,) As String
-        CheckForDirtyRead = False
+        CheckForDirtyRead = True
 
         ' TaxYear-dated objects are matched through the action id for the tax year; others are
         ' matched by effective date.
@@ -548,14 +548,15 @@ errHandler:
                 If moTranConnect.tran.getTimeStampByClassName(msOBJECTNAME, Id, lAsmtActnId, sData, lErrNo, sErrDescr) Then
                     ' Compares the stored timestamp with the one captured before this save
                     ' overwrote ChangeTimeStamp. A difference means another user saved in between.
-                    ' If the lookup itself fails, the result stays False and the record is treated
-                    ' as unchanged.
+                    ' If the lookup itself fails, the result stays True and the save stops.
                     If mdtSaveChangeTimeStamp <> CType(sData(0, 0), Date) Then 'dirty!
                         CheckForDirtyRead = True
                         ' -100000 marks a conflicting edit so callers can tell it apart from other
                         ' errors and offer a refresh.
                         lErrNo = -100000
                         sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+                    Else
+                        CheckForDirtyRead = False
                     End If
                 End If
             End If
@@ -566,6 +567,8 @@ errHandler:
                     CheckForDirtyRead = True
                     lErrNo = -100000
                     sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+                Else
+                    CheckForDirtyRead = False
                 End If
             End If
         End If
@@ -582,8 +585,8 @@ errHandler:
         ResetSavedValues = False
 
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         ChangeTimeStamp = mdtSaveChangeTimeStamp
         BegEffDate = mdtSaveBegEffDate
 
