@@ -609,7 +609,7 @@ ErrorHandler:
 #Region " checkForDirtyRead "
     ''' <summary>
     ''' Returns True when the stored timestamp for this id and effective tax year differs from
-    ''' the one read at load time. In that case it sets lErrNo to -100000. It returns False when
+    ''' the one read at load time. In that case it sets lErrNo to -100000. It also returns True when
     ''' the calendar or timestamp lookup fails.
     ''' </summary>
     Private Function checkForDirtyRead(ByVal iTaxYear As Integer, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
@@ -622,7 +622,7 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) = False Then Exit Function
 
@@ -632,6 +632,8 @@ ErrorHandler:
             checkForDirtyRead = True
             lErrNo = -100000
             sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+        Else
+            checkForDirtyRead = False
         End If
 
         Exit Function

@@ -476,10 +476,9 @@ Public Class CountyParameter
 
     End Sub
     ''' <summary>
-    ''' Re-reads the stored row for the effective tax year and returns True only when its change
+    ''' Re-reads the stored row for the effective tax year and returns True when its change
     ''' timestamp differs from the one this object was loaded with. In that case lErrno is -100000.
-    ''' When the calendar lookup or the read fails, it returns False with lErrno set, so a False
-    ''' result alone does not mean the row is unchanged.
+    ''' When the calendar lookup or the read fails, it also returns True, so the save stops.
     ''' </summary>
     Private Function checkForDirtyRead( _
                                  ByVal iTaxYear As Integer, _
@@ -494,7 +493,7 @@ Public Class CountyParameter
         Dim iEffTaxYear As Integer
         Dim vTempAttributes(,) As String
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrno, sErrdescr) Then
             Exit Function
@@ -517,6 +516,8 @@ Public Class CountyParameter
                 checkForDirtyRead = True
                 lErrno = -100000
                 sErrdescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
         End If
 

@@ -543,15 +543,15 @@ CleanUp:
     End Function
 
     ''' <summary>
-    ''' Returns True only when the stored change stamp differs from the one saved by persist. It
-    ''' then sets the conflict error for the caller to show.
+    ''' Returns True when the stored change stamp differs from the one saved by persist, and then
+    ''' sets the conflict error for the caller to show. A failed lookup also returns True.
     ''' </summary>
     Private Function checkForDirtyRead(ByVal iTaxYear As Integer, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
         Dim iEffTaxYear As Integer
         Dim vData(,) As String
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
         If goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) = False Then Exit Function
         If moTranConnect.tran.getDescrLot(mdescrLotId, iEffTaxYear, vData, lErrNo, sErrDescr) = False Then Exit Function
 
@@ -560,6 +560,8 @@ CleanUp:
                 checkForDirtyRead = True
                 lErrNo = -100000
                 sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
         End If
         Exit Function

@@ -770,7 +770,7 @@ ErrLabel:
     End Function
     ''' <summary>
     ''' Only the change timestamp decides a dirty read. The user id and status are read back but
-    ''' never compared. When unPackDates fails, this returns False and the update continues.
+    ''' never compared. When a lookup or unPackDates fails, this returns True and the update stops.
     ''' </summary>
     Private Function checkForDirtyRead(ByVal iTaxYear As Integer, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrNo As Integer = Nothing, Optional ByRef sErrDescr As String = "") As Boolean
         Dim lEffTaxYear As Integer
@@ -778,7 +778,7 @@ ErrLabel:
         'compares the database values with the initial values for all
         'time varying columns. If any change is detected, a trappable error occurs
         On Error GoTo ErrLabel
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         'go to the database and retrieve timestamp on the time varying data
         'the trick here is that if you don't ask for the effective tax year
@@ -797,6 +797,8 @@ ErrLabel:
                 checkForDirtyRead = True
                 lErrNo = -100000
                 sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
         End If
         Exit Function
