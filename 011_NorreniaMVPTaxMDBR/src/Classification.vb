@@ -646,7 +646,7 @@ cleanUp:
         If Not goCalendar.obtainBegTaxYearUpdate(begTaxYear, iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then Exit Function
 
         'Put the context
-        moTranConnect.setContext(False, lErrNo, sErrDescr)
+        If Not moTranConnect.setContext(False, lErrNo, sErrDescr) Then Exit Function
 
         'check for dirty read of this object
         If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Then Exit Function
@@ -741,7 +741,7 @@ vbErrorHandler:
         If Not goCalendar.obtainBegTaxYearUpdate(begTaxYear, iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then Exit Function
 
         'Put the context
-        moTranConnect.setContext(False, lErrNo, sErrDescr)
+        If Not moTranConnect.setContext(False, lErrNo, sErrDescr) Then Exit Function
 
         'check for dirty read of this object
         If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Then Exit Function

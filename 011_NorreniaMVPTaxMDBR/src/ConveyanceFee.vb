@@ -460,7 +460,7 @@ ErrorHandler:
 
         'This routine requires a proper context--a begin tax year.
         If goCalendar.obtainBegTaxYearUpdate(item("mbegTaxYear"), iTaxYear, lEffTaxYear, lErrNo, sErrDescr) = False Then Exit Function
-        goTranConnect.setContext(False, lErrNo, sErrDescr)
+        If goTranConnect.setContext(False, lErrNo, sErrDescr) = False Then Exit Function
 
         ' Must run before any write. It compares against mdtSaveChangeTimeStamp, captured
         ' before persist set the new timestamp.

@@ -461,7 +461,7 @@ ErrorHandler:
         If Not goCalendar.obtainBegTaxYearUpdate(Me.Item("mbegTaxYear"), iTaxYear, lTaxYear, lErrNo, sErrDescr) Then
             Exit Function
         End If
-        moTranConnect.setContext(False, lErrNo, sErrDescr)
+        If Not moTranConnect.setContext(False, lErrNo, sErrDescr) Then Exit Function
         ' This check must run before the old row is closed. On a mismatch it returns True with
         ' lErrNo -100000, and nothing is written.
         If checkForDirtyRead(iTaxYear, lErrNo, sErrDescr) Or lErrNo <> 0 Then
