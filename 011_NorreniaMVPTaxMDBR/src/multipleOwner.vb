@@ -319,7 +319,7 @@ ErrorHandler:
             Exit Function
         End If
 
-        If Not IsDate(dtBegEffDate) Then
+        If dtBegEffDate = Date.MinValue Then
             dtBegEffDate = goOSInfo.getCurrentTimeStamp
         End If
 
