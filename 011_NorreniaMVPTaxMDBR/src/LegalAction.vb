@@ -362,9 +362,9 @@ Public Class LegalAction
 							mcolLegalAction.Add(objBase, CStr(objBase.Id))
 						End If
 					Next l
+					getInfo = True
 				End If
 			End If
-			getInfo = True
 		Catch ex As Exception
 			ErrHandle(ex)
 		Finally
