@@ -725,7 +725,9 @@ errHandler:
         Dim oRandom As New Random
 
         ' Random.Next returns a nonnegative Integer. Drawing repeats until no parent table has the
-        ' Id. IsIdAvailable also returns True when its own lookup fails, which ends the loop.
+        ' Id. IsIdAvailable also returns True when its own lookup fails, which ends the loop, and
+        ' lErrNo then stops the create.
+        lErrNo = 0
         If msOBJECTNAME = "SysType1" Then
             Do
                 Id = oRandom.Next()
@@ -735,6 +737,7 @@ errHandler:
                 Id = oRandom.Next()
             Loop Until IsIdAvailable(lErrNo, sErrDescr) = True
         End If
+        If lErrNo <> 0 Then GoTo exit_function
         ' Open-ended end date and tax year. Update recognises these values when a record is later
         ' closed.
         EndEffDate = "12/31/9999"
@@ -758,9 +761,11 @@ exit_function:
             If Not ((msOBJECTNAME = "SysTypeCategory1" And Id <> 0) Or (msOBJECTNAME = "TaxDetail" And Id <> 0) Or (msOBJECTNAME = "TaxDetailLine" And Id <> 0)) Then
                 Dim oRandom As New Random
 
+                lErrNo = 0
                 Do
                     Id = oRandom.Next()
                 Loop Until IsIdAvailable(lErrNo, sErrDescr) = True
+                If lErrNo <> 0 Then Exit Function
 
             End If
 

@@ -300,9 +300,11 @@ ErrorHandler:
 
         oRandom = New Random
 
+        lErrNo = 0
         Do
             deededOwnerId = oRandom.Next
         Loop Until IsIdAvailable(lErrNo, sErrDescr)
+        If lErrNo <> 0 Then GoTo CleanUp
 
         createNew = True
         GoTo CleanUp
