@@ -227,7 +227,7 @@ Public Class Bankruptcy
                 ' Only the first row is loaded. Any further rows for the parcel and year are
                 ' ignored.
                 If dtTable.Rows.Count > 0 Then
-                    Unpack(Me, Nothing, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+                    If Not Unpack(Me, Nothing, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
                 End If
                 GetInfo = True
             End If

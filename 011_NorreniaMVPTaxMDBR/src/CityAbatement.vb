@@ -148,7 +148,7 @@ Public Class CityAbatement
         End If
 
         If dtTable.Rows.Count > 0 Then
-            Unpack(Me, params, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+            If Not Unpack(Me, params, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
         End If
 
         ' Returning before the label keeps a successful load from running the error handler.

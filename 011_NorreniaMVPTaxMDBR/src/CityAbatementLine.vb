@@ -124,7 +124,7 @@ Public Class CityAbatementLine
         End If
 
         If dtTable.Rows.Count > 0 Then
-            Unpack(Me, params, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+            If Not Unpack(Me, params, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
         End If
 
         Return True

@@ -164,7 +164,7 @@ Public Class DTCCTaxCharge
         Then Exit Function
 		
 		If dtTable.Rows.Count > 0 Then
-		    Unpack(Me, strColNames, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+		    If Not Unpack(Me, strColNames, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
 		End If
 
 		getInfo = True

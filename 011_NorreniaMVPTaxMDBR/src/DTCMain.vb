@@ -197,8 +197,7 @@ Public Class DTCMain
                 dtTaxBal = goOSInfo.getCurrentTimeStamp()
                 If goTranConnect.tran.getDTCMainInfoById(mainId, dtTaxBal, "DTCMain", dtable) Then
                     If dtable.Rows.Count > 0 Then
-                        Unpack(Me, Nothing, dtable.Rows(0), 0)
-                        retval = True
+                        retval = Unpack(Me, Nothing, dtable.Rows(0), 0)
                     End If
                 End If
             End If

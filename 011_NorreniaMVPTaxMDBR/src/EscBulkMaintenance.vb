@@ -111,7 +111,7 @@ ErrSection:
 		' the caller.
 		If dtTable.Rows.Count > 0 Then
 			
-			Unpack(Me, strQry, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+			If Not Unpack(Me, strQry, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
 			
 		End If
 		

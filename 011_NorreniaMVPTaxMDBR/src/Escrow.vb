@@ -209,7 +209,7 @@ Public Class Escrow
 		
 		If dtTable.Rows.Count > 0 Then
 			
-			Unpack(Me, strQRow, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+			If Not Unpack(Me, strQRow, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
 			
 		End If
 		

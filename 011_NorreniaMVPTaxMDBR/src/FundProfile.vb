@@ -134,7 +134,7 @@ Public Class FundProfile
 		' Extra rows past the first stay only in dtTable.
 		If dtTable.Rows.Count > 0 Then
 			
-			Unpack(Me, strQRow, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+			If Not Unpack(Me, strQRow, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
 			
 		End If
 		

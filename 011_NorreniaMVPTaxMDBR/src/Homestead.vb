@@ -222,7 +222,7 @@ Public Class Homestead
         ' Only the first row is copied into this object. Any further rows stay in dtTable for the
         ' caller.
         If dtTable.Rows.Count > 0 Then
-            Unpack(Me, asInputs, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+            If Not Unpack(Me, asInputs, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
         End If
         Return True
 ErrorHandler:

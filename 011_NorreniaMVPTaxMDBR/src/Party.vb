@@ -1070,7 +1070,7 @@ L0:
 
         If dtTable.Rows.Count > 0 Then
             ' This goes straight to the base Unpack, so unlike getInfo, flags are not loaded here.
-            MyBase.Unpack(Me, sData, dtTable.Rows(0), 0, lErrNo, sErrDescr)
+            If Not MyBase.Unpack(Me, sData, dtTable.Rows(0), 0, lErrNo, sErrDescr) Then Exit Function
         End If
 
         Return True
