@@ -2535,12 +2535,12 @@ isIdAvailableErr:
     ''*********************************************************************************************
     Private Function checkForDirtyRead(ByVal iTaxyear As Integer, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' Returns True when the stored row's changeTimeStamp differs from the one captured at the
-        ' start of persistNormal. The row is read by property number for the effective tax year. A
-        ' conflict sets lErrNo to -100000 with the refresh message.
+        ' start of persistNormal, or when the row cannot be read. The row is read by property number
+        ' for the effective tax year. A conflict sets lErrNo to -100000 with the refresh message.
         On Error GoTo checkForDirtyReadErr
         Dim iEffTaxYear As Integer
         Dim sData(,) As String
-        checkForDirtyRead = False
+        checkForDirtyRead = True
         If Not goCalendar.effTaxYearByTaxYear(iTaxyear, iEffTaxYear, lErrNo, sErrDescr) Then
             Exit Function
         End If
@@ -2555,6 +2555,8 @@ isIdAvailableErr:
                 lErrNo = -100000
                 sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
                 Err.Description = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
         End If
 

@@ -637,7 +637,7 @@ hndlError:
 
         On Error GoTo hndlError
 
-        checkForDirtyRead = False
+        checkForDirtyRead = True
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then
             Exit Function
@@ -669,6 +669,7 @@ hndlError:
             Exit Function
         End If
 
+        checkForDirtyRead = False
         Exit Function
 
 
