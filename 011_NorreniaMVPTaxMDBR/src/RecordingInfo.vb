@@ -684,8 +684,8 @@ Err_Renamed:
 
 
         isNew = mbSaveIsNew
-        isDeleted = mbSaveIsDeleted
         hasChanged = mbSaveHasChanged
+        isDeleted = mbSaveIsDeleted
 
         changeTimeStamp = mdtSaveChangeTimeStamp
         begEffDate = mdtSaveBegEffDate

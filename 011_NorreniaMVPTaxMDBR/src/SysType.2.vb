@@ -543,10 +543,9 @@ ErrorHandler:
         ' Puts back only the flags, time stamp and begin date held in the mbSave fields; every
         ' other property keeps its current value.
         Me.isNew = Me.mbSaveIsNew
-        Me.isDeleted = Me.mbSaveIsDeleted
-        ' This runs after isDeleted, so a saved hasChanged of True makes the setter clear
-        ' isDeleted again. In that case isDeleted ends False whatever value was saved.
+        ' hasChanged goes before isDeleted, because its setter clears isDeleted when True.
         Me.hasChanged = Me.mbSaveHasChanged
+        Me.isDeleted = Me.mbSaveIsDeleted
         Me.changeTimeStamp = Me.mdtSaveChangeTimeStamp
         Me.begEffDate = Me.mdtSaveBegEffDate
 

@@ -1213,8 +1213,8 @@ ErrorHandler:
 		' retire/update overwrite. A failed save can then be retried from the state the user
 		' loaded.
 		IsNew = mbSaveIsNew
-		IsDeleted = mbSaveIsDeleted
 		HasChanged = mbSaveHasChanged
+		IsDeleted = mbSaveIsDeleted
 		changeTimeStamp = mdtSaveChangeTimeStamp
 		begEffDate = mdtSaveBegEffDate
 		begTaxYear = mlSaveBegTaxYear

@@ -296,11 +296,10 @@ Public Class TransferFrom
             .changeTimeStamp = changeTimeStamp
             .transferStatus = transferStatus
             ' The setters above may already have set HasChanged to True, which clears IsDeleted.
-            ' The flags are therefore assigned last, with HasChanged after IsDeleted. A source
-            ' that is both deleted and changed gives a copy that is not deleted.
+            ' The flags are therefore assigned last, with IsDeleted after HasChanged.
             .IsNew = IsNew
-            .IsDeleted = IsDeleted
             .HasChanged = HasChanged
+            .IsDeleted = IsDeleted
 
         End With
 
@@ -516,11 +515,10 @@ ExitFunction:
 
         resetSavedValues = False
 
-        ' Restoring HasChanged as True also clears IsDeleted, so a record saved as both deleted
-        ' and changed comes back not deleted.
+        ' Restoring HasChanged as True also clears IsDeleted, so IsDeleted is restored after it.
         IsNew = mbSaveIsNew
-        IsDeleted = mbSaveIsDeleted
         HasChanged = mbSaveHasChanged
+        IsDeleted = mbSaveIsDeleted
         changeTimeStamp = dtSaveChangeTimeStamp
         resetSavedValues = True
 

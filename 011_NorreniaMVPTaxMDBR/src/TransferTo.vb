@@ -1100,12 +1100,11 @@ Public Class TransferTo
             .Section = Section
             .retired = retired
             ' The flags are copied after every field because each field setter marks the new
-            ' object changed, and copying them last overwrites that. hasChanged comes after
-            ' isDeleted, so a source that is both deleted and changed gives a copy that is not
-            ' deleted.
+            ' object changed, and copying them last overwrites that. isDeleted comes after
+            ' hasChanged, whose setter clears it.
             .isNew = isNew
-            .isDeleted = isDeleted
             .hasChanged = hasChanged
+            .isDeleted = isDeleted
 
         End With
         clone = voTransferTo
