@@ -183,10 +183,11 @@ ErrorHandler:
                     sKey = .mColProperties.Keys.Get(iCount)
                     If .mColDBNames.Contains(sKey) Then
                         ' The null default depends on the runtime type of the value held now:
-                        ' Int32 gives 0, DateTime gives 1/1/1910, anything else a single space.
+                        ' Int32 and Decimal give 0, DateTime gives 1/1/1910, anything else a
+                        ' single space.
                         If dtRow.Item(.mColDBNames.Item(sKey)) Is DBNull.Value Then
                             Select Case .mColProperties.Item(iCount).GetType.ToString
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(iCount) = 0
                                 Case "System.DateTime"
                                     .mColProperties.Item(iCount) = CDate("1/1/1910")

@@ -134,9 +134,9 @@ CleanUp:
                         If dtRow.Item(.mColDBNames.Item(sKey)) Is System.DBNull.Value Then
 
                             ' The test uses the value's current type, so a null gives 0 for
-                            ' Int32, 1/1/1910 for DateTime and " " for anything else.
+                            ' Int32 and Decimal, 1/1/1910 for DateTime and " " for anything else.
                             Select Case .mColProperties.Item(iProp).GetType.ToString
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(iProp) = 0
                                 Case "System.DateTime"
                                     .mColProperties.Item(iProp) = CDate("1/1/1910")

@@ -511,7 +511,7 @@ ErrorRoutine:
 							' holds now, not from the column's type, so a property's default value
 							' in New decides how a null column is filled in.
 							Select Case .Properties.Item(i).GetType.ToString
-								Case "System.Int32"
+								Case "System.Int32", "System.Decimal"
 									.Properties.Item(i) = 0
 								Case "System.DateTime"
 									' A null date column becomes this fixed placeholder date

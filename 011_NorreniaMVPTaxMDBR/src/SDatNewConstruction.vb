@@ -1137,11 +1137,10 @@ Partial Public Class SDatNewConstruction
                             Const dDate As Date = #1/1/1910#
                             Const dStr As String = " "
                             ' The type tested is that of the value held now, not the column's
-                            ' type. On a record loaded before, an entry last filled with a column
-                            ' of another type (for example Decimal) falls to the Case Else string
-                            ' default.
+                            ' type. On a record loaded before, an entry last filled with a Decimal
+                            ' column gets 0 like an Int32.
                             Select Case .mColProperties.Item(lRow).GetType().ToString
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(lRow) = dInt
                                 Case "System.DateTime"
                                     .mColProperties.Item(lRow) = dDate

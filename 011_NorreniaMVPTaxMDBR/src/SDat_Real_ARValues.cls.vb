@@ -922,13 +922,10 @@ ErrorHandler:
                         If dtRow(.mColDBNames(s)) Is DBNull.Value Then
                             ' The type tested is the type of the value held now. That type comes
                             ' from the constructor's starting value or from an earlier load. A
-                            ' null Int32 becomes 0, a null DateTime becomes "1/1/1910", and every
-                            ' other type, Boolean and Decimal included, becomes a single space. A
-                            ' literal 0 in the constructor makes the slot Int32. Once a row has
-                            ' stored a Decimal or other non-Int32 number in that slot, a later
-                            ' null in that column takes the single-space branch.
+                            ' null Int32 or Decimal becomes 0, a null DateTime becomes "1/1/1910",
+                            ' and every other type, Boolean included, becomes a single space.
                             Select Case .mColProperties.Item(i).GetType.ToString
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(i) = 0
                                 Case "System.DateTime"
                                     .mColProperties.Item(i) = "1/1/1910"

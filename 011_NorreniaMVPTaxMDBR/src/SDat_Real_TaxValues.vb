@@ -874,7 +874,7 @@ CatchError:
                         If dtRow.Item(.mColDBNames(sKey)) Is System.DBNull.Value Then
                             'set to initial value
                             Select Case .mColProperties.Item(lCtr).GetType.ToString
-                                Case "System.Int32"
+                                Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(lCtr) = 0
                                 Case "System.DateTime"
                                     ' This is stored as a string in a Date slot. The
