@@ -517,7 +517,7 @@ ErrorRoutine:
 									' A null date column becomes this fixed placeholder date
 									' rather than Nothing, so callers can test for it instead of
 									' handling DBNull.
-									.Properties.Item(i) = "1/1/1910"
+									.Properties.Item(i) = #1/1/1910#
 								Case Else
 									' Null columns of any other type get a single space, not an
 									' empty string; tests against "" will not match a loaded null.

@@ -922,13 +922,13 @@ ErrorHandler:
                         If dtRow(.mColDBNames(s)) Is DBNull.Value Then
                             ' The type tested is the type of the value held now. That type comes
                             ' from the constructor's starting value or from an earlier load. A
-                            ' null Int32 or Decimal becomes 0, a null DateTime becomes "1/1/1910",
+                            ' null Int32 or Decimal becomes 0, a null DateTime becomes 1/1/1910,
                             ' and every other type, Boolean included, becomes a single space.
                             Select Case .mColProperties.Item(i).GetType.ToString
                                 Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(i) = 0
                                 Case "System.DateTime"
-                                    .mColProperties.Item(i) = "1/1/1910"
+                                    .mColProperties.Item(i) = #1/1/1910#
                                 Case Else
                                     .mColProperties.Item(i) = " "
                             End Select

@@ -1483,7 +1483,7 @@ PROC_ERR:
                             Case "System.Int32", "System.Decimal"
                                 .mColProperties.Item(i) = 0
                             Case "System.DateTime"
-                                .mColProperties.Item(i) = "1/1/1910"
+                                .mColProperties.Item(i) = #1/1/1910#
                             Case Else
                                 .mColProperties.Item(i) = " "
                         End Select

@@ -323,8 +323,6 @@ End Sub
 
     Public Property assmt_lastactivity_date() As Date
         Get
-            ' CType is needed because unPackme stores the string "1/1/1910" here for a null
-            ' column, not a Date.
             assmt_lastactivity_date = CType(mColProperties.Item("assmt_lastactivity_date"), Date)
         End Get
         Set(ByVal Value As Date)
@@ -877,9 +875,7 @@ CatchError:
                                 Case "System.Int32", "System.Decimal"
                                     .mColProperties.Item(lCtr) = 0
                                 Case "System.DateTime"
-                                    ' This is stored as a string in a Date slot. The
-                                    ' assmt_lastactivity_date getter converts it back.
-                                    .mColProperties.Item(lCtr) = "1/1/1910"
+                                    .mColProperties.Item(lCtr) = #1/1/1910#
                                 Case Else
                                     .mColProperties.Item(lCtr) = " "
                             End Select
