@@ -167,7 +167,7 @@ Public Class TaxBillPrintN
                     '- group
                     sTmp = sTmp & Mid(sTaxPropSuffix, 1, 3)
                     cTmp = Mid(sTaxPropSuffix, 4)
-                    If Trim(cTmp) = "" Then
+                    If Trim(Mid(sTaxPropSuffix, 4, 1)) = "" Then
                         sTmp = sTmp & "00"
                     Else
                         sTmp = sTmp & Format(Asc(UCase(cTmp)) - 64, "00")
