@@ -1659,7 +1659,11 @@ CleanUp:
         gbCOMPOUNDSEARCH = False
 
         On Error GoTo ErrorHandler
-        checkForSearchCriteriaType(sData)
+        If bFastFind <> 0 Then
+            checkForSearchCriteriaRealFastSearch(sData)
+        Else
+            checkForSearchCriteriaType(sData)
+        End If
         If Not buildResultSet(sDisplayView, lRow, lErrNo, sErrDescr) Then Exit Function
         If Not buildResultSetRealInfo(sDisplayView, lRow, lErrNo, sErrDescr) Then Exit Function
         gbCOMPOUNDSEARCH = False
