@@ -69,8 +69,11 @@ Public Class MVPHTCVerification
             Catch
                 Throw
             End Try
-            ' With no item selected, mo is Nothing and mo.Num throws NullReferenceException.
+            ' With no item selected, mo is Nothing and an InvalidOperationException is thrown.
             Dim mo As CMonth = CType(cmbMonth.SelectedItem, CMonth)
+            If mo Is Nothing Then
+                Throw New InvalidOperationException("A month must be selected from the list.")
+            End If
 
             Dim intMonth As Integer = mo.Num
             Dim intDaysOfMonth As Integer = Date.DaysInMonth(yr, intMonth)
