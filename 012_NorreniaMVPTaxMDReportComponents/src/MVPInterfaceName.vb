@@ -155,12 +155,11 @@ Public Class MVPInterfaceName
 
             Dim dr As DataRow
 
-            ' Errors are swallowed. Fill runs before Clear, so a failed query keeps the previous
-            ' items.
+            ' Errors are reported and leave the list empty.
             Try
-                da.Fill(ds)
                 Me.cbInterface.BeginUpdate()
                 Me.cbInterface.Items.Clear()
+                da.Fill(ds)
                 With ds.Tables(0)
                     For Each dr In .Rows
                         ' This late-bound comparison drops empty values.
@@ -169,8 +168,10 @@ Public Class MVPInterfaceName
                         End If
                     Next
                 End With
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            Finally
                 Me.cbInterface.EndUpdate()
-            Catch
             End Try
 
         End If
