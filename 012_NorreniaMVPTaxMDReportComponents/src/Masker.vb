@@ -35,9 +35,11 @@ Public Class Masker
         sItem = Trim(sItem)
         ' Hyphens become spaces so the item splits into groups at the same places the mask does.
         sItem = Replace(sItem, "-", " ")
-        ' Collapses double spaces so the Split below does not produce an empty group for each
-        ' pair.
-        sItem = Replace(sItem, "  ", " ")
+        ' Collapses runs of spaces until only single spaces remain, so the Split below does not
+        ' produce an empty group.
+        Do While InStr(sItem, "  ") > 0
+            sItem = Replace(sItem, "  ", " ")
+        Loop
 
         sMaskArr = sMask.Split("-")
 
