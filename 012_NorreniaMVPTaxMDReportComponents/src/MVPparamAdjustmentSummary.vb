@@ -75,8 +75,10 @@ Public Class MVPparamAdjustmentSummary
                   "; Property Type: " & cboPropertyType.Text & _
                   "; Sort Order: " & IIf(optSortTaxYear.Checked, "Tax Year, Property Number", "Property Number, Tax Year")
             Catch ex As Exception
-                ' On error, the parameters filled so far are still returned.
+                ' On error the message is shown and the error is passed on, so no partly filled
+                ' parameters are returned.
                 MessageBox.Show(ex.Message, ex.GetType.ToString)
+                Throw
             End Try
 
             Return mRP

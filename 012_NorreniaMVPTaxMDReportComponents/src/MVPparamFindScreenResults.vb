@@ -28,9 +28,10 @@ Public Class MVPparamFindScreenResults
 
             Try
                 ' Appending "99999" to the year gives 2005 -> 200599999. If the combo text is not
-                ' a number, pEndTaxYear keeps whatever value it held before.
+                ' a number, the error is passed on to the caller.
                 rp("pEndTaxYear") = CLng(TaxYearCombo.Text & "99999") ' the combo box has the tax year (eg "2005")
             Catch
+                Throw
             End Try
 
 
