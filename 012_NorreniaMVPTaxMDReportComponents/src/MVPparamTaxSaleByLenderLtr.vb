@@ -58,11 +58,11 @@ Public Class MVPparamTaxSaleByLenderLtr
             rp("LenderName", ReportLib.ReportParameters.Types.String) = cmbLenderName.SelectedItem.getrptValue()
             rp("LenderAdr", ReportLib.ReportParameters.Types.String) = lendAdr
             rp("RetAddr", ReportLib.ReportParameters.Types.String) = retAdr
-            rp("RetPhone", ReportLib.ReportParameters.Types.String) = tbretPhNum.Text
-            rp("RetRoomNum", ReportLib.ReportParameters.Types.String) = tbRetRoomNum.Text
+            rp("RetPhone", ReportLib.ReportParameters.Types.String) = tbretPhNum.Text.Replace("""", """""")
+            rp("RetRoomNum", ReportLib.ReportParameters.Types.String) = tbRetRoomNum.Text.Replace("""", """""")
             rp("UserText", ReportLib.ReportParameters.Types.String) = usrTxt
-            rp("SenderName", ReportLib.ReportParameters.Types.String) = tbSenderName.Text
-            rp("SenderTitle", ReportLib.ReportParameters.Types.String) = tbSenderTitle.Text
+            rp("SenderName", ReportLib.ReportParameters.Types.String) = tbSenderName.Text.Replace("""", """""")
+            rp("SenderTitle", ReportLib.ReportParameters.Types.String) = tbSenderTitle.Text.Replace("""", """""")
 
             ' These three fields are filled by getletterdata, so they stay Nothing until Load has
             ' run.
