@@ -74,7 +74,8 @@ Public Class MVPparamSpecBenDistRevision
                 MonthCB.Text = MonthCB.Items.Item(11)
             End If
         Catch ex As Exception
-            MsgBox("It appears you have placed the MVPparamFindScreenResults.vb" & vbCrLf & _
+            MsgBox("Unable to load the tax year list: " & ex.Message & vbCrLf & vbCrLf & _
+                    "It appears you may have placed the MVPparamFindScreenResults.vb" & vbCrLf & _
                     "component on an incorrect form that does not have a tax year" & vbCrLf & _
                     "combobox called cmbTaxYear.")
             ' The exception is rethrown only when the switch is on; otherwise only the message is
