@@ -719,10 +719,10 @@ Public Class TaxBillExporter
 
                 End If
 
-                ' Counts rows in the current file and refreshes the label every 50 rows. There
-                ' is no DoEvents here, unlike Execute_Old.
+                ' Refreshes the label every 50 rows of a file with the rows written so far, the
+                ' full files before this one included. There is no DoEvents here, unlike Execute_Old.
                 If ((recordsPerFile Mod 50) = 0) Then
-                    a_status.Text = String.Format("TaxBill Exporter - Exported {0} of {1} Bills {2}To {3}", recordsPerFile, iRecordTotal, ControlChars.NewLine, sFileName)
+                    a_status.Text = String.Format("TaxBill Exporter - Exported {0} of {1} Bills {2}To {3}", (batchCounter - 1) * Me._MaxLinesPerFile + recordsPerFile, iRecordTotal, ControlChars.NewLine, sFileName)
                     Trace.WriteLine(String.Format("Status: {0}", a_status.Text), "ALT")
                 End If
 
