@@ -1232,6 +1232,8 @@ Public Class TaxBillCalculator
     Dim NewTotal As DataTable
     Dim result As DataSet
 
+    dElapsed = (Now - dtmCurrent).TotalSeconds
+    If dElapsed > 0 Then dRate = _RecordTotal / dElapsed
     UpdateStatus(String.Format("Tax Bill Calculator - {0} Records Read.{3}Elapsed time: {1:F3} Seconds.{3}Performance: {2:F3} Records per Second.", _RecordTotal, dElapsed, dRate, vbNewLine))
     iRecordCount = 0
     ' These sentinels let GetTaxYear widen the range from scratch on each run.
