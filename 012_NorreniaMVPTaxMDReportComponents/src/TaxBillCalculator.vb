@@ -835,7 +835,7 @@ Public Class TaxBillCalculator
     Me.StatusLabel = StatusLabel
 
     ' Can test file to see if it can be opened or if dialog needed before starting export.
-    Dim fname As String = String.Format("TaxBill_Batch{0}_{1:yyyyMMddhhmmss}.dat", _BatchId, DateTime.Now)
+    Dim fname As String = String.Format("TaxBill_Batch{0}_{1:yyyyMMddHHmmss}.dat", _BatchId, DateTime.Now)
     Dim filename As String = System.IO.Path.Combine(FilePath, fname)
     ' Add status with warning if the file to be created exists and will be overwritten
     UpdateStatus(String.Format("Tax Bill Calculator - Complete for {0} Bills.{1}Exporting Records to File: {1}{2}", _RecordTotal, vbNewLine, filename))
