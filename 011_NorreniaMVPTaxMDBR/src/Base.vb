@@ -669,7 +669,7 @@ errHandler:
             msEffectiveDating = "UpdateBoth"
             ' 12/31/9999 is the open-ended end date that Create writes; the matching open tax year
             ' 999999999 is restored with it.
-            If EndEffDate = CType("12/31/9999", Date) Then
+            If EndEffDate = #12/31/9999# Then
                 EndTaxYear = 999999999
             End If
             bUpdateBoth = True
@@ -740,7 +740,7 @@ errHandler:
         If lErrNo <> 0 Then GoTo exit_function
         ' Open-ended end date and tax year. Update recognises these values when a record is later
         ' closed.
-        EndEffDate = "12/31/9999"
+        EndEffDate = #12/31/9999#
         BegTaxYear = lBegTaxYear
         EndTaxYear = 999999999
         EffStatus = "A"

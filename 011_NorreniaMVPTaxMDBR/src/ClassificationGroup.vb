@@ -808,7 +808,7 @@ PROC_ERR:
         ' Far-end year and date so the record stays current until update or retire ends it.
         endTaxYear = 999999999
         effStatus = "A"
-        endEffDate = CDate("12/31/9999")
+        endEffDate = #12/31/9999#
 
         'Continue generating unique classificationGroupId until it is an id not currently in database.
         Dim oRandom As New Random

@@ -215,7 +215,7 @@ ErrorHandler:
         If goCalendar.obtainBegTaxYearCreate(iTaxYear, lBegTaxYear, lErrNo, sErrDescr) = False Then GoTo rtn
 
         item("meffStatus") = "A"
-        item("mendEffDate") = "12/31/9999"
+        item("mendEffDate") = #12/31/9999#
         item("mbegTaxYear") = lBegTaxYear
         item("mendTaxYear") = 999999999
 
@@ -350,7 +350,7 @@ ErrorHandler:
 
         item("mbegTaxYear") = lEffTaxYear
         item("meffStatus") = "I"
-        item("mendEffDate") = "12/31/9999"
+        item("mendEffDate") = #12/31/9999#
 
         'Insert a copy of this object but set its effective status to "I"
         If goTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) = False Then Exit Function

@@ -159,9 +159,9 @@ ErrorHandler:
             'create the validity field values.
             'Counter as of date not stored
             effStatus = String.Empty
-            endEffDate = CDate("12/30/1899")
-            begEffDate = CDate("12/30/1899")
-            changeTimeStamp = CDate("12/30/1899")
+            endEffDate = #12/30/1899#
+            begEffDate = #12/30/1899#
+            changeTimeStamp = #12/30/1899#
             begTaxYear = 0
             endTaxYear = 0
         Else
@@ -169,7 +169,7 @@ ErrorHandler:
             effStatus = "A"
             ' A positive tax year opens an active row with no end: end date 12/31/9999 and end tax
             ' year 999999999.
-            endEffDate = CDate("12/31/9999")
+            endEffDate = #12/31/9999#
             begTaxYear = isetBegTaxYear
             endTaxYear = 999999999
         End If

@@ -1793,7 +1793,7 @@ ErrorHandler:
         ' These are set before the insert so the new row goes in as active with an open end date.
         ' mbegTaxYear takes the year returned by obtainBegTaxYearCreate.
         Me("meffStatus") = "A"
-        Me("mendEffDate") = "12/31/9999"
+        Me("mendEffDate") = #12/31/9999#
         Me("mbegTaxYear") = iEndTaxYear
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrno, sErrdescr) Then

@@ -294,7 +294,7 @@ CleanUp:
         If Not goCalendar.obtainBegTaxYearCreate(iTaxYear, iBegTaxYear, lErrNo, sErrDescr) Then GoTo CleanUp
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then GoTo ErrorHandler
 
-        endEffDate = "12/31/9999"
+        endEffDate = #12/31/9999#
         begTaxYear = iBegTaxYear
         effStatus = "A"
         ' A later row exists: vData(0,0) is its begin tax year and vData(1,0) its id. The new

@@ -108,7 +108,7 @@ Imports Norrenia.MVPTax.MD.TR
         item("meffStatus") = "A"
         ' A new version gets these fixed end values and the beginning tax year the calendar chose
         ' for iTaxYear.
-        item("mendEffDate") = "12/31/9999"
+        item("mendEffDate") = #12/31/9999#
         item("mbegTaxYear") = iBegTaxYear
         item("mendTaxYear") = 999999999
 
@@ -204,7 +204,7 @@ ErrorHandler:
         ' Retiring adds an inactive row starting at the new beginning tax year rather than
         ' removing rows, so earlier tax years still see the type as it was.
         item("mbegTaxYear") = iBegTaxYear
-        item("mendEffDate") = "12/31/9999"
+        item("mendEffDate") = #12/31/9999#
         item("meffStatus") = "I"
         If Not moTranConnect.tran.insert(msOBJECTNAME, mcolAttributes, lErrNo, sErrDescr) Then Exit Function
 

@@ -818,7 +818,7 @@ ExitLabel:
         ' create always writes these end values. update and retire copy mendTaxYear and
         ' mendEffDate into their new rows unchanged, so every later row of a holder carries the
         ' same end values.
-        endEffDate = "12/31/9999"
+        endEffDate = #12/31/9999#
         begTaxYear = lBegTaxYear
         endTaxYear = 999999999
         effStatus = "A"

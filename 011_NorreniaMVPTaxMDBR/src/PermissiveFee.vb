@@ -101,7 +101,7 @@ bye:
 		Me.Item("meffStatus") = "A"
 		' The end date of 12/31/9999 and the end tax year 999999999 mark the version as
 		' open-ended.
-		Me.Item("mendEffDate") = "12/31/9999"
+		Me.Item("mendEffDate") = #12/31/9999#
 		Me.Item("mbegTaxYear") = iBegTaxYear
 		Me.Item("mendTaxYear") = 999999999
 

@@ -2454,7 +2454,7 @@ updateErr:
         If Not goCalendar.obtainBegTaxYearCreate(iTaxyear, iTaxyearTemp, lErrNo, sErrDescr) Then GoTo createError
 
         '** set the other default values.
-        endEffDate = CDate("12/31/9999")
+        endEffDate = #12/31/9999#
         ' A new record is open-ended, with the far end date above and end tax year 999999999.
         ' checkForFutureYear reads that year as "no later version".
         begTaxYear = iTaxyearTemp

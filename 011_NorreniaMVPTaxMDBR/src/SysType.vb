@@ -829,7 +829,7 @@ ErrorHandler:
 		If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then GoTo ExitFunction
 		
 		effStatus = "A"
-		endEffDate = CDate("12/31/9999")
+		endEffDate = #12/31/9999#
 		begTaxYear = iBegTaxYear
 		
 		With moTranConnect.tran

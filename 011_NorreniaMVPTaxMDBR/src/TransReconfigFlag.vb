@@ -144,7 +144,7 @@ Imports Norrenia.MVPTax.MD.CS
 
 				'populate the column
 				Me.item("mendTaxYear") = lNew - 1
-				Me.item("mendEffDate") = "12/31/9999"
+				Me.item("mendEffDate") = #12/31/9999#
 			Else
 				' checkForFutureRecord also returns False on failure. A set error number means the
 				' lookup failed rather than found nothing, so no open-ended row is written in that
@@ -153,7 +153,7 @@ Imports Norrenia.MVPTax.MD.CS
 					Return False
 				End If
 
-				Me.item("mendEffDate") = "12/31/9999"
+				Me.item("mendEffDate") = #12/31/9999#
 				' With no future row, the new row is open-ended in both tax year and date.
 				Me.item("mendTaxYear") = 999999999
 			End If

@@ -217,7 +217,7 @@ hndlError:
 
         'When it is new.. end Tax Year is 999999999
         Item("meffStatus") = "A"
-        Item("mendEffDate") = "12/31/9999"
+        Item("mendEffDate") = #12/31/9999#
         ' The begin tax year comes from obtainBegTaxYearCreate, not directly from iTaxYear.
         Item("mbegTaxYear") = iNegativeTaxYear
         Item("mendTaxYear") = 999999999

@@ -170,7 +170,7 @@ ErrorHandler:
             ' A created row starts active with status "A" and has an open end date and end tax
             ' year.
             Me.Item("meffStatus") = "A"
-            Me.Item("mendEffDate") = "12/31/9999"
+            Me.Item("mendEffDate") = #12/31/9999#
             Me.Item("mbegTaxYear") = lEffTaxYear
             Me.Item("mendTaxYear") = 999999999
             oRandom = New Random
