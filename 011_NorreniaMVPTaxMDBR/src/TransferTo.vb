@@ -1481,11 +1481,10 @@ ErrorHandler:
         resetSavedValues = False
 
         isNew = mbSaveIsNew
-        isDeleted = mbSaveIsDeleted
-        ' hasChanged is restored after isDeleted. When the saved hasChanged is True, its setter
-        ' clears isDeleted again, so a record saved as both deleted and changed comes back not
-        ' deleted. userId is not restored and keeps the value persist gave it.
+        ' hasChanged is restored before isDeleted, as its setter clears isDeleted. userId is not
+        ' restored and keeps the value persist gave it.
         hasChanged = mbSaveHasChanged
+        isDeleted = mbSaveIsDeleted
         changeTimeStamp = mdtSaveChangeTimeStamp
 
         resetSavedValues = True
