@@ -103,6 +103,8 @@ ErrHand:
                     aItem(i) = Mid(sItem, intItemIndex, aMask(i).Length)
                     intItemIndex = intItemIndex + aMask(i).Length
                 Next
+            ElseIf aItem.Length < aMask.Length Then
+                ReDim Preserve aItem(aMask.Length - 1)
             End If
 
             'arrange by index
