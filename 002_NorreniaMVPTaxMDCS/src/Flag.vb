@@ -529,8 +529,9 @@ ErrorHandler:
     End Function
 
 	''' <summary>
-	''' Returns True only when a conflict is found. In that case lErrNo is -100000 and sErrDescr
-	''' holds the message for the user.
+	''' Returns False only when the stored row reads back with the loaded stamp. On a conflict
+	''' lErrNo is -100000 and sErrDescr holds the message for the user; a failed read also returns
+	''' True, so the save stops.
 	''' </summary>
 	Private Function checkForDirtyRead(ByRef iTaxYear As Integer, ByRef sUserId As String, ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
@@ -538,7 +539,7 @@ ErrorHandler:
         Dim sData(,) As String
         Dim iEffTaxYear As Integer
 
-		checkForDirtyRead = False
+		checkForDirtyRead = True
 
         If Not goCalendar.effTaxYearByTaxYear(iTaxYear, iEffTaxYear, lErrNo, sErrDescr) Then
 			Exit Function
@@ -555,6 +556,8 @@ ErrorHandler:
                 checkForDirtyRead = True
                 lErrNo = -100000
                 sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+            Else
+                checkForDirtyRead = False
             End If
 		End If
 

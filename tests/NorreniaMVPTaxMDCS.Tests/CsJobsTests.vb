@@ -142,6 +142,26 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
+    Public Sub Flag_AChangeToAFlagAnotherUserRemoved_IsRefused()
+        Db.exec("DELETE FROM T_Flag WHERE mobjectId = 900501")
+        Dim oFlag As New Flag With {.objectId = 900501, .objectType = "Property"}
+        Dim oMine As New Flag With {.objectId = 900501}, oTheirs As New Flag With {.objectId = 900501}
+        RunWithin(Sub()
+                         Assert.True(oFlag.storeFlag(Today.Year, 9, "hold", , , 1, , lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(Today.Year, oFlag), sErrDescr)
+                         Assert.True(oMine.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.getInfo(Today.Year, lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         Assert.True(oTheirs.removeFlag(9, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(save(Today.Year, oTheirs.colFlag("9")), sErrDescr)
+                         ' The removed flag's stored row no longer reads back, so the change is not saved.
+                         Assert.True(CType(oMine.colFlag("9"), Flag).storeFlag(Today.Year, 9, "hold on", , , 1, , lErrno, sErrDescr), sErrDescr)
+                         Assert.False(save(Today.Year, oMine.colFlag("9")))
+                     End Sub)
+        Assert.Equal({"A", "I"}, Db.rows("SELECT meffStatus FROM T_Flag WHERE mobjectId = 900501 ORDER BY mbegTaxYear, mbegEffDate"))
+    End Sub
+
+    <Fact>
     Public Sub Lock_ASecondLockOnAHeldRecordIsRefusedAndNamesItsHolder_ReleaseFreesIt()
         Db.exec("DELETE FROM T_Concurrent WHERE mobjectId = 900600")
         Dim oMine As New Concurrent, oTheirs As New Concurrent
