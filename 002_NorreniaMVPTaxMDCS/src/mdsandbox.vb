@@ -570,8 +570,8 @@ getPanelItemByRoleId_Error:
                 Exit Function
             End If
             colPanelItem.Add(oPanelItem, CStr(oPanelItem.PanelItemId))
+            getInfoByPanelItemName = True
         End If
-        getInfoByPanelItemName = True
 
 
         Exit Function
