@@ -350,7 +350,7 @@ errExit:
     End Function
 
     Public Overridable Function checkForDirtyRead(ByVal iTaxYear As Integer, ByVal dtEffDate As Date, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-        checkForDirtyRead = False
+        checkForDirtyRead = True
         Dim iBegTaxYear As Integer
         Dim sData(,) As String
         If msEffectiveDating = "TaxYear" Then
@@ -358,11 +358,13 @@ errExit:
                 If moTranConnect.tran.getTimeStampByClassName(msOBJECTNAME, Id, iBegTaxYear, sData, lErrNo, sErrDescr) Then
                     ' A different stored stamp means the record was saved since this object was
                     ' loaded, which is reported as lErrNo -100000. If the calendar or stamp lookup
-                    ' fails, the result stays False.
+                    ' fails, the result stays True and the save stops.
                     If mdtSaveChangeTimeStamp <> CDate(sData(0, 0)) Then
                         checkForDirtyRead = True
                         lErrNo = -100000
                         sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+                    Else
+                        checkForDirtyRead = False
                     End If
                 End If
             End If
@@ -372,6 +374,8 @@ errExit:
                     checkForDirtyRead = True
                     lErrNo = -100000
                     sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+                Else
+                    checkForDirtyRead = False
                 End If
             End If
         End If
