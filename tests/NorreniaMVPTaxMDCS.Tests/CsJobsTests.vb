@@ -345,6 +345,24 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
+    Public Sub PanelItem_AChangeToAnItemAnotherUserRemoved_IsRefused()
+        Dim oItem As New PanelItem With {.PanelItemName = "Refunds", .FormName = "frmRefunds"}
+        Dim oByName As New PanelItem With {.PanelItemName = "Refunds"}, colMine As New Collection, colTheirs As New Collection
+        RunWithin(Sub()
+                         Assert.True(save(0, oItem), sErrDescr)
+                         Assert.True(oByName.getInfoByPanelItemName(Now, colMine, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oByName.getInfoByPanelItemName(Now, colTheirs, lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         CType(colTheirs(1), PanelItem).isDeleted = True
+                         Assert.True(save(0, colTheirs(1)), sErrDescr)
+                         CType(colMine(1), PanelItem).FormName = "frmRefund"
+                         CType(colMine(1), PanelItem).hasChanged = True
+                         Assert.False(save(0, colMine(1)))
+                     End Sub)
+        Assert.Equal({"A -1s", "I open"}, history("T_PanelItem", "mpanelItemId", oItem.PanelItemId))
+    End Sub
+
+    <Fact>
     Public Sub SecurityRecords_PanelsAndTheirItems()
         Dim oPanel As New Panel With {.PanelName = "Billing", .PanelLevel = 1}
         Dim oItem As New PanelItem With {.PanelItemName = "BillRun", .FormName = "frmBillRun"}
