@@ -620,8 +620,9 @@ Public Class CalendarComponent
         '*   Test for DIRTY READ						    											*
         '*****************************************************************************
         Try
-            ' True here means another user changed the row after it was loaded. In that case
-            ' lErrno and sErrDescr already describe the conflict, and nothing is written.
+            ' True here means another user changed the row after it was loaded (lErrno and
+            ' sErrDescr then describe the conflict) or the row could not be read back. Either way
+            ' nothing is written.
             If checkForDirtyRead(dtBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrno, sErrDescr) Then
                 Exit Function
             End If
@@ -668,8 +669,8 @@ Public Class CalendarComponent
         '*****************************************************************************
         Try
 
-            ' True here means another user changed the row after it was loaded. In that case
-            ' nothing is written, and lErrno is -100000.
+            ' True here means another user changed the row after it was loaded (lErrno is then
+            ' -100000) or the row could not be read back. Either way nothing is written.
             If checkForDirtyRead(dtBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrno, sErrDescr) Then
                 Exit Function
             End If
@@ -723,6 +724,7 @@ Public Class CalendarComponent
     Private Function checkForDirtyRead(ByRef dtBegEffDate As Date, ByRef sUserId As String, _
             ByRef sEffStatus As String, ByRef dtChangeTimeStamp As Date, Optional ByRef lErrno As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         Dim saTemp(,) As String
+        checkForDirtyRead = True
 
         Try
 
@@ -737,6 +739,7 @@ Public Class CalendarComponent
                         checkForDirtyRead = True
                         Exit Function
                     End If
+                    checkForDirtyRead = False
                 End If
             End If
 
