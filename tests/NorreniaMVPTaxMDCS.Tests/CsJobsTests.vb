@@ -162,6 +162,21 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
+    Public Sub CalendarComponent_AChangeToAComponentAnotherUserRemoved_IsRefused()
+        Dim oMine As New MVPCalendar, oTheirs As New MVPCalendar
+        RunWithin(Sub()
+                         Assert.True(oMine.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.getInfo(CStr(YEAR), lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         CType(oTheirs.myCalendarComponents("900093"), CalendarComponent).isDeleted = True
+                         Assert.True(save(YEAR, oTheirs), sErrDescr)
+                         CType(oMine.myCalendarComponents("900093"), CalendarComponent).begDate = New Date(YEAR, 11, 2)
+                         Assert.False(save(YEAR, oMine))
+                     End Sub)
+        Assert.Equal({"A -1s", "I open"}, history("T_CalendarComponent", "mcalendarComponentId", 900093))
+    End Sub
+
+    <Fact>
     Public Sub Lock_ASecondLockOnAHeldRecordIsRefusedAndNamesItsHolder_ReleaseFreesIt()
         Db.exec("DELETE FROM T_Concurrent WHERE mobjectId = 900600")
         Dim oMine As New Concurrent, oTheirs As New Concurrent
