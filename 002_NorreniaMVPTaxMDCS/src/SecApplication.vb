@@ -89,21 +89,20 @@ Public Class SecApplication
                                        ByRef dtChangeTimeStamp As Date, _
                                        Optional ByRef lErrNo As Integer = 0, _
                                        Optional ByRef sErrDescr As String = "") As Boolean
-        ' Returns True only when the stored change stamp differs from the one captured by persist.
-        ' On a read error the handler reports through validateError and the function returns
-        ' False.
+        ' Returns False only when the stored row reads back with the change stamp captured by
+        ' persist. A different stamp, or a row that cannot be read back, returns True.
         On Error GoTo errorHandler
-        Dim bDirtyData As Boolean = False
+        Dim bDirtyData As Boolean = True
         Dim sData(,) As String
 
-        ' The row is fetched by id and the begin date passed in, so the stamp compared is the one
-        ' on that dated version.
+        ' The row is fetched by id and the date passed in, the save date, so the stamp compared is
+        ' the one on the version in effect now.
         If Not moTranConnect.tran.getSecApplication(msecApplicationId, dtBegEffDate, sData, lErrNo, sErrDescr) Then
             Return bDirtyData
         End If
 
         If Not (unPackDates(sData, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr)) Then
-            Exit Function
+            Return bDirtyData
         End If
         ' The comparison must be against the stamp captured at the start of persist, before
         ' persist overwrote changeTimeStamp with the save date. Capturing it after that overwrite
@@ -114,6 +113,8 @@ Public Class SecApplication
             ' update stop before it writes anything.
             lErrNo = -100000
             sErrDescr = " The Data of this form is modified by another user. Click Ok to refresh the data."
+        Else
+            bDirtyData = False
         End If
 
         checkForDirtyRead = bDirtyData
@@ -360,7 +361,7 @@ errorHandler:
         Dim sEffStatus As String
         Dim dtChangeTimeStamp As Date
         begEffDate = dtBegEffDate
-        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+        If checkForDirtyRead(begEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
             Exit Function
         End If
         If moTranConnect.tran.updtSecApplicationEndDate(msecApplicationId, mdtSaveBegEffDate, DateAdd(DateInterval.Second, -1, begEffDate), lErrNo, sErrDescr) Then
@@ -453,12 +454,12 @@ errorHandler:
         Dim sEffStatus As String
         Dim dtChangeTimeStamp As Date
         Dim dtPrevEndEffDate As Date
-        ' A True result means another user changed the row since it was loaded. update then
-        ' returns False without writing.
-        ' The new version begins at the save date; the loaded version, found by its own begin
-        ' date, is the one checked and closed.
+        ' A True result means another user changed the row since it was loaded, or it could not
+        ' be read back. update then returns False without writing.
+        ' The new version begins at the save date. The version in effect then is the one checked,
+        ' and the loaded version, found by its own begin date, is the one closed.
         begEffDate = dtBegEffDate
-        If checkForDirtyRead(mdtSaveBegEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
+        If checkForDirtyRead(begEffDate, sUserId, sEffStatus, dtChangeTimeStamp, lErrNo, sErrDescr) Then
             Exit Function
         End If
         ' The end date is one second before the new begEffDate. For example, a begin at midnight gives 23:59:59 of the day before.
