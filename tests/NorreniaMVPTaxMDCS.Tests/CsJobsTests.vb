@@ -360,6 +360,48 @@ Public Class CsJobsTests
     End Sub
 
     <Fact>
+    Public Sub SecurityRecords_ApplicationAndAttribute_AChangeOverAnotherUsersSave_IsRefused()
+        Dim oApp As New SecApplication With {.name = "Payroll", .dbUserId = "x", .dsn = "TAXDEV01", .description = "Payroll", .IsNew = True}
+        Dim oAttribute As New SecAttribute With {.name = "Zone", .theSecApplication = oApp, .isNew = True}
+        Dim oTran As New TranConnect
+        RunWithin(Sub()
+                         Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oApp.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oAttribute.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Thread.Sleep(1100)
+        Dim oMyApp As New SecApplication With {.secApplicationId = oApp.secApplicationId}, oTheirApp As New SecApplication With {.secApplicationId = oApp.secApplicationId}
+        Dim oMine As New SecAttribute With {.secAttributeId = oAttribute.secAttributeId}, oTheirs As New SecAttribute With {.secAttributeId = oAttribute.secAttributeId}
+        RunWithin(Sub()
+                         Assert.True(oMyApp.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirApp.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oMine.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.getInfo(Now, lErrno, sErrDescr), sErrDescr)
+                         oTheirApp.description = "Payroll office"
+                         oTheirApp.HasChanged = True
+                         oTheirs.name = "Zone 2"
+                         oTheirs.hasChanged = True
+                         Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirApp.persist(oTran, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTheirs.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr), sErrDescr)
+                         Assert.True(oTran.setComplete(True, lErrno, sErrDescr), sErrDescr)
+                         Thread.Sleep(1100)
+                         ' Each save of the copies loaded before the other user's is refused.
+                         oMyApp.description = "Payroll desk"
+                         oMyApp.HasChanged = True
+                         oMine.name = "Zone 3"
+                         oMine.hasChanged = True
+                         Assert.True(oTran.setContext(True, lErrno, sErrDescr), sErrDescr)
+                         Assert.False(oMyApp.persist(oTran, Now, "tester", lErrno, sErrDescr))
+                         Assert.False(oMine.persist(oTran, Nothing, Now, "tester", lErrno, sErrDescr))
+                         Assert.True(oTran.setAbort(lErrno, sErrDescr), sErrDescr)
+                     End Sub)
+        Assert.Equal({"A -1s", "A open"}, history("T_SecApplication", "msecApplicationId", oApp.secApplicationId))
+        Assert.Equal({"A -1s", "A open"}, history("T_SecAttribute", "msecAttributeId", oAttribute.secAttributeId))
+    End Sub
+
+    <Fact>
     Public Sub PanelItem_AChangeToAnItemAnotherUserRemoved_IsRefused()
         Dim oItem As New PanelItem With {.PanelItemName = "Refunds", .FormName = "frmRefunds"}
         Dim oByName As New PanelItem With {.PanelItemName = "Refunds"}, colMine As New Collection, colTheirs As New Collection
