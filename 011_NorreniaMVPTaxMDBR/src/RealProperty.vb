@@ -1368,7 +1368,7 @@ getInfoErr:
     '''   values for the current instance of the class.
     ''********************************************************************************************
     Private Function unPack(ByVal iTaxyear As Integer, ByRef sData(,) As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
-        unPack = True
+        unPack = False
 
         Try
             If unPackMe(sData, lErrNo, sErrDescr) Then

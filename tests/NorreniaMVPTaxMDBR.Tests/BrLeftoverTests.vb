@@ -128,4 +128,25 @@ Public Class BrLeftoverTests
         Assert.Equal("A", CStr(dt.Rows(0)("meffStatus")))
         Assert.Equal("N", CStr(dt.Rows(0)("mdelFlag")))
     End Sub
+
+    ''' <summary>A property saved with its ground rent and delete flags unset has a row that cannot be
+    ''' unpacked: getInfo reports no load (after the code's message box, closed here as a user would).</summary>
+    <Fact>
+    Public Sub BR1_GetInfo_OfARowThatCannotBeUnpacked_ReportsNoLoad()
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = newActiveProperty("U" & oRandom.Next(100000000, 999999999), "HALF HARRY").propertyNumber
+        Dim bLoaded As Boolean = True
+        RunWithin(Sub()
+                      Using oTimer As New Windows.Forms.Timer With {.Interval = 200}
+                          AddHandler oTimer.Tick, Sub()
+                                                      For Each frm As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToList()
+                                                          frm.Close()
+                                                      Next
+                                                  End Sub
+                          oTimer.Start()
+                          bLoaded = oRead.getInfo(TAXYEAR, lErrNo, sErrDescr)
+                      End Using
+                  End Sub)
+        Assert.False(bLoaded)
+    End Sub
 End Class
