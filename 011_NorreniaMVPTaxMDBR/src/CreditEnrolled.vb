@@ -630,11 +630,9 @@ Public Class DataConversion
         Return iConvertedInteger
     End Function
     ''' <summary>
-    ''' The declared return type is Integer, so the text built here is converted to a number on
-    ''' return. For example "42" returns 42, and the value must be numeric text for that conversion
-    ''' to succeed.
+    ''' Returns the value as text, or empty text for Nothing and DBNull.
     ''' </summary>
-    Public Shared Function NVLString(ByRef stringValue As Object) As Integer
+    Public Shared Function NVLString(ByRef stringValue As Object) As String
         Dim strResult As String = String.Empty
 
         If Not stringValue Is Nothing Then

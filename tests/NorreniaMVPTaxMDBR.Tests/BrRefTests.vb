@@ -87,6 +87,15 @@ Public Class BrRefTests
                   End Sub)
     End Sub
 
+    ''' <summary>DataConversion.NVLString gives a column's value as text, and empty text for DBNull.</summary>
+    <Fact>
+    Public Sub DataConversion_NVLString_GivesTheValueAsText()
+        Dim sNull As String = DataConversion.NVLString(DBNull.Value)
+        Dim sText As String = DataConversion.NVLString("LOT 1")
+        Assert.Equal("", sNull)
+        Assert.Equal("LOT 1", sText)
+    End Sub
+
     <Fact>
     Public Sub BR9_SdatTaxValues_ImportedThenChanged_AreReadBackAndThroughPkRpmHistory()
         RunWithin(Sub()
