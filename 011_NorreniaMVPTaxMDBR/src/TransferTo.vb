@@ -1222,6 +1222,9 @@ ErrorHandler:
         ElseIf Not isNew And hasChanged Then
             Me.changeTimeStamp = dtEffDate
             Me.userId = sUserId
+            If (update(lErrno, sErrdescr) = False) Then
+                Exit Function
+            End If
         ElseIf isNew And Not isDeleted Then
             Me.changeTimeStamp = dtEffDate
             Me.userId = sUserId
@@ -1264,11 +1267,13 @@ ErrorHandler:
             With voTransferTo
 
                 ' Column 0 holds the transferToId. Columns 36, 37 and 39 hold the ids of the
-                ' related objects, which already exist because the constructor creates them.
+                ' related objects, which already exist because the constructor creates them, and
+                ' column 2 the property type that create writes from theRealProperty.
                 .transferToId = sData(0, l)
                 .theRealProperty.propertyId = sData(36, l)
                 .theRecordingInfo.recordingInfoId = sData(37, l)
                 .theTaxSet.taxSetId = sData(39, l)
+                .theRealProperty.propertyType = CShort(sData(2, l))
 
                 ' CShort raises an overflow for text outside -32768 to 32767 and an error for text
                 ' that is not numeric. Either one ends unPack through its handler with a False
@@ -1530,6 +1535,9 @@ ErrorHandler:
     Public Function update(Optional ByRef lErrno As Integer = 0, Optional ByRef sErrdescr As String = "") As Boolean
         On Error GoTo ErrorHandler
 
+        ' The data layer has no update of a transfer-to row: it is deleted and inserted again under
+        ' the same id, which keeps its lots, parties and owners linked.
+        update = retire(lErrno, sErrdescr) AndAlso create(lErrno, sErrdescr)
         Exit Function
 ErrorHandler:
         validateError(moErrorHandler, lErrno, sErrdescr, "update", msOBJECTNAME)

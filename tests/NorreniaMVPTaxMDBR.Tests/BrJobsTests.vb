@@ -207,6 +207,63 @@ Public Class BrJobsTests
                   End Sub)
     End Sub
 
+    ''' <summary>A transfer of a new property, with its seller, its buyer and the buyer's lot, saved.</summary>
+    Private Function newTransfer() As TransferHistory
+        Dim oProp As RealProperty = newProperty("SELLER SUE")
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oTransfer As New TransferHistory
+        oTransfer.instrumentNumber = "E" & oRandom.Next(100000, 999999)
+        oTransfer.transferDate = Today
+        oTransfer.instrumentDate = Today
+        oTransfer.recordedDate = Today
+        oTransfer.SDAT = "N"c
+        oTransfer.ArmsLengthSale = "Y"c
+        oTransfer.ConveyanceType = "D"c
+        oTransfer.TitleHeldAs = "S"c
+        oTransfer.GroundRentOnly = "N"c
+        oTransfer.CalculateTaxUsing = "C"c
+        Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oFrom As New TransferFrom
+        oFrom.transferFromId = oRandom.Next()
+        oFrom.transferHistoryId = oTransfer.transferHistoryId
+        oFrom.propertyId = oProp.propertyId
+        oFrom.propertyNumber = oProp.propertyNumber
+        oFrom.deededOwner = "SELLER SUE"
+        Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oTo As New TransferTo
+        oTo.transferToId = oRandom.Next()
+        oTo.transferHistoryId = oTransfer.transferHistoryId
+        oTo.theRealProperty = oProp
+        oTo.propertyNumber = oProp.propertyNumber
+        oTo.name = "BUYER BOB"
+        Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oLot As New TransferToLot
+        oLot.transferToLotId = oRandom.Next()
+        oLot.theTransferTo = oTo
+        oLot.lot = "12"
+        Assert.True(oLot.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Return readTransfer(oTransfer.transferHistoryId)
+    End Function
+
+    Private Function readTransfer(ByVal lTransferHistoryId As Integer) As TransferHistory
+        Dim oRead As New TransferHistory
+        RunWithin(Sub() Assert.True(oRead.getInfo(lTransferHistoryId, lErrNo, sErrDescr), sErrDescr))
+        Return CType(oRead.colTransferHistory(1), TransferHistory)
+    End Function
+
+    ' An edited seller, buyer or lot of a recorded transfer is saved and read back, the buyer with
+    ' its property type and the lot still under its buyer.
+    <Fact>
+    Public Sub BR3_EditedBuyerOfATransfer_IsSaved()
+        Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
+        oTo.name = "BUYER BOB JR"
+        Assert.True(oTo.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oReadTo As TransferTo = CType(readTransfer(oTo.transferHistoryId).theTransferTo(1), TransferTo)
+        Assert.Equal("BUYER BOB JR", oReadTo.name)
+        Assert.Equal(800, oReadTo.propertyType)
+        Assert.Equal(1, oReadTo.theTransferToLot.Count)
+    End Sub
+
     <Fact>
     Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
         Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
