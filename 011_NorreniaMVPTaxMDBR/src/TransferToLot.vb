@@ -164,8 +164,8 @@ Imports Norrenia.MVPTax.MD.TR
 
     Public Function persist(ByRef oTranConnect As TranConnect, ByVal iTaxYear As Integer, ByVal dtEffDate As Date, ByVal sUserID As String, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         ' State is captured before any database call, so resetSavedValues can restore it after a
-        ' failed save. changeTimeStamp must be saved here because a new record overwrites it
-        ' below.
+        ' failed save. changeTimeStamp must be saved here because a new or edited record overwrites
+        ' it below.
         On Error GoTo persist
 
         'saved for reset as they are to move the state 1 time for all changes
@@ -183,6 +183,10 @@ Imports Norrenia.MVPTax.MD.TR
         If IsDeleted And Not IsNew Then
             If Not retire(lErrNo, sErrDescr) Then Exit Function
         ElseIf Not IsNew And HasChanged Then
+            ' The data layer has no update of a lot row: it is deleted and inserted again under its id.
+            changeTimeStamp = dtEffDate
+            userId = sUserID
+            If Not retire(lErrNo, sErrDescr) OrElse Not create(lErrNo, sErrDescr) Then Exit Function
         ElseIf IsNew And Not IsDeleted Then
             changeTimeStamp = dtEffDate
             userId = sUserID
@@ -273,7 +277,8 @@ getInfo:
         Dim cTransferToLot As TransferToLot
         unPack = False
 
-        ' Dimension 2 of sData is the row and dimension 1 is the column. Column 5 is not read.
+        ' Dimension 2 of sData is the row and dimension 1 is the column. Column 5, the owning
+        ' transfer's id, is not read: each lot takes the transfer it was loaded for.
         ' Columns 0, 4 and 6 rely on implicit conversion to Integer and Date.
         mcolTransferToLot.Clear()
         For l = LBound(sData, 2) To UBound(sData, 2)
@@ -285,6 +290,7 @@ getInfo:
                 .userId = sData(3, l)
                 .changeTimeStamp = sData(4, l)
                 .descrLotId = sData(6, l)
+                .theTransferTo = mtheTransferTo
 
                 ' These are set after the fields because the setters above flag HasChanged.
                 .IsNew = False

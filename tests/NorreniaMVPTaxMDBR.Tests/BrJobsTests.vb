@@ -265,6 +265,16 @@ Public Class BrJobsTests
     End Sub
 
     <Fact>
+    Public Sub BR3_EditedLotOfATransferBuyer_IsSaved()
+        Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
+        Dim oLot As TransferToLot = CType(oTo.theTransferToLot(1), TransferToLot)
+        oLot.lot = "13"
+        Assert.True(oLot.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oReadTo As TransferTo = CType(readTransfer(oTo.transferHistoryId).theTransferTo(1), TransferTo)
+        Assert.Equal("13", CType(Assert.Single(oReadTo.theTransferToLot), TransferToLot).lot)
+    End Sub
+
+    <Fact>
     Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
         Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
         For Each sName As String In New String() {" ADAMS", " BAKER", " CLARK"}
