@@ -413,8 +413,13 @@ ErrorHandler:
             If Not retire(lErrNo, sErrDescr) Then Exit Function
         Else
             If Not IsNew And HasChanged Then
+                ' The data layer has no update of a transfer-from row: it is deleted and inserted
+                ' again under its id.
+                changeTimeStamp = dtEffDate
+                userId = sUserID
+                If Not retire(lErrNo, sErrDescr) OrElse Not create(lErrNo, sErrDescr) Then Exit Function
             ElseIf IsNew And Not IsDeleted Then
-                ' The timestamp and user are stamped only on insert.
+                ' The timestamp and user are stamped only when a row is inserted.
                 changeTimeStamp = dtEffDate
                 userId = sUserID
                 If Not create(lErrNo, sErrDescr) Then Exit Function

@@ -254,6 +254,14 @@ Public Class BrJobsTests
     ' An edited seller, buyer or lot of a recorded transfer is saved and read back, the buyer with
     ' its property type and the lot still under its buyer.
     <Fact>
+    Public Sub BR3_EditedSellerOfATransfer_IsSaved()
+        Dim oFrom As TransferFrom = CType(newTransfer().theTransferFrom(1), TransferFrom)
+        oFrom.deededOwner = "SELLER SUE ESTATE"
+        Assert.True(oFrom.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.Equal("SELLER SUE ESTATE", CType(readTransfer(oFrom.transferHistoryId).theTransferFrom(1), TransferFrom).deededOwner)
+    End Sub
+
+    <Fact>
     Public Sub BR3_EditedBuyerOfATransfer_IsSaved()
         Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
         oTo.name = "BUYER BOB JR"
