@@ -1167,7 +1167,7 @@ Public Class TaxBillCalculator
       Dim TaxYear As Integer = CInt(taxBillsBatch("MTAXYEAR"))
 
       ' Get Bill Data
-      Dim result As DataSet = GetTaxBillScheduleData(PropertyId, BillType, TaxYear, dateStart)
+      Dim result As DataSet = GetTaxBillScheduleData(PropertyId, BillType, TaxYear, dtmCurrent)
 
       ' Print Bill Statement for Advance Payments that have been recorded.
       WriteAdvancePaymentTaxBillDetail(taxBillsBatch, result)
@@ -1256,12 +1256,12 @@ Public Class TaxBillCalculator
       ' Get Bill Data
       If AllOpen Then
         ' Passes 0 for bill type and tax year in place of the row's values.
-        result = GetTaxBillScheduleData(CInt(taxBillsBatch("MPROPERTYID")), 0, 0, dateStart)
+        result = GetTaxBillScheduleData(CInt(taxBillsBatch("MPROPERTYID")), 0, 0, dtmCurrent)
       Else
         result = GetTaxBillScheduleData(CInt(taxBillsBatch("MPROPERTYID")), _
                                                   CInt(taxBillsBatch("MBILLTYPE")), _
                                                   CInt(taxBillsBatch("MTAXYEAR")), _
-                                                  dateStart)
+                                                  dtmCurrent)
       End If
       ' The service fee is taken from the untrimmed BalanceDueTable, before
       ' CalculateTaxBillSchedule removes rows. Moving this call after the swap below would read

@@ -85,6 +85,36 @@ Public Class TaxBillTests
     End Sub
 
 
+    ''' <summary>The project's schedule engine, noting the effective date each bill is worked out for.</summary>
+    Private Class DatedSchedule
+        Implements IMvpTaxBillSchedule
+        Public ReadOnly Dates As New List(Of Date)
+        Private ReadOnly moEngine As TaxBillSchedule
+
+        Public Sub New(ByVal oCon As OracleConnection)
+            moEngine = New TaxBillSchedule(oCon)
+        End Sub
+
+        Public Function GetSchedule(ByVal mPropertyId As Integer, ByVal mTaxBill As Integer, ByVal mTaxYear As Integer, ByVal pEffectiveDate As Date) As DataSet Implements IMvpTaxBillSchedule.GetSchedule
+            Dates.Add(pEffectiveDate)
+            Return moEngine.GetSchedule(mPropertyId, mTaxBill, mTaxYear, pEffectiveDate)
+        End Function
+    End Class
+
+    ' RP7: a one-off bill and an advance payment bill of the seed's property are worked out as of
+    ' the day they are run.
+    <Fact>
+    Public Sub CalculateOneBill_WorksTheScheduleOutAsOfTheRun()
+        Dim oEngine As IMvpTaxBillSchedule = New DatedSchedule(moCon)
+        Dim oCalc As New TaxBillCalculator(moCon, oEngine)
+        Dim dtmStart As Date = Now
+        oCalc.CalculateOneBill(15600, 800, dtmStart.Year, New Label, True, "", 1, 0)
+        oCalc.CalculateOneBill(15600, 800, dtmStart.Year, New Label, True, "204", 1, -10)
+        Dim dates As List(Of Date) = CType(oEngine, DatedSchedule).Dates
+        Assert.Equal(2, dates.Count)
+        Assert.All(dates, Sub(d) Assert.InRange(d, dtmStart, Now))
+    End Sub
+
     ' RP7: a second calculator made with a new connection, after the first one's connection was
     ' closed, writes the nightly balance due (a property with no bills: one row of zeros) through it.
     <Fact>
