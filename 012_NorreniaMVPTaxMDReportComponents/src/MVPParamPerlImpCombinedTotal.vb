@@ -69,7 +69,7 @@ Public Class MVPParamPerlImpCombinedTotal
                 Me.rp = New ReportLib.ReportParameters
             End If
 
-            ' With no chosen loads, plistOfICID is left unset and Criteria is "". With ids 101 and
+            ' With no chosen loads, plistOfICID and Criteria are "". With ids 101 and
             ' 205 chosen, plistOfICID is "(101,205)". Name is read late-bound, so every item must
             ' be an MVPDataItem.
             If ListBox2.Items.Count > 0 Then
@@ -81,8 +81,8 @@ Public Class MVPParamPerlImpCombinedTotal
                     criteriaStr &= ", " & ListBox2.Items(i).ToString
                 Next
                 ids = ids + ")"
-                Me.rp.Item("plistOfICID") = ids
             End If
+            Me.rp.Item("plistOfICID") = ids
 
             Me.rp.Item("Criteria", ReportLib.ReportParameters.Types.StringType) = criteriaStr
             ' For taxYear 2024 this gives "2023 pay 2024".

@@ -249,6 +249,30 @@ Public Class RunReportTests
         Assert.Contains("95201" & vbTab & "Sidewalk 52", ui.Saved("Special Assessments"))
     End Sub
 
+    ''' <summary>A second read of the parameters after every chosen item is moved back hands no items.</summary>
+    <Theory>
+    <InlineData("Personal Import Combined Total Report", "plistOfICID", "Button3", "Button4")>
+    Public Sub ListControls_AfterEveryItemIsMovedBack_HandNoItems(ByVal sReport As String, ByVal sKey As String, ByVal sAllRight As String, ByVal sAllLeft As String)
+        UiSession.Execute("INSERT INTO T_INTERFACECONTROL (minterfacecontrolid, minterfacetype, mfiledate, meffstatus, mendeffdate, mchangetimestamp) SELECT 95221, 'R0150D', make_date(max(taxbillingyear)::int, 1, 1), 'A', '9999-12-31', LOCALTIMESTAMP FROM T_CONTROLTABLE",
+                          "INSERT INTO T_FUNDPROFILE (mfundprofileid, mfundid, mfundtype, mendtaxyear) VALUES (95221, 9252, '100', 999999999)",
+                          "INSERT INTO T_TAXSETDETAILS (mtaxsetdetailsid, mbegeffdate, mfundprofileid, mfileindicator, mendtaxyear, mlongname, mbilltype) VALUES (95221, LOCALTIMESTAMP, 95221, 'F', 999999999, 'Sidewalk 52', 15600)")
+        Dim lists As New List(Of String)
+        Dim ui As New UiSession
+        Try
+            ui.Run(Sub(s)
+                       s.Factory.Make(sReport)
+                       Dim frm As frmReportParameters = s.ParameterForm()
+                       For Each sButton As String In {sAllRight, sAllLeft}
+                           CType(UiSession.Child(frm, sButton), Button).PerformClick()
+                           lists.Add(CStr(frm.myControl.Parameters(sKey)))
+                       Next
+                   End Sub)
+        Finally
+            UiSession.Execute("DELETE FROM T_INTERFACECONTROL WHERE minterfacecontrolid = 95221", "DELETE FROM T_FUNDPROFILE WHERE mfundprofileid = 95221", "DELETE FROM T_TAXSETDETAILS WHERE mtaxsetdetailsid = 95221")
+        End Try
+        Assert.Equal({"(95221)", ""}, lists.ToArray())
+    End Sub
+
     <Fact>
     Public Sub NewConstruction_RefusesADateRangeAcrossTaxYears()
         Dim ui As New UiSession
