@@ -40,7 +40,7 @@ Public Class MVPSpecialAssessment
             If rp Is Nothing Then rp = New Norrenia.MVPTax.MD.ReportLib.ReportParameters
             ' ListBox2 is sorted, so IDs follow the display text order. For example, IDs 12
             ' and 40 give "(12,40)" and a criteria text of the two names joined by ", ". With
-            ' ListBox2 empty, p_strSAGList is not written and Criteria is set to "".
+            ' ListBox2 empty, p_strSAGList and Criteria are set to "".
             If ListBox2.Items.Count > 0 Then
                 strSAGList = "(" & ListBox2.Items(0).Value
                 strCriteria = ListBox2.Items(0).ToString()
@@ -49,8 +49,8 @@ Public Class MVPSpecialAssessment
                     strCriteria = strCriteria + ", " + ListBox2.Items(i).ToString()
                 Next
                 strSAGList = strSAGList & ")"
-                rp("p_strSAGList") = strSAGList
             End If
+            rp("p_strSAGList") = strSAGList
             rp("Criteria", Norrenia.MVPTax.MD.ReportLib.ReportParameters.Types.System) = strCriteria
             ' A billing year N gives "N-1 pay N". taxYear is set only by fillListBox, so
             ' before Load it is 0 and the label is "-1 pay 0".

@@ -252,6 +252,7 @@ Public Class RunReportTests
     ''' <summary>A second read of the parameters after every chosen item is moved back hands no items.</summary>
     <Theory>
     <InlineData("Personal Import Combined Total Report", "plistOfICID", "Button3", "Button4")>
+    <InlineData("Special Assessments", "p_strSAGList", "btnRightAll", "btnLeftAll")>
     Public Sub ListControls_AfterEveryItemIsMovedBack_HandNoItems(ByVal sReport As String, ByVal sKey As String, ByVal sAllRight As String, ByVal sAllLeft As String)
         UiSession.Execute("INSERT INTO T_INTERFACECONTROL (minterfacecontrolid, minterfacetype, mfiledate, meffstatus, mendeffdate, mchangetimestamp) SELECT 95221, 'R0150D', make_date(max(taxbillingyear)::int, 1, 1), 'A', '9999-12-31', LOCALTIMESTAMP FROM T_CONTROLTABLE",
                           "INSERT INTO T_FUNDPROFILE (mfundprofileid, mfundid, mfundtype, mendtaxyear) VALUES (95221, 9252, '100', 999999999)",
