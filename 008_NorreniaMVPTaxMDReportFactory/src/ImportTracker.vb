@@ -211,7 +211,7 @@ Public Class ImportTracker
         Dim colsInError() As DataColumn
         Dim dc As DataColumn
         Dim dr As DataRow
-        Dim bHasChanged As Boolean
+        Dim bHasChanged As Boolean, bColChanged As Boolean
         Dim strNew As String
         Dim dt1 As DateTime
         Dim value, valueOld As Object
@@ -281,7 +281,7 @@ Public Class ImportTracker
                             End If
 
                             If Not dr(col).Equals(dr(col, DataRowVersion.Original)) Then
-                                bHasChanged = True
+                                bColChanged = True
 
                                 ' With change details off, any raw difference between current and
                                 ' original values marks the row changed; the trim comparison and
@@ -307,18 +307,19 @@ Public Class ImportTracker
                                         ' are not reported. Date values skip this check and are
                                         ' compared as short date strings only for display.
                                         If Trim(strNew) = Trim(CStr(valueOld)) Then
-                                            bHasChanged = False
+                                            bColChanged = False
 
                                         End If
                                     End If
                                     ' A difference in this column is never reported as a change.
                                     If dr.Table.Columns(col).ColumnName = "MRECORDENDINDICATOR" Then
-                                        bHasChanged = False
+                                        bColChanged = False
                                     End If
-                                    If bHasChanged Then
+                                    If bColChanged Then
                                         changeReport(CInt(dr("MROWNUMBER")), CLng(dr("MPROPERTYID")), blockandlot, lot, CStr(valueOld), strNew, dr.Table.Columns(col).ColumnName)
                                     End If
                                 End If
+                                If bColChanged Then bHasChanged = True
                             End If
                         Next
 

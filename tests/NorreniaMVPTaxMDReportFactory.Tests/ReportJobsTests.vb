@@ -142,10 +142,13 @@ Public Class ReportJobsTests
         dt.AcceptChanges()
         ' A value where the original was null, a deleted row, a new row and an invalid new row.
         dt.Rows(1)("MOWNERNAME") = "Smith"
+        ' A real change followed by one of trailing spaces only: the row stays changed.
+        dt.Rows(2)("MLOT") = "009"
+        dt.Rows(2)("MOWNERNAME") = "White "
         dt.Rows(3).Delete()
         dt.Rows.Add(6, 506, "0006", "006", "Brown")
         dt.Rows.Add(7, 507, "0007", "007", "Gray").SetColumnError("MOWNERNAME", "no such owner")
-        Dim oTracker As New ImportTracker()
+        Dim oTracker As New ImportTracker(True, True, True)
 
         oTracker.Evaluate(dt)
         oTracker.Count(dt.Rows.Count)
@@ -155,6 +158,9 @@ Public Class ReportJobsTests
         Dim sLines() As String = Viewed(Sub() oFactory.Make("Import Results", New ReportParameters, oTracker.DataSet)).Split({vbCrLf, vbLf}, StringSplitOptions.None)
 
         Assert.Contains(sLines, Function(s) s.StartsWith("2" & vbTab & "2< Changed Records >" & vbTab & "MOWNERNAME") AndAlso s.Contains(vbTab & "Smith" & vbTab))
+        Assert.Contains(sLines, Function(s) s.StartsWith("3" & vbTab & "2< Changed Records >" & vbTab & "MLOT"))
+        Assert.Contains(sLines, Function(s) s.StartsWith("1" & vbTab & "4< Unchanged Records >"))
+        Assert.DoesNotContain(sLines, Function(s) s.StartsWith("3" & vbTab & "4< Unchanged Records >"))
         Assert.Contains(sLines, Function(s) s.StartsWith("6" & vbTab & "1< New >"))
         Assert.Contains(sLines, Function(s) s.StartsWith("7" & vbTab & "3< Invalid Records >" & vbTab & "MOWNERNAME"))
         Assert.Contains(sLines, Function(s) s.StartsWith("9999994" & vbTab & "9< Counts >" & vbTab & "Total Valid Records") AndAlso s.EndsWith(vbTab & "5" & vbTab))
