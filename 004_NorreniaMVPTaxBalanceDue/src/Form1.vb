@@ -42,8 +42,8 @@ Public Class Form1
                 "SELECT * FROM T_refunds", General.mvarCon)
             Dim custCB As New OracleClient.OracleCommandBuilder(custAdapter)
 
-            custCB.QuotePrefix = "["
-            custCB.QuoteSuffix = "]"
+            custCB.QuotePrefix = """"
+            custCB.QuoteSuffix = """"
 
             ' Fill and change the Mtaxyear value of the matching rows.
             Dim custDS As New DataSet

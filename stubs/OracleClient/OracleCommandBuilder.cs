@@ -19,7 +19,7 @@ namespace System.Data.OracleClient
             set { base.DataAdapter = value; }
         }
 
-        // Names stay unquoted, as PostgreSQL folds them like Oracle; 004 Form1.updaterow's "[" and "]" are not SQL here.
+        // Names stay unquoted, as PostgreSQL folds them like Oracle (but to lower case); 004 Form1.updaterow's Oracle quotes (") would not match the names here.
         public override string QuotePrefix { get { return ""; } set { } }
         public override string QuoteSuffix { get { return ""; } set { } }
 
