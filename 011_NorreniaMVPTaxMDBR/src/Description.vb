@@ -323,10 +323,17 @@ Public Class Description
             .locStrDir = locStrDir
             .locStrName = locStrName
             .locStrNo = locStrNo
+            .locStrNo2 = locStrNo2
+            .locAddressStreetPreType = locAddressStreetPreType
             .locStrSuffix = locStrSuffix
+            .locAddressStreetSuffixDirection = locAddressStreetSuffixDirection
             .locZipCode = locZipCode
             .country = country
             .secondaryAddress = secondaryAddress
+            ' The property link (and with it propertyId) is shared, when there is one.
+            If TypeOf mColProperties("theProperty") Is RealProperty Then
+                .theProperty = theProperty
+            End If
             .HasChanged = HasChanged
             .IsDeleted = IsDeleted
             ' The copy is marked new, so it is treated as a separate record rather than the one it

@@ -149,4 +149,35 @@ Public Class BrLeftoverTests
                   End Sub)
         Assert.False(bLoaded)
     End Sub
+
+    ''' <summary>A loaded description's clone keeps its second street number, street pre-type, suffix
+    ''' direction and property.</summary>
+    <Fact>
+    Public Sub BR1_ClonedDescriptionOfALoadedProperty_KeepsItsWholeAddressAndProperty()
+        Dim oProp As New RealProperty
+        oProp.propertyType = 800
+        oProp.propertyNumber = "C" & oRandom.Next(100000000, 999999999)
+        oProp.mapNumber = "M1"
+        oProp.GroundRentFlag = "N"c
+        oProp.DelFlag = "N"c
+        Assert.True(oProp.storeDeededOwner(Now, 0, "CLONE CARL", New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        With oProp.myDescription
+            .locStrNo = "12"
+            .locStrNo2 = "14"
+            .locAddressStreetPreType = "AVENUE"
+            .locStrName = "MAIN"
+            .locAddressStreetSuffixDirection = "NE"
+        End With
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim oCopy As Description = oRead.myDescription.clone(lErrNo, sErrDescr)
+        Assert.Equal("14", oCopy.locStrNo2)
+        Assert.Equal("AVENUE", oCopy.locAddressStreetPreType)
+        Assert.Equal("NE", oCopy.locAddressStreetSuffixDirection)
+        Assert.Equal(oProp.propertyId, oCopy.propertyId)
+    End Sub
 End Class
