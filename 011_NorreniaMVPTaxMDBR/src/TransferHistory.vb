@@ -1991,7 +1991,10 @@ ErrorHandler:
     Public Function update(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
 
-        If Not moTranConnect.tran.updtTransferHistory(mtransferHistoryId, mtransferNumber, mtransferDate, mtransferType, minstrumentNumber, minstrumentType, minstrumentDate, mrecordedDate, mrecordedBookType, mrecordedBook, mrecordedPage, muserId, mchangeTimeStamp, msalesAmount, massumedLoanAmount, mpersonalPropertyamount, mexemptCode, mbuildingsOnLand, mgift, mlandContract, mleasedFee, mleasehold, mlifeEstate, mmineralRightsReserved, mother, mpartInterestTransferred, mgrantorIsMortgagee, mgrantorIsRelative, mtrade, msaleValid, msalesSource, mmultiPropertySale, mnumberOfPropertiesInSale, mfeeDate, mconveyanceNumber, mdeedNumber, mtransferFee, mconveyanceFee, mpermissiveFee, mamountPaid, mtransferStatus, mformIndex, mnumNewPlatProps, mincPropertyNumber, mstartingPlatNumber, mlotDefault, msubDefault, mchgPropertyNumber, miInitials, msLiber, msFolio, mSDAT, miChangeSheetNumber, mDecImprovementValue, miReferanceNumber, miConditionOfSale, mArmsLengthSale, mConveyanceType, mTitleHeldAs, mGroundRentOnly, mCalculateTaxUsing, mDecConsiderationAmount, mBalanceMortgageAmount, miConveyanceCode, miPaymentType, mDecComputedTax, mDecOverRideTaxAmount, lErrNo, sErrDescr) Then
+        ' The data layer's update leaves out the tax year, receipt, property type, ground rent amount
+        ' and conveyance code override that the insert writes: the row is deleted and inserted again
+        ' under its id.
+        If Not retire(lErrNo, sErrDescr) OrElse Not create(lErrNo, sErrDescr) Then
             Exit Function
         End If
         Return True

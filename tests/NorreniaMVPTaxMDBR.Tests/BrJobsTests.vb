@@ -283,6 +283,24 @@ Public Class BrJobsTests
     End Sub
 
     <Fact>
+    Public Sub BR3_EditedTransfer_IsSavedWithItsTaxYearReceiptPropertyTypeGroundRentAndCodeOverride()
+        Dim oTransfer As TransferHistory = newTransfer()
+        oTransfer.transferTaxYear = TAXYEAR
+        oTransfer.receiptNumber = "R77"
+        oTransfer.propertyType = 800
+        oTransfer.GroundRentAmount = 120.5D
+        oTransfer.ConveyanceCodeOverRide = 3
+        Assert.True(oTransfer.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oRead As TransferHistory = readTransfer(oTransfer.transferHistoryId)
+        Assert.Equal(TAXYEAR, oRead.transferTaxYear)
+        Assert.Equal("R77", oRead.receiptNumber)
+        Assert.Equal(800, oRead.propertyType)
+        Assert.Equal(120.5D, oRead.GroundRentAmount)
+        Assert.Equal(3, oRead.ConveyanceCodeOverRide)
+        Assert.Equal(1, oRead.theTransferTo.Count)
+    End Sub
+
+    <Fact>
     Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
         Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
         For Each sName As String In New String() {" ADAMS", " BAKER", " CLARK"}
