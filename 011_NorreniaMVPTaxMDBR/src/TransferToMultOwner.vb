@@ -304,8 +304,9 @@ ErrorHandler:
     Public Function lockMe(ByVal iTaxYear As Integer, ByVal sMachineId As String, ByVal sLockingFunction As String, ByVal sUserID As String, ByRef sLockedUserId(,) As String, ByVal iLockType As Integer, ByRef iReturnLockType As Integer, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
         ' The result is True only when the Concurrent lock call succeeds. Lock type and holder
-        ' details come back through the ByRef arguments.
-        If mmyConcurrent.getLock(sMachineId, sUserID, msOBJECTNAME, Me.Item("mpropertyId"), Me.Item("mbegTaxYear"), iTaxYear, iLockType, sLockingFunction, iReturnLockType, sLockedUserId, lErrNo, sErrDescr) = False Then
+        ' details come back through the ByRef arguments. The row is locked by its own id; it has no
+        ' begin tax year, so the lock holds the tax year asked for.
+        If mmyConcurrent.getLock(sMachineId, sUserID, msOBJECTNAME, Me.Item("mTransferToMOID"), iTaxYear, iTaxYear, iLockType, sLockingFunction, iReturnLockType, sLockedUserId, lErrNo, sErrDescr) = False Then
             lockMe = False
         Else
             lockMe = True

@@ -301,6 +301,20 @@ Public Class BrJobsTests
     End Sub
 
     <Fact>
+    Public Sub BR3_BuyerShareOfATransfer_IsLockedByItsId()
+        Dim oShare As New TransferToMultOwner
+        oShare.theTransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
+        oShare.theParty = newParty("SHARE SALLY")
+        oShare("mpercOfOwnership") = 100
+        Assert.True(oShare.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim sLockedUserId(,) As String = Nothing
+        Dim iReturnLockType As Integer
+        RunWithin(Sub() Assert.True(oShare.lockMe(TAXYEAR, "MACHINE1", "transfer", "tester", sLockedUserId, 1, iReturnLockType, lErrNo, sErrDescr), sErrDescr))
+        Dim dt As DataTable = oTranConnect.tran.getDataTable("Concurrent", "SELECT mtaxYear FROM T_Concurrent WHERE mobjectType = 'TransferToMultOwner' AND mobjectId = " & oShare("mTransferToMOID"))
+        Assert.Equal(TAXYEAR, CInt(Assert.Single(dt.Rows)(0)))
+    End Sub
+
+    <Fact>
     Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
         Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
         For Each sName As String In New String() {" ADAMS", " BAKER", " CLARK"}
