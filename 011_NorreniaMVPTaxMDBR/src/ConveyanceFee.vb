@@ -156,7 +156,7 @@ End Class
     ''' Copies every persisted column except mTransParamID. The copy keeps misNew = True from
     ''' its constructor and shares the same TransferParameter reference.
     ''' </summary>
-    Public Function clone(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+    Public Function clone(Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As ConveyanceFee
 
         'Name:  clone
         'Type:  Method
@@ -166,7 +166,7 @@ End Class
 
         Dim oConveyanceFee As New ConveyanceFee
 
-        clone = False
+        clone = Nothing
 
         With oConveyanceFee
             .item("mConveyanceFeeID") = item("mConveyanceFeeID")
@@ -184,7 +184,7 @@ End Class
             .theTransferParameter = mtheTransferParameter
         End With
 
-        Return True
+        Return oConveyanceFee
         Exit Function
 
 ErrorHandler:

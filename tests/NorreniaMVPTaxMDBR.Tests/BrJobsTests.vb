@@ -411,6 +411,17 @@ Public Class BrJobsTests
     End Sub
 
     <Fact>
+    Public Sub BR3_ConveyanceFeeBand_ClonesToACopyOfItself()
+        Dim oParameter As New TransferParameter
+        Assert.True(oParameter.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Dim oFee As ConveyanceFee = CType(oParameter.theConveyanceFee(1), ConveyanceFee)
+        Dim oCopy As ConveyanceFee = Assert.IsType(Of ConveyanceFee)(oFee.clone(lErrNo, sErrDescr))
+        Assert.NotSame(oFee, oCopy)
+        Assert.Equal(oFee("mminAmount"), oCopy("mminAmount"))
+        Assert.Equal(oFee("mFixedAmount"), oCopy("mFixedAmount"))
+    End Sub
+
+    <Fact>
     Public Sub BR2_MultipleOwnerSavedWithTheProperty_IsReadBackAsXml()
         Dim oParty As Party = newParty("CO OWNER" & oRandom.Next(100000, 999999))
         Dim oProp As RealProperty = newProperty("CO OWNERS")
