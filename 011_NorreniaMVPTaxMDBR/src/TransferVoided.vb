@@ -274,24 +274,23 @@ hExit:
 
     End Function
 
-    Public Function clone() As DeededOwner
+    Public Function clone() As TransferVoided
 
         Dim i As Integer
-        Dim theDeededOwner As New DeededOwner
+        Dim theTransferVoided As New TransferVoided
 
         With Me
             ' Values are copied by position, so this relies on both collections holding the
             ' properties in the same order.
             For i = 0 To .mColProperties.Count - 1
-                theDeededOwner.Properties.Item(i) = .mColProperties.Item(i)
+                theTransferVoided.Properties.Item(i) = .mColProperties.Item(i)
 
 
             Next i
         End With
-        ' The result is a new DeededOwner, not a TransferVoided.
-        clone = theDeededOwner
+        clone = theTransferVoided
 
-        theDeededOwner = Nothing
+        theTransferVoided = Nothing
     End Function
 
 #End Region

@@ -422,6 +422,16 @@ Public Class BrJobsTests
     End Sub
 
     <Fact>
+    Public Sub BR3_VoidedTransfer_ClonesToACopyOfItself()
+        Dim oVoided As New TransferVoided
+        oVoided.instrumentNumber = "V123"
+        oVoided.propertyNumber = "0100001"
+        Dim oCopy As TransferVoided = Assert.IsType(Of TransferVoided)(oVoided.clone())
+        Assert.Equal("V123", oCopy.instrumentNumber)
+        Assert.Equal("0100001", oCopy.propertyNumber)
+    End Sub
+
+    <Fact>
     Public Sub BR2_MultipleOwnerSavedWithTheProperty_IsReadBackAsXml()
         Dim oParty As Party = newParty("CO OWNER" & oRandom.Next(100000, 999999))
         Dim oProp As RealProperty = newProperty("CO OWNERS")
