@@ -105,11 +105,11 @@ Public Class DTCTranInterest
             Call InitializeProperty("DTCTranInterestYearR", Value)
         End Set
     End Property
-    Public Property DTCTranInterestMonth() As Char
+    Public Property DTCTranInterestMonth() As String
         Get
             DTCTranInterestMonth = mColProperties.Item("DTCTranInterestMonth")
         End Get
-        Set(ByVal Value As Char)
+        Set(ByVal Value As String)
             If mColProperties.Item("DTCTranInterestMonth") <> Value Then
                 HasChanged = True
             End If

@@ -277,4 +277,23 @@ Public Class BrRefTests
                       Assert.False(oGone.getInfo(TAXYEAR, lErrNo, sErrDescr))
                   End Sub)
     End Sub
+    <Fact>
+    Public Sub DTCTranInterest_OfOctober_IsSavedAndReadBackWithItsTwoDigitMonth()
+        RunWithin(Sub()
+                      Dim oMain As New DTCMain
+                      oMain.PropertyNumber = "D" & oRandom.Next(1000000, 9999999)
+                      Assert.True(oMain.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+                      Dim oInterest As New DTCTranInterest
+                      oInterest.DTCMainId = oMain.Id
+                      oInterest.DTCTranInterestMonth = "10"
+                      oInterest.TaxIntAmount = 1.25D
+                      Assert.True(oInterest.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim ds As New DataSet
+                      Assert.True((New DTCTranInterest).getInfoByPropertyNumber(oMain.PropertyNumber, ds, "DTCTranInterest", lErrNo, sErrDescr), sErrDescr)
+                      Dim oRead As New DTCTranInterest
+                      Assert.True(oRead.Unpack(oRead, Nothing, Assert.Single(ds.Tables("DTCTranInterest").Rows), 0))
+                      Assert.Equal("10", CStr(oRead.DTCTranInterestMonth))
+                  End Sub)
+    End Sub
 End Class
