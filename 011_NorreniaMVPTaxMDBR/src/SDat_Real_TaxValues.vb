@@ -921,17 +921,16 @@ CatchError:
                 inputsource = .Item("minputsource")
 
 
-                ' A null column gives "" here, while unPackme and the constructor use " ". Over a
-                ' record loaded with a null in this column, the setter sees a difference, sets
-                ' HasChanged, and so stamps a new activity date below.
-                assmt_change_no = IIf(IsDBNull(.Item("massmt_change_no")), "", .Item("massmt_change_no"))
-                assmt_change_reason = IIf(IsDBNull(.Item("massmt_change_reason")), String.Empty, .Item("massmt_change_reason"))
-                luc_group = IIf(IsDBNull(.Item("mluc_group")), "", .Item("mluc_group"))
-                landuse_code = IIf(IsDBNull(.Item("mlanduse_code")), "", .Item("mlanduse_code"))
-                assessorid = IIf(IsDBNull(.Item("massessorid")), "", .Item("massessorid"))
-                type_exempt = IIf(IsDBNull(.Item("mtype_exempt")), "", .Item("mtype_exempt"))
-                home_indicator = IIf(IsDBNull(.Item("mhome_indicator")), "", .Item("mhome_indicator"))
-                exempt_state_code = IIf(IsDBNull(.Item("mexempt_state_code")), "", .Item("mexempt_state_code"))
+                ' A null column gives " " here, as unPackme and the constructor do, so a record
+                ' loaded with a null in this column reads as unchanged.
+                assmt_change_no = IIf(IsDBNull(.Item("massmt_change_no")), " ", .Item("massmt_change_no"))
+                assmt_change_reason = IIf(IsDBNull(.Item("massmt_change_reason")), " ", .Item("massmt_change_reason"))
+                luc_group = IIf(IsDBNull(.Item("mluc_group")), " ", .Item("mluc_group"))
+                landuse_code = IIf(IsDBNull(.Item("mlanduse_code")), " ", .Item("mlanduse_code"))
+                assessorid = IIf(IsDBNull(.Item("massessorid")), " ", .Item("massessorid"))
+                type_exempt = IIf(IsDBNull(.Item("mtype_exempt")), " ", .Item("mtype_exempt"))
+                home_indicator = IIf(IsDBNull(.Item("mhome_indicator")), " ", .Item("mhome_indicator"))
+                exempt_state_code = IIf(IsDBNull(.Item("mexempt_state_code")), " ", .Item("mexempt_state_code"))
 
                 ' Numeric columns are converted to Int32 by the setter. A value outside the Int32
                 ' range raises an OverflowException and ends the copy through ErrHandle.

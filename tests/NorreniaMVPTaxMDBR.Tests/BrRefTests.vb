@@ -296,4 +296,32 @@ Public Class BrRefTests
                       Assert.Equal("10", CStr(oRead.DTCTranInterestMonth))
                   End Sub)
     End Sub
+
+    <Fact>
+    Public Sub SdatTaxValues_FeedRowWithNullCodes_OverTheRecordItMade_ChangesNothing()
+        RunWithin(Sub()
+                      Dim iPropertyId As Integer = oRandom.Next(100000000, 999999999)
+                      Dim dtFeed As DataTable = Nothing
+                      Assert.True((New SDat_Real_TaxValues).getInfo(iPropertyId, TAXYEAR, Now, dtFeed, lErrNo, sErrDescr), sErrDescr)
+                      ' The code columns (assessor, land use, exemption...) are null in the feed.
+                      Dim oRow As DataRow = dtFeed.NewRow()
+                      oRow("MPROPERTYID") = iPropertyId
+                      oRow("MTAXYEAR") = TAXYEAR
+                      oRow("MINPUTSOURCE") = 1
+                      oRow("MBFCV_LAND") = 1000
+                      Dim oNew As New SDat_Real_TaxValues
+                      Assert.True(oNew.LoadNewInCollection(oNew, oRow))
+                      Assert.True(oNew.Persist(oTranConnect, TAXYEAR, Now, "import", lErrNo, sErrDescr), sErrDescr)
+
+                      ' The next run brings the same row: the loaded record takes it unchanged.
+                      Dim oRead As New SDat_Real_TaxValues
+                      Dim dt As DataTable = Nothing
+                      Assert.True(oRead.getInfo(iPropertyId, TAXYEAR, Now, dt, lErrNo, sErrDescr), sErrDescr)
+                      Dim dtActivity As Date = oRead.assmt_lastactivity_date
+                      Assert.True(oRead.updateData(oRow, Today))
+                      Assert.False(oRead.HasChanged)
+                      Assert.False(oRead.Critical_Audit)
+                      Assert.Equal(dtActivity, oRead.assmt_lastactivity_date)
+                  End Sub)
+    End Sub
 End Class
