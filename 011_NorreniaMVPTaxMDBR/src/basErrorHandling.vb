@@ -198,7 +198,7 @@ ErrHandler:
     'Public Functions
     '///////////////////////////////////////////////////////////////////////////////////////////////
     Public Sub RaiseError1(ByRef errorNumber As Integer, ByRef Source As String)
-        Dim msg As String
+        Dim msg As String = getErrorTextFromResource(errorNumber)
         ' vbObjectError is added so the number falls in the range for object-defined errors.
         ' Callers pass the plain number, such as giLOCKEDERR (1700).
         Err.Raise(vbObjectError + errorNumber, Source, msg & " in " & Source)
