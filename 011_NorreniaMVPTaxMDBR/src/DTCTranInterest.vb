@@ -93,11 +93,11 @@ Public Class DTCTranInterest
             Call InitializeProperty("DTCTransactionId", Value)
         End Set
     End Property
-    Public Property DTCTranInterestYearR() As Char
+    Public Property DTCTranInterestYearR() As String
         Get
             DTCTranInterestYearR = mColProperties.Item("DTCTranInterestYearR")
         End Get
-        Set(ByVal Value As Char)
+        Set(ByVal Value As String)
             If mColProperties.Item("DTCTranInterestYearR") <> Value Then
                 HasChanged = True
             End If

@@ -285,6 +285,7 @@ Public Class BrRefTests
                       Assert.True(oMain.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
                       Dim oInterest As New DTCTranInterest
                       oInterest.DTCMainId = oMain.Id
+                      oInterest.DTCTranInterestYearR = CStr(TAXYEAR)
                       oInterest.DTCTranInterestMonth = "10"
                       oInterest.TaxIntAmount = 1.25D
                       Assert.True(oInterest.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
@@ -293,6 +294,7 @@ Public Class BrRefTests
                       Assert.True((New DTCTranInterest).getInfoByPropertyNumber(oMain.PropertyNumber, ds, "DTCTranInterest", lErrNo, sErrDescr), sErrDescr)
                       Dim oRead As New DTCTranInterest
                       Assert.True(oRead.Unpack(oRead, Nothing, Assert.Single(ds.Tables("DTCTranInterest").Rows), 0))
+                      Assert.Equal(CStr(TAXYEAR), CStr(oRead.DTCTranInterestYearR))
                       Assert.Equal("10", CStr(oRead.DTCTranInterestMonth))
                   End Sub)
     End Sub
