@@ -58,7 +58,7 @@ Public Class MVPValuationListing
             rp("p_strProperty") = strProperty
             rp("p_strOwner") = txtOwner.Text.Trim
             ' The combo can be typed into, and empty or non-numeric text makes Convert.ToInt32
-            ' throw.
+            ' throw; ReturnsParameters refuses such text before the host reads this.
             taxyear = Convert.ToInt32(cmbYear.Text)
             rp("p_intTaxYear") = taxyear
             rp("Criteria", MVPTax.MD.ReportLib.ReportParameters.Types.Formula) = "Tax Year = " & cmbYear.Text & ", Property = " & txtProperty.Text & ", Owner = " & txtOwner.Text.Trim        ' user could add themselves
@@ -76,6 +76,12 @@ Public Class MVPValuationListing
 
     Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
         ' Map parameters and set report sort order
+        ' Typed text that is no whole year keeps the form open, as the year is read as a number.
+        Dim iYear As Integer
+        If Not Integer.TryParse(cmbYear.Text, iYear) Then
+            MsgBox("Please select a tax year from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 

@@ -317,6 +317,28 @@ Public Class RunReportTests
         Assert.DoesNotContain(vbLf & "513" & vbTab, sReport)
     End Sub
 
+    ''' <summary>
+    ''' Text typed into a month or year combo that is no month of the list or no whole year keeps the
+    ''' form open with a message, with no error and no report.
+    ''' </summary>
+    <Theory>
+    <InlineData("Real Property Valuation Listing", "cmbYear", "")>
+    Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
+        Dim ui As New UiSession
+        ui.Run(Sub(s)
+                   s.Factory.Make(sReport)
+                   Dim frm As frmReportParameters = s.ParameterForm()
+                   ' Typing leaves no item selected.
+                   Dim cb As ComboBox = CType(UiSession.Child(frm, sCombo), ComboBox)
+                   cb.SelectedIndex = -1
+                   cb.Text = sText
+                   UiSession.Press(frm)
+                   Assert.True(frm.Visible)
+                   Assert.Empty(s.Errors)
+               End Sub)
+        Assert.Null(ui.Saved(sReport))
+    End Sub
+
     ''' <summary>Tax Rate Setup lists the bill types valid in the tax year chosen in the form, and follows a new choice.</summary>
     <Fact>
     Public Sub TaxRateSetup_ListsTheBillTypesOfTheChosenYear()
