@@ -322,6 +322,7 @@ Public Class RunReportTests
     ''' form open with a message, with no error and no report.
     ''' </summary>
     <Theory>
+    <InlineData("HTC Verification", "cmbMonth", "Smarch")>
     <InlineData("Real Property Valuation Listing", "cmbYear", "")>
     Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
         Dim ui As New UiSession
