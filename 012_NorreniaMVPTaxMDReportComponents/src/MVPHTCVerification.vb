@@ -64,7 +64,7 @@ Public Class MVPHTCVerification
             Dim yr As Integer
             Try
                 ' If the cmbYear text is not a whole number, the conversion error is passed on to
-                ' the caller.
+                ' the caller; ReturnsParameters refuses such text before the host reads this.
                 yr = Convert.ToInt32(cmbYear.Text)
             Catch
                 Throw
@@ -96,6 +96,12 @@ Public Class MVPHTCVerification
         ' Typed text that is no month of the list keeps the form open.
         If cmbMonth.SelectedItem Is Nothing Then
             MsgBox("Please select a month from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
+        ' So does typed text that is no whole year, as the year is read as a number.
+        Dim iYear As Integer
+        If Not Integer.TryParse(cmbYear.Text, iYear) Then
+            MsgBox("Please select a year from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
             Return False
         End If
         Return True

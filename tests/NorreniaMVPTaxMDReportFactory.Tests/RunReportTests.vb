@@ -323,6 +323,7 @@ Public Class RunReportTests
     ''' </summary>
     <Theory>
     <InlineData("HTC Verification", "cmbMonth", "Smarch")>
+    <InlineData("HTC Verification", "cmbYear", "20x6")>
     <InlineData("Real Property Valuation Listing", "cmbYear", "")>
     Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
         Dim ui As New UiSession
