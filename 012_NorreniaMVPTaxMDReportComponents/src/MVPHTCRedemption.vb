@@ -69,7 +69,8 @@ Public Class MVPHTCRedemption
             Catch ex As Exception
                 Throw New InvalidOperationException("A numeric tax year must be selected in cmbTaxYear.", ex)
             End Try
-            ' With no item selected, mo is Nothing and an InvalidOperationException is thrown.
+            ' With no item selected, mo is Nothing and an InvalidOperationException is thrown;
+            ' ReturnsParameters refuses that case before the host reads this.
             Dim mo As CMonth = CType(cmbMonth.SelectedItem, CMonth)
             If mo Is Nothing Then
                 Throw New InvalidOperationException("A month must be selected from the list.")
@@ -91,6 +92,11 @@ Public Class MVPHTCRedemption
     End Property
 
     Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
+        ' Typed text that is no month of the list keeps the form open.
+        If cmbMonth.SelectedItem Is Nothing Then
+            MsgBox("Please select a month from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 

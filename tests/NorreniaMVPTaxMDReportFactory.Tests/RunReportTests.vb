@@ -324,6 +324,7 @@ Public Class RunReportTests
     <Theory>
     <InlineData("HTC Verification", "cmbMonth", "Smarch")>
     <InlineData("HTC Verification", "cmbYear", "20x6")>
+    <InlineData("HTC Redemption", "cmbMonth", "Smarch")>
     <InlineData("Real Property Valuation Listing", "cmbYear", "")>
     Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
         Dim ui As New UiSession
