@@ -30,7 +30,8 @@ Public Class MVPStateStateOverpay
             ' take action if you like here
             Dim y As Integer
             ' DaysInMonth and the DateTime constructor accept only years 1 to 9999. With the
-            ' switch off, a failed parse is reported as an invalid year.
+            ' switch off, a failed parse is reported as an invalid year. ReturnsParameters refuses
+            ' such text, and a typed month that is no item, before the host reads this.
             Try
                 y = Convert.ToInt32(cmbYear.Text)
             Catch e As Exception
@@ -66,6 +67,17 @@ Public Class MVPStateStateOverpay
     End Property
 
     Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
+        ' Typed text that is no month of the list keeps the form open.
+        If cmbMonth.SelectedItem Is Nothing Then
+            MsgBox("Please select a month from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
+        ' So does typed text that is no whole year, as the year is read as a number.
+        Dim iYear As Integer
+        If Not Integer.TryParse(cmbYear.Text, iYear) Then
+            MsgBox("Please select a year from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 
