@@ -24,7 +24,7 @@ Partial Public Class MVPStateOfMaryland
     ''' <summary>
     ''' Each read rebuilds these entries from the current selections and overwrites them in the held
     ''' object, including one passed to the setter. It throws if no month or type is selected or the
-    ''' year text is not a number.
+    ''' year text is not a number; ReturnsParameters refuses those cases before the host reads this.
     ''' </summary>
     Public Property Parameters() As Norrenia.MVPTax.MD.ReportLib.ReportParameters Implements IMvpParameterComponent.Parameters
         Get
@@ -77,8 +77,22 @@ Partial Public Class MVPStateOfMaryland
 
     ''' <summary>
     ''' True makes the caller read Parameters, which needs Load to have filled all three combos.
+    ''' Typed text that leaves a combo with no item, or a year that is no whole number, gives False.
     ''' </summary>
     Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
+        If cmbType.SelectedItem Is Nothing Then
+            MsgBox("Please select a report type from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
+        If cmbMonth.SelectedItem Is Nothing Then
+            MsgBox("Please select a month from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
+        Dim iYear As Integer
+        If Not Integer.TryParse(cmbYear.Text, iYear) Then
+            MsgBox("Please select a year from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 
