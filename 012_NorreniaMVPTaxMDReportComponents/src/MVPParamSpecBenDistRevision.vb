@@ -205,7 +205,7 @@ Public Class MVPparamSpecBenDistRevision
     Public Property Parameters() As ReportParameters Implements IMvpParameterComponent.Parameters
         Get
             ' Implicit String-to-Integer conversion throws if the year text is not numeric;
-            ' cmbYear allows typing.
+            ' cmbYear allows typing; ReturnsParameters refuses such text before the host reads this.
             Dim taxyear As Integer = cmbYear.Text.ToString
             Dim checkMonth, checkMonthDays As Integer
             ' IndexOf + 1 gives 1-12, and DaysInMonth throws if this is 0 or the year is outside
@@ -232,6 +232,11 @@ Public Class MVPparamSpecBenDistRevision
     End Property
 
     Public Function ReturnsParameters() As Boolean Implements IMvpParameterComponent.ReturnsParameters
+        ' Typed text that is no number keeps the form open, as the year is read as a number.
+        If Not IsNumeric(cmbYear.Text) Then
+            MsgBox("Please select a year from the list.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 

@@ -330,6 +330,7 @@ Public Class RunReportTests
     <InlineData("State Of Maryland", "cmbType", "Additions")>
     <InlineData("State Of Maryland", "cmbMonth", "Smarch")>
     <InlineData("State Of Maryland", "cmbYear", "20x6")>
+    <InlineData("Special Benefits District Revision", "cmbYear", "20x6")>
     <InlineData("Real Property Valuation Listing", "cmbYear", "")>
     Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
         Dim ui As New UiSession
