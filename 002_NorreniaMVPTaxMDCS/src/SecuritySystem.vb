@@ -60,6 +60,7 @@ Public Class SecuritySystem
                     mDSRole.Tables.Add(mTablePanelItemControl)
                 End If
             End If
+            Return True
         Catch ex As Exception
             errHandle(ex)
         End Try

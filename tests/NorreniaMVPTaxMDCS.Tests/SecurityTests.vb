@@ -190,7 +190,7 @@ Public Class SecurityTests
     Public Sub GetSecurityControls_HidesOrDisablesTheFormsControlsForTheRole()
         Dim oSecurity As SecuritySystem = startSecurity()
         Config.UserRoleId = CsFixture.ROLE
-        oSecurity.getRoleFunctions(CsFixture.ROLE)
+        Assert.True(oSecurity.getRoleFunctions(CsFixture.ROLE))
         Dim oForm As New CS2Form
         Dim dt As New DataTable
         dt.Columns.Add("ControlName", GetType(String))
