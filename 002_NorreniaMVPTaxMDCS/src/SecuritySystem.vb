@@ -631,7 +631,7 @@ bye:
     Public Function getSecurityLoginInfo(Optional ByRef lErrno As Integer = 0, _
                                          Optional ByRef sErrDescr As String = "") As Boolean
         Dim oRegAPI As RegAPI = New RegAPI()
-        Dim bOK As Boolean = True
+        Dim bOK As Boolean = False
         Dim sPassword As String
         Dim sUId As String
         Dim sDecryptedPswrd As String
@@ -761,7 +761,7 @@ bye:
         On Error GoTo bye
 
         oEncDec = New Encdec
-        decryptValue = True
+        decryptValue = False
         sdecryptedPassword = "PASSWORD_PLACEHOLDER"
 
         If oEncDec.decryptPassword(sStoredPassWord, String.Empty, sdecryptedPassword, lErrno, sErrDescr) = False Then
@@ -772,6 +772,7 @@ bye:
             Exit Function
         End If
 
+        decryptValue = True
         Exit Function
 
 bye:
@@ -832,7 +833,7 @@ bye:
         End If
 
 
-        Return True
+        Return bOK
 
 bye:
         validateError(moErrorHandler, lErrno, sErrDescr, "setApplicationLogin", msOBJECTNAME)
@@ -884,7 +885,7 @@ bye:
             End If
         End If
 
-        Return True
+        Return toRet
 
 bye:
 

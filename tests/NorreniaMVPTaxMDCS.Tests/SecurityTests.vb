@@ -131,6 +131,24 @@ Public Class SecurityTests
     End Sub
 
     <Fact>
+    Public Sub Login_WithoutTheRegistrysDataSource_Gives1616()
+        Dim oSecurity As SecuritySystem = startSecurity()
+        Assert.True(oSecurity.login("CS1USER", "secret#1", "", "", lErrno, sErrDescr), sErrDescr)
+        Dim sRegistry As String = Path.Combine(Path.GetTempPath(), "mvptax-registry-no-datasource.txt")
+        File.WriteAllLines(sRegistry, File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "registry.txt")).
+                           Where(Function(s) Not s.StartsWith("DataSource=")))
+        Environment.SetEnvironmentVariable("ADVAPI32_REGISTRY", sRegistry)
+        Try
+            ' The user logs in again, and the application's connection setup finds no data source.
+            Assert.True(oSecurity.login("CS1USER", "secret#1", "", "", lErrno, sErrDescr), sErrDescr)
+            Assert.Equal(1616, lErrno)
+            Assert.False(New SecuritySystem().getSecurityLoginInfo(lErrno, sErrDescr))
+        Finally
+            Environment.SetEnvironmentVariable("ADVAPI32_REGISTRY", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ChangePassword_StoresTheNewAndThePriorPassword_AndEnforcesThePolicy()
         Dim oSecurity As SecuritySystem = startSecurity()
         Assert.True(oSecurity.login("CS1PWD", "SECRET#1", "", "", lErrno, sErrDescr), sErrDescr)
