@@ -3943,6 +3943,22 @@ lockMeErr:
                 .township = Me.township
                 .useCode = Me.useCode
                 .zoningCode = Me.zoningCode
+                .censusTract = Me.censusTract
+                .frontFootage = Me.frontFootage
+                .newConstruction = Me.newConstruction
+                .watershed = Me.watershed
+                .deedVolume = Me.deedVolume
+                .deedPage = Me.deedPage
+                .platBook = Me.platBook
+                .platPage = Me.platPage
+                .mapBook = Me.mapBook
+                .mapPage = Me.mapPage
+                .penRemitApplNumber = Me.penRemitApplNumber
+                .exemptApplNumber = Me.exemptApplNumber
+                .auditorCode = Me.auditorCode
+                .treasurerCode = Me.treasurerCode
+                .classExtension = Me.classExtension
+                .suspend = Me.suspend
                 .realType = Me.realType
                 ' propertyId is copied, but saving the clone as a new record runs create, which
                 ' draws a fresh id and overwrites this one.

@@ -180,4 +180,41 @@ Public Class BrLeftoverTests
         Assert.Equal("NE", oCopy.locAddressStreetSuffixDirection)
         Assert.Equal(oProp.propertyId, oCopy.propertyId)
     End Sub
+
+    ''' <summary>A loaded property's clone, saved under a number of its own, keeps the source's deed, plat,
+    ''' map, front footage and census columns.</summary>
+    <Fact>
+    Public Sub BR1_ClonedPropertySaved_KeepsItsDeedPlatMapFootageAndCensus()
+        Dim oProp As New RealProperty
+        oProp.propertyType = 800
+        oProp.propertyNumber = "K" & oRandom.Next(100000000, 999999999)
+        oProp.mapNumber = "M1"
+        oProp.GroundRentFlag = "N"c
+        oProp.DelFlag = "N"c
+        oProp.deedVolume = "1234"
+        oProp.deedPage = "56"
+        oProp.platBook = "7"
+        oProp.platPage = "8"
+        oProp.mapBook = "9"
+        oProp.mapPage = "10"
+        oProp.frontFootage = 12.5
+        oProp.censusTract = "2501"
+        Assert.True(oProp.storeDeededOwner(Now, 0, "TWIN TOM", New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oRead As New RealProperty
+        oRead.propertyNumber = oProp.propertyNumber
+        Assert.True(oRead.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+
+        Dim oCopy As RealProperty = oRead.clone(lErrNo, sErrDescr)
+        oCopy.propertyNumber = "K" & oRandom.Next(100000000, 999999999)
+        Assert.True(oCopy.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oBack As New RealProperty
+        oBack.propertyNumber = oCopy.propertyNumber
+        Assert.True(oBack.getInfo(TAXYEAR, lErrNo, sErrDescr), sErrDescr)
+        Assert.NotEqual(oProp.propertyId, oBack.propertyId)
+        Assert.Equal({"1234", "56", "7", "8", "9", "10", "2501"},
+                     {oBack.deedVolume, oBack.deedPage, oBack.platBook, oBack.platPage, oBack.mapBook, oBack.mapPage, oBack.censusTract})
+        Assert.Equal(12.5, oBack.frontFootage)
+    End Sub
 End Class
