@@ -4327,7 +4327,7 @@ Exit_Path:
             sSQLstring = sSQLstring & lObjectId & ","
             sSQLstring = sSQLstring & iObjectType
             sSQLstring = sSQLstring & ")"
-            oTranconnect.tran.execQuery(sSQLstring, iErrNo, sErrDescr)
+            If Not oTranconnect.tran.execQuery(sSQLstring, iErrNo, sErrDescr) Then Exit Function
 
             updatePendingDelteTable = True
         Catch ex As Exception
