@@ -207,8 +207,8 @@ Public Class Lender
         Call InitializeProperty("fax", "", "MFAX")
     End Sub
     ''' <summary>
-    ''' Returns True only when both setContext and the data layer lookup succeed. On failure the
-    ''' details come back through lErrNo and sErrDescr.
+    ''' Returns True only when setContext, the data layer lookup and the unpacking of each row into
+    ''' colLenderInfo succeed. On failure the details come back through lErrNo and sErrDescr.
     ''' </summary>
     Public Function getLenderInfoByLenderId(ByVal dtEffDate As Date, ByRef colLenderInfo As Collection, ByRef dtTable As System.Data.DataTable, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "", Optional ByVal sKey As String = "") As Boolean
         On Error GoTo ErrorHandler
@@ -223,7 +223,12 @@ Public Class Lender
         colLenderInfo = New Collection
         If goTranConnect.tran.getLenderInfoByLenderID(dtEffDate, sRows, dtTable, lErrNo, sErrDescr, sKey) = False Then Exit Function
         Dim oLenderInfo As Lender
-        oLenderInfo = New Lender
+        Dim oRow As DataRow
+        For Each oRow In dtTable.Rows
+            oLenderInfo = New Lender
+            If unPackMe(oLenderInfo, oRow, lErrNo, sErrDescr) = False Then Exit Function
+            colLenderInfo.Add(oLenderInfo)
+        Next oRow
 
         getLenderInfoByLenderId = True
         Exit Function
@@ -240,6 +245,8 @@ ErrorHandler:
     Public Function getAllLenderInfoByVal(ByVal dtEffDate As Date, ByVal lEffTaxYear As Integer, ByRef colLenderInfo As Collection, ByRef dtLender As DataTable, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
         Dim sRows(,) As String
+        Dim oLenderInfo As Lender
+        Dim oRow As DataRow
 
         getAllLenderInfoByVal = False
         colLenderInfo = New Collection
@@ -249,6 +256,14 @@ ErrorHandler:
 
         If goTranConnect.tran.getAllLenderInfo(dtEffDate, lEffTaxYear, sRows, dtLender, lErrNo, sErrDescr) = True Then
             getAllLenderInfoByVal = True
+            For Each oRow In dtLender.Rows
+                oLenderInfo = New Lender
+                If unPackMe(oLenderInfo, oRow, lErrNo, sErrDescr) = False Then
+                    getAllLenderInfoByVal = False
+                    Exit For
+                End If
+                colLenderInfo.Add(oLenderInfo)
+            Next oRow
         End If
 
         ' Runs whether the lookup returned True or False, but is skipped when an error jumps to
@@ -282,27 +297,29 @@ ErrorHandler:
 
     End Function
     ''' <summary>
-    ''' sData is indexed as (column, row). Columns read: 5 name, 6 user id, 7 code, 8 and 9 address
-    ''' lines, 10 city, 11 state, 12 zip, 13 country, 14 bank id, 15 eff status, 16 change time
-    ''' stamp.
+    ''' dtRow is a row of getLenderInfoByLenderID or getAllLenderInfo, read by its column names. A
+    ''' null text column reads as ""; a null number or time stamp raises an error to the handler.
     ''' </summary>
-    Public Function unPackMe(ByRef oLenderInfo As Lender, ByRef sData(,) As String, ByVal iIndex As Integer, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
+    Public Function unPackMe(ByRef oLenderInfo As Lender, ByRef dtRow As DataRow, Optional ByRef lErrNo As Integer = 0, Optional ByRef sErrDescr As String = "") As Boolean
         On Error GoTo ErrorHandler
         With oLenderInfo
-            .lendername = sData(5, iIndex)
-            .LBankID = sData(14, iIndex)
-            .lcode = sData(7, iIndex)
-            .laddress1 = sData(8, iIndex)
-            .laddress2 = sData(9, iIndex)
-            .lCity = sData(10, iIndex)
-            .LState = CInt(sData(11, iIndex))
-            .Lcountry = CInt(sData(13, iIndex))
-            ' CInt drops leading zeros, so "01234" is stored as "1234". Non-numeric zip text
-            ' raises an error to the handler.
-            .Lzipcode = CStr(CInt(sData(12, iIndex)))
-            .UserId = sData(6, iIndex)
-            .EffStatus = sData(15, iIndex)
-            .ChangeTimeStamp = CDate(sData(16, iIndex))
+            .lenderid = CInt(dtRow("MLENDERID"))
+            .lendername = dtRow("MNAME").ToString
+            .LBankID = dtRow("MBANKCODE").ToString
+            .LBANKNAME = dtRow("MBANKNAME").ToString
+            .lcode = dtRow("MLENDERCODE").ToString
+            .laddress1 = dtRow("MADDRESS1").ToString
+            .laddress2 = dtRow("MADDRESS2").ToString
+            .lCity = dtRow("MCITY").ToString
+            .LState = CInt(dtRow("MSTATE"))
+            .Lcountry = CInt(dtRow("MCOUNTRY"))
+            ' The zip is a number column, so "01234" reads back as "1234".
+            .Lzipcode = CStr(CInt(dtRow("MZIPCODE")))
+            .LPhone = dtRow("MPHONE").ToString
+            .LFax = dtRow("MFAX").ToString
+            .UserId = dtRow("MUSERID").ToString
+            .EffStatus = dtRow("MEFFSTATUS").ToString
+            .ChangeTimeStamp = CDate(dtRow("MCHANGETIMESTAMP"))
 
             ' These flags must be reset after the assignments, because each setter above sets
             ' HasChanged when the value differs. A freshly unpacked record then reads as

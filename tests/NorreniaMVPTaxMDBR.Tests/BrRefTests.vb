@@ -231,6 +231,33 @@ Public Class BrRefTests
     End Sub
 
     <Fact>
+    Public Sub Lender_FoundByNameOrListed_ComesBackInTheCollectionWithItsDetails()
+        RunWithin(Sub()
+                      Dim oLender As New Lender
+                      oLender.lendername = "LENDER" & oRandom.Next(100000, 999999)
+                      oLender.LBankID = "B1"
+                      oLender.LPhone = "410-555-0100"
+                      Assert.True(oLender.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+
+                      Dim colLenders As New Collection
+                      Dim dtLender As DataTable = Nothing
+                      Assert.True((New Lender).getLenderInfoByLenderId(Now, colLenders, dtLender, lErrNo, sErrDescr, oLender.lendername), sErrDescr)
+                      Dim oRead As Lender = CType(Assert.Single(colLenders), Lender)
+                      Assert.Equal(oLender.lenderid, oRead.lenderid)
+                      Assert.Equal(oLender.lendername, oRead.lendername)
+                      Assert.Equal("B1", oRead.LBankID)
+                      Assert.Equal("410-555-0100", oRead.LPhone)
+
+                      ' The list of all lenders holds it as well.
+                      Dim colAll As New Collection
+                      Dim dtAll As DataTable = Nothing
+                      Assert.True((New Lender).getAllLenderInfoByVal(Now, effTaxYear(), colAll, dtAll, lErrNo, sErrDescr), sErrDescr)
+                      Assert.Equal(dtAll.Rows.Count, colAll.Count)
+                      Assert.Contains(colAll.Cast(Of Lender)(), Function(o) o.lenderid = oLender.lenderid AndAlso o.lendername = oLender.lendername)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Counter_NextValues_AreHandedOutInTurnAndMasked()
         RunWithin(Sub()
                       ' The refund document counter (system type 2444) is kept in the database.
