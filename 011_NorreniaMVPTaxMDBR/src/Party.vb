@@ -1607,8 +1607,8 @@ L1:
             Me.lastName = sLastName
 
             ' CInt throws on empty or non-numeric text. The Catch then skips every later
-            ' assignment, while the fields set above keep their new values. The function still
-            ' returns True.
+            ' assignment, while the fields set above keep their new values, and the function
+            ' returns False.
             Me.nameSuffix = CInt(sNameSuffix)
             Me.business = iBusAddress
             Me.attentionLine = sAttnLine
@@ -1640,6 +1640,7 @@ L1:
         Catch ex As Exception
 
             ErrHandle(ex)
+            Return False
 
         End Try
 
@@ -1648,8 +1649,8 @@ L1:
     End Function
 
     ''' <summary>
-    ''' Stores every field from the grouped arrays and separate arguments. As in storeInfo, a
-    ''' failure partway through leaves the later fields unchanged and still returns True.
+    ''' Stores every field from the grouped arrays and separate arguments. A failure partway
+    ''' through leaves the later fields unchanged and still returns True.
     ''' </summary>
     Public Function storeInfo1(ByVal sArray() As String, ByVal iNameSuffix As Integer, ByVal iStreetDir As Integer, ByVal iStreetSuffix As Integer, ByVal iState As Integer, ByVal iCountry As Integer, ByVal iGovEmployee As Integer, ByVal iBankruptcy As Integer, ByVal sArrayPhoneSoc() As String, ByVal iOptPhoneType As Integer, ByVal sFirstName As String, ByVal sMiddleInit As String, ByVal sLastName As String, ByVal iBusAddress As Integer, ByVal sStreetSuffixDirection As Integer, ByVal sSecondaryAddress As String, ByVal iReasonForChangeId As Integer, ByVal sReasonForChangeDescr As String, ByVal iAddressType As Integer, ByVal sArryAddress() As String, ByVal iHouseFraction As Integer, ByVal iSHouseFraction As Integer, ByVal sunit As String, ByVal iPhoneType As Integer, Optional ByVal iPartyID As Integer = 0, Optional ByVal iNSFValue As Integer = 0, Optional ByVal iNSFFeeValue As Integer = 0, Optional ByVal lErrNo As Integer = 0, Optional ByVal sErrDescr As String = "", Optional ByVal sSoundexId As String = "") As Boolean
 
