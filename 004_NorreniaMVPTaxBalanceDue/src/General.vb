@@ -54,10 +54,10 @@ Module General
         Dim sSql As String
         Dim oTDate As DataTable
 
-        ' Reads the database clock. The local clock is used only when no row returns.
+        ' Reads the database clock. The local clock is used when the read fails or no row returns.
         sSql = "select Sysdate from Dual"
         oTDate = getDataTable("Sys", sSql)
-        If oTDate.Rows.Count > 0 Then
+        If Not oTDate Is Nothing AndAlso oTDate.Rows.Count > 0 Then
             getCurrentTimeStamp = CDate(oTDate.Rows(0).Item(0))
         Else
             getCurrentTimeStamp = Now

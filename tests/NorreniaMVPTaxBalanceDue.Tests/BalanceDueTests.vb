@@ -145,6 +145,18 @@ Public Class BalanceDueTests
     End Sub
 
     <Fact>
+    Public Sub getCurrentTimeStamp_takes_the_local_clock_when_the_database_refuses_the_login()
+        ' a closed connection whose password is wrong
+        GeneralLedger.ConnString = "Password=wrong;User ID=sa;Data Source=TAXDEV01"
+        GeneralLedger.Connection = New OracleConnection(GeneralLedger.ConnString)
+        Dim before As Date = Now
+
+        Dim stamp As Date = CDate(GetType(GeneralLedger).Assembly.GetType("Norrenia.MVPTax.BalanceDue.General").GetMethod("getCurrentTimeStamp").Invoke(Nothing, Nothing))
+
+        Assert.InRange(stamp, before, Now)
+    End Sub
+
+    <Fact>
     Public Sub TaxDetailLine_keeps_the_cents_of_its_discount_and_interest()
         Dim line As New TaxDetailLine With {.ErnDiscount = 12.75D, .AccrueIP = 3.4D}
 
