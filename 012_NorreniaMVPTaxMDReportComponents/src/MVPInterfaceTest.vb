@@ -53,7 +53,8 @@ Public Class MVPInterfaceTest
             rp("TaxYear") = taxyear
             clear &= " TaxYear=" & CStr(taxyear)
 
-            ' Throws on blank or non-numeric text, including the designer default "TextBox1".
+            ' Throws on blank or non-numeric text, including the designer default "TextBox1";
+            ' ReturnsParameters refuses such text before the host reads this.
             intz = Long.Parse(Me.tbICID.Text.Trim)
             decl = CDbl(intz.ToString)
             rp("pInterfaceControlId") = decl
@@ -74,6 +75,12 @@ Public Class MVPInterfaceTest
 
     Public Function ReturnsParameters() As Boolean _
     Implements IMvpParameterComponent.ReturnsParameters
+        ' A control id that is no whole number keeps the form open, as it is read as a number.
+        Dim lId As Long
+        If Not Long.TryParse(Me.tbICID.Text.Trim, lId) Then
+            MsgBox("Please enter the interface control id as a number.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
+            Return False
+        End If
         Return True
     End Function
 

@@ -318,8 +318,8 @@ Public Class RunReportTests
     End Sub
 
     ''' <summary>
-    ''' Text typed into a month or year combo that is no month of the list or no whole year keeps the
-    ''' form open with a message, with no error and no report.
+    ''' Text typed into a month or year combo that is no month of the list or no whole year, or a
+    ''' control id box left blank, keeps the form open with a message, with no error and no report.
     ''' </summary>
     <Theory>
     <InlineData("HTC Verification", "cmbMonth", "Smarch")>
@@ -332,14 +332,15 @@ Public Class RunReportTests
     <InlineData("State Of Maryland", "cmbYear", "20x6")>
     <InlineData("Special Benefits District Revision", "cmbYear", "20x6")>
     <InlineData("Real Property Valuation Listing", "cmbYear", "")>
+    <InlineData("Interface Test", "tbICID", "")>
     Public Sub TypedComboText_ThatIsNoItem_KeepsTheFormOpen(ByVal sReport As String, ByVal sCombo As String, ByVal sText As String)
         Dim ui As New UiSession
         ui.Run(Sub(s)
                    s.Factory.Make(sReport)
                    Dim frm As frmReportParameters = s.ParameterForm()
                    ' Typing leaves no item selected.
-                   Dim cb As ComboBox = CType(UiSession.Child(frm, sCombo), ComboBox)
-                   cb.SelectedIndex = -1
+                   Dim cb As Control = UiSession.Child(frm, sCombo)
+                   If TypeOf cb Is ComboBox Then CType(cb, ComboBox).SelectedIndex = -1
                    cb.Text = sText
                    UiSession.Press(frm)
                    Assert.True(frm.Visible)
