@@ -599,6 +599,7 @@ ErrorHandler:
         Dim i As Integer
         Dim iEffTaxYear As Integer
         Dim oMultipleOwner As TransferToMultOwner
+        Dim oLoaded As TransferToMultOwner
         Dim oDeededOwner As DeededOwner
         Dim sData(,) As String
         getAllMultipleOwnerByTransferToID = False
@@ -615,11 +616,13 @@ ErrorHandler:
         If goTranConnect.tran.getAllTransferToMultipleOwner(oTransferTo.transferToId, sData, lErrNo, sErrDescr) = False Then
             Exit Function
         End If
+        ' unPack makes one owner per column, in column order, in a fresh holder's collection.
+        oLoaded = New TransferToMultOwner
+        If Not oLoaded.unPack(sData, lErrNo, sErrDescr) Then
+            GoTo ErrorHandler
+        End If
         For i = 0 To UBound(sData, 2)
-            oMultipleOwner = New TransferToMultOwner
-            If Not unPack(sData, lErrNo, sErrDescr) Then
-                GoTo ErrorHandler
-            End If
+            oMultipleOwner = oLoaded.colTransferToMultOwner(i + 1)
             oDeededOwner = New DeededOwner
             oDeededOwner.deededOwnerId = oMultipleOwner.Item("mdeededOwnerId")
             If oDeededOwner.getInfo(goOSInfo.getCurrentTimeStamp, lErrNo, sErrDescr) = False Then
@@ -629,9 +632,10 @@ ErrorHandler:
             End If
             oMultipleOwner.theDeededOwner = oDeededOwner
             oMultipleOwner.theTransferTo = oTransferTo
-            ' Owners are keyed by mmultipleOwnerId, and a duplicate key raises an error handled
+            ' Owners are keyed by mTransferToMOID, as unPack keys them: shares not yet tied to a
+            ' multiple owner all hold mmultipleOwnerId 0. A duplicate key raises an error handled
             ' below.
-            colMultipleOwner.Add(oMultipleOwner, oMultipleOwner.Item("mmultipleOwnerId"))
+            colMultipleOwner.Add(oMultipleOwner, oMultipleOwner.Item("mTransferToMOID"))
             oMultipleOwner = Nothing
         Next i
         getAllMultipleOwnerByTransferToID = True

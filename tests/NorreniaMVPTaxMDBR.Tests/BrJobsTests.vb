@@ -314,6 +314,24 @@ Public Class BrJobsTests
         Assert.Equal(TAXYEAR, CInt(Assert.Single(dt.Rows)(0)))
     End Sub
 
+    ' The buyer shares of a recorded transfer load as one owner each, with its own values.
+    <Fact>
+    Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEach()
+        Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
+        For Each iPercent As Integer In New Integer() {60, 40}
+            Dim oShare As New TransferToMultOwner
+            oShare.theTransferTo = oTo
+            oShare.theParty = newParty("SHARE" & iPercent)
+            oShare("mpercOfOwnership") = iPercent
+            Assert.True(oShare.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Next
+        Dim colOwners As New Collection
+        RunWithin(Sub() Assert.True((New TransferToMultOwner).getAllMultipleOwnerByTransferToID(oTo, colOwners, TAXYEAR, lErrNo, sErrDescr), sErrDescr))
+        Dim colShares = colOwners.Cast(Of TransferToMultOwner)().OrderBy(Function(o) CDbl(o("mpercOfOwnership"))).ToList()
+        Assert.Equal(New Double() {40, 60}, colShares.Select(Function(o) CDbl(o("mpercOfOwnership"))))
+        Assert.All(colShares, Sub(o) Assert.Same(oTo, o.theTransferTo))
+    End Sub
+
     <Fact>
     Public Sub BR4_SearchParty_ByName_ReturnsAFirstPageAndNextSetTheRest()
         Dim sPrefix As String = "PG" & oRandom.Next(100000, 999999)
