@@ -654,7 +654,10 @@ ErrorHandler:
             ' Owned objects are disposed only once. The flag is set only on the disposing path.
             If Not _disposed Then
                 mtheDeededOwner.Dispose()
-                mtheParty.Dispose()
+                ' New sets no party, and unPack loads none, so there may be none to dispose.
+                If mtheParty IsNot Nothing Then
+                    mtheParty.Dispose()
+                End If
             End If
             _disposed = True
         End If

@@ -314,9 +314,10 @@ Public Class BrJobsTests
         Assert.Equal(TAXYEAR, CInt(Assert.Single(dt.Rows)(0)))
     End Sub
 
-    ' The buyer shares of a recorded transfer load as one owner each, with its own values.
+    ' The buyer shares of a recorded transfer load as one owner each, with its own values, and
+    ' are disposed without a party set.
     <Fact>
-    Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEach()
+    Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEachAndAreDisposed()
         Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
         For Each iPercent As Integer In New Integer() {60, 40}
             Dim oShare As New TransferToMultOwner
@@ -330,6 +331,7 @@ Public Class BrJobsTests
         Dim colShares = colOwners.Cast(Of TransferToMultOwner)().OrderBy(Function(o) CDbl(o("mpercOfOwnership"))).ToList()
         Assert.Equal(New Double() {40, 60}, colShares.Select(Function(o) CDbl(o("mpercOfOwnership"))))
         Assert.All(colShares, Sub(o) Assert.Same(oTo, o.theTransferTo))
+        colShares.ForEach(Sub(o) o.Dispose())
     End Sub
 
     <Fact>
