@@ -474,9 +474,9 @@ ErrorHandler:
             Exit Function
         End If
 
-        ' The party and deeded owner ids come from the attached objects, not from the mpartyId and
-        ' mdeededOwnerId items. New creates no Party, so theParty must be set before an update.
-        If goTranConnect.tran.updateTransferToMultOwner(Me.Item("mTransferToMOID"), Me.Item("mentryMethod"), Me.Item("mpercOfOwnership"), Me.Item("mnumerator"), Me.Item("mdenominator"), Me.Item("mprimaryOwner"), Me.Item("mdisplayOrder"), mtheParty.partyId, mtheDeededOwner.deededOwnerId, CStr(Me.Item("muserId")), CDate(Me.Item("mchangeTimeStamp")), mtheTransferTo.transferToId, Me.Item("mmultipleOwnerId"), lErrNo, sErrDescr) = False Then
+        ' The deeded owner id comes from the attached object. The party id is the mpartyId item,
+        ' which theParty keeps in step and unPack loads: New and unPack set no Party.
+        If goTranConnect.tran.updateTransferToMultOwner(Me.Item("mTransferToMOID"), Me.Item("mentryMethod"), Me.Item("mpercOfOwnership"), Me.Item("mnumerator"), Me.Item("mdenominator"), Me.Item("mprimaryOwner"), Me.Item("mdisplayOrder"), Me.Item("mpartyId"), mtheDeededOwner.deededOwnerId, CStr(Me.Item("muserId")), CDate(Me.Item("mchangeTimeStamp")), mtheTransferTo.transferToId, Me.Item("mmultipleOwnerId"), lErrNo, sErrDescr) = False Then
             Exit Function
         End If
         update = True

@@ -315,9 +315,9 @@ Public Class BrJobsTests
     End Sub
 
     ' The buyer shares of a recorded transfer load as one owner each, with its own values, and
-    ' are disposed without a party set.
+    ' are disposed without a party set; a share read with its transfer is saved when edited.
     <Fact>
-    Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEachAndAreDisposed()
+    Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEachAndAreSavedWhenEdited()
         Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
         For Each iPercent As Integer In New Integer() {60, 40}
             Dim oShare As New TransferToMultOwner
@@ -332,6 +332,10 @@ Public Class BrJobsTests
         Assert.Equal(New Double() {40, 60}, colShares.Select(Function(o) CDbl(o("mpercOfOwnership"))))
         Assert.All(colShares, Sub(o) Assert.Same(oTo, o.theTransferTo))
         colShares.ForEach(Sub(o) o.Dispose())
+
+        Dim oRead As TransferToMultOwner = CType(CType(readTransfer(oTo.transferHistoryId).theTransferTo(1), TransferTo).theTransferToMultOwner(1), TransferToMultOwner)
+        oRead("mpercOfOwnership") = 55
+        RunWithin(Sub() Assert.True(oRead.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr))
     End Sub
 
     <Fact>
