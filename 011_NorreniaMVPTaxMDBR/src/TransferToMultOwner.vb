@@ -474,9 +474,10 @@ ErrorHandler:
             Exit Function
         End If
 
-        ' The deeded owner id comes from the attached object. The party id is the mpartyId item,
-        ' which theParty keeps in step and unPack loads: New and unPack set no Party.
-        If goTranConnect.tran.updateTransferToMultOwner(Me.Item("mTransferToMOID"), Me.Item("mentryMethod"), Me.Item("mpercOfOwnership"), Me.Item("mnumerator"), Me.Item("mdenominator"), Me.Item("mprimaryOwner"), Me.Item("mdisplayOrder"), Me.Item("mpartyId"), mtheDeededOwner.deededOwnerId, CStr(Me.Item("muserId")), CDate(Me.Item("mchangeTimeStamp")), mtheTransferTo.transferToId, Me.Item("mmultipleOwnerId"), lErrNo, sErrDescr) = False Then
+        ' The deeded owner id comes from the attached object. The party and transfer-to ids are the
+        ' mpartyId and mtransfertoid items, which theParty and create keep in step and unPack
+        ' loads: New and unPack set no Party, and a share unPack loads holds a fresh TransferTo.
+        If goTranConnect.tran.updateTransferToMultOwner(Me.Item("mTransferToMOID"), Me.Item("mentryMethod"), Me.Item("mpercOfOwnership"), Me.Item("mnumerator"), Me.Item("mdenominator"), Me.Item("mprimaryOwner"), Me.Item("mdisplayOrder"), Me.Item("mpartyId"), mtheDeededOwner.deededOwnerId, CStr(Me.Item("muserId")), CDate(Me.Item("mchangeTimeStamp")), Me.Item("mtransfertoid"), Me.Item("mmultipleOwnerId"), lErrNo, sErrDescr) = False Then
             Exit Function
         End If
         update = True

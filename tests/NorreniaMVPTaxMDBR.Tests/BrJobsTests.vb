@@ -315,7 +315,7 @@ Public Class BrJobsTests
     End Sub
 
     ' The buyer shares of a recorded transfer load as one owner each, with its own values, and
-    ' are disposed without a party set; a share read with its transfer is saved when edited.
+    ' are disposed without a party set; a share read with its transfer is saved under it when edited.
     <Fact>
     Public Sub BR3_BuyerSharesOfATransfer_LoadOneOwnerEachAndAreSavedWhenEdited()
         Dim oTo As TransferTo = CType(newTransfer().theTransferTo(1), TransferTo)
@@ -336,6 +336,9 @@ Public Class BrJobsTests
         Dim oRead As TransferToMultOwner = CType(CType(readTransfer(oTo.transferHistoryId).theTransferTo(1), TransferTo).theTransferToMultOwner(1), TransferToMultOwner)
         oRead("mpercOfOwnership") = 55
         RunWithin(Sub() Assert.True(oRead.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr))
+        Dim colRead As Collection = CType(readTransfer(oTo.transferHistoryId).theTransferTo(1), TransferTo).theTransferToMultOwner
+        Assert.Equal(2, colRead.Count)
+        Assert.Contains(55.0, colRead.Cast(Of TransferToMultOwner)().Select(Function(o) CDbl(o("mpercOfOwnership"))))
     End Sub
 
     <Fact>
