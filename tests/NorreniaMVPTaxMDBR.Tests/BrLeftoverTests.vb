@@ -52,6 +52,19 @@ Public Class BrLeftoverTests
         Return oProp
     End Function
 
+    ''' <summary>An unsaved real property, numbered with the prefix, whose deeded owner is saved.</summary>
+    Private Function newPropertyWithOwner(ByVal sPrefix As String, ByVal sOwner As String) As RealProperty
+        Dim oProp As New RealProperty
+        oProp.propertyType = 800
+        oProp.propertyNumber = sPrefix & oRandom.Next(100000000, 999999999)
+        oProp.mapNumber = "M1"
+        oProp.GroundRentFlag = "N"c
+        oProp.DelFlag = "N"c
+        Assert.True(oProp.storeDeededOwner(Now, 0, sOwner, New Collection, lErrNo, sErrDescr), sErrDescr)
+        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Return oProp
+    End Function
+
     <Fact>
     Public Sub BR1_NextAndPreviousProperty_AreTheNearestActiveNumbers()
         Dim sBase As String = "N" & oRandom.Next(100000000, 999999999)
@@ -154,14 +167,7 @@ Public Class BrLeftoverTests
     ''' direction and property.</summary>
     <Fact>
     Public Sub BR1_ClonedDescriptionOfALoadedProperty_KeepsItsWholeAddressAndProperty()
-        Dim oProp As New RealProperty
-        oProp.propertyType = 800
-        oProp.propertyNumber = "C" & oRandom.Next(100000000, 999999999)
-        oProp.mapNumber = "M1"
-        oProp.GroundRentFlag = "N"c
-        oProp.DelFlag = "N"c
-        Assert.True(oProp.storeDeededOwner(Now, 0, "CLONE CARL", New Collection, lErrNo, sErrDescr), sErrDescr)
-        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
+        Dim oProp As RealProperty = newPropertyWithOwner("C", "CLONE CARL")
         With oProp.myDescription
             .locStrNo = "12"
             .locStrNo2 = "14"
@@ -185,12 +191,7 @@ Public Class BrLeftoverTests
     ''' map, front footage and census columns.</summary>
     <Fact>
     Public Sub BR1_ClonedPropertySaved_KeepsItsDeedPlatMapFootageAndCensus()
-        Dim oProp As New RealProperty
-        oProp.propertyType = 800
-        oProp.propertyNumber = "K" & oRandom.Next(100000000, 999999999)
-        oProp.mapNumber = "M1"
-        oProp.GroundRentFlag = "N"c
-        oProp.DelFlag = "N"c
+        Dim oProp As RealProperty = newPropertyWithOwner("K", "TWIN TOM")
         oProp.deedVolume = "1234"
         oProp.deedPage = "56"
         oProp.platBook = "7"
@@ -199,8 +200,6 @@ Public Class BrLeftoverTests
         oProp.mapPage = "10"
         oProp.frontFootage = 12.5
         oProp.censusTract = "2501"
-        Assert.True(oProp.storeDeededOwner(Now, 0, "TWIN TOM", New Collection, lErrNo, sErrDescr), sErrDescr)
-        Assert.True(oProp.theDeededOwner.Persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Assert.True(oProp.persist(oTranConnect, TAXYEAR, Now, "tester", lErrNo, sErrDescr), sErrDescr)
         Dim oRead As New RealProperty
         oRead.propertyNumber = oProp.propertyNumber
